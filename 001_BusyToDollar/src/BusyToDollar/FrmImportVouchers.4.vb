@@ -1,0 +1,33 @@
+Namespace BusyToDollar
+Partial Public Class FrmImportVouchers
+    Inherits System.Windows.Forms.Form
+
+
+    Private Function GetErrorDetails(ByVal ex As Exception)
+        On Error Resume Next
+
+        Dim stackTrace As String = ex.StackTrace
+        Dim lineNumber As String = ""
+        If Not String.IsNullOrEmpty(stackTrace) Then
+            ' The first match is the innermost frame; traces without line info leave the number
+            ' empty.
+            Dim match As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(stackTrace, "line (\d+)")
+            If match.Success Then
+                lineNumber = match.Groups(1).Value
+            End If
+        End If
+
+        Return "Error at line no. " & lineNumber & " , Error : " & ex.Message
+    End Function
+
+
+    Private Function ConvertStrToDate(ByVal P_Str) As Date
+        On Error Resume Next
+        ' If CDate fails, On Error Resume Next skips the assignment, so Now is returned.
+        Dim date1 As Date = Now
+        date1 = CDate(P_Str)
+        Return date1
+    End Function
+
+End Class
+End Namespace
