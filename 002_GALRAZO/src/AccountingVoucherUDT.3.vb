@@ -120,9 +120,9 @@ Partial Public Class AccountingVoucherUDT
 
                 'Multicurrency Calculations
 
-                .GridInfo(Itemcnt).V6 = FormatNumber(.GridInfo(Itemcnt).V1 * AccVch.CurrencyRate, ConfAcctIxdatix.udtAccountMultiCurConfigDet.CurrecyDecimal)
-                .GridInfo(Itemcnt).V7 = FormatNumber(.GridInfo(Itemcnt).V2 * AccVch.CurrencyRate, ConfAcctIxdatix.udtAccountMultiCurConfigDet.CurrecyDecimal)
-                .GridInfo(Itemcnt).V8 = FormatNumber(.GridInfo(Itemcnt).V3 * AccVch.CurrencyRate, ConfAcctIxdatix.udtAccountMultiCurConfigDet.CurrecyDecimal)
+                .GridInfo(Itemcnt).V6 = FormatNumber(.GridInfo(Itemcnt).V1 * AccVch.CurrencyRate, ConfAcctVij.udtAccountMultiCurConfigDet.CurrecyDecimal)
+                .GridInfo(Itemcnt).V7 = FormatNumber(.GridInfo(Itemcnt).V2 * AccVch.CurrencyRate, ConfAcctVij.udtAccountMultiCurConfigDet.CurrecyDecimal)
+                .GridInfo(Itemcnt).V8 = FormatNumber(.GridInfo(Itemcnt).V3 * AccVch.CurrencyRate, ConfAcctVij.udtAccountMultiCurConfigDet.CurrecyDecimal)
                 .GridInfo(Itemcnt).Saleman1 = AccVch.UdtTranBodyDetails(Itemcnt).Saleman1
                 .GridInfo(Itemcnt).Saleman2 = AccVch.UdtTranBodyDetails(Itemcnt).Saleman2
                 .GridInfo(Itemcnt).Saleman3 = AccVch.UdtTranBodyDetails(Itemcnt).Saleman3

@@ -162,7 +162,7 @@ Partial Public Class AccountingVoucherUDT
 
         ' A checklist row is written only when the company-wide data checklist and this user's
         ' Maintain_Checklist setting are both on.
-        If ConfGeneralIxdatix.EnableDataCheckList And ConfUserControl.GeneralDetails.Maintain_Checklist Then
+        If ConfGeneralVij.EnableDataCheckList And ConfUserControl.GeneralDetails.Maintain_Checklist Then
             ' Method 1 logs a new voucher and Method 2 an edit. EntryDate holds the date and time
             ' as text, and EntryDate1 holds today's date only.
             If OldVchcode = 0 Then  'Save
@@ -198,7 +198,7 @@ Partial Public Class AccountingVoucherUDT
         ' SMPostCommAcc and SMReceipt are both on. Type 19 below does the same for payments with
         ' SMPayment. The old commission voucher is removed only inside these two branches, so for
         ' other types it is left as it is.
-        If MasterType = 14 And ConfAcctIxdatix.udtAccountSalesManConfigDet.SMPostCommAcc = True And ConfAcctIxdatix.udtAccountSalesManConfigDet.SMReceipt = True Then
+        If MasterType = 14 And ConfAcctVij.udtAccountSalesManConfigDet.SMPostCommAcc = True And ConfAcctVij.udtAccountSalesManConfigDet.SMReceipt = True Then
             C_EQ.RunSqlQueryExecute("delete from Tran2 where VchCode = " & VchAfterVch, 1, 0, "")
             C_EQ.RunSqlQueryExecute("delete from Tran1 where VchCode = " & VchAfterVch, 1, 0, "")
 
@@ -303,7 +303,7 @@ Partial Public Class AccountingVoucherUDT
                 StrSQL = StrSQL & " )"
                 C_EQ.RunSqlQueryExecute(StrSQL, 1, 0, "")
             End If
-        ElseIf (MasterType = 19 And ConfAcctIxdatix.udtAccountSalesManConfigDet.SMPostCommAcc = True And ConfAcctIxdatix.udtAccountSalesManConfigDet.SMPayment = True) Then
+        ElseIf (MasterType = 19 And ConfAcctVij.udtAccountSalesManConfigDet.SMPostCommAcc = True And ConfAcctVij.udtAccountSalesManConfigDet.SMPayment = True) Then
 
             C_EQ.RunSqlQueryExecute("delete from Tran2 where VchCode = " & VchAfterVch, 1, 0, "")
             C_EQ.RunSqlQueryExecute("delete from Tran1 where VchCode = " & VchAfterVch, 1, 0, "")

@@ -31,7 +31,7 @@ L0:
         ' database name.
         C_DB.TmpDatabase("Tmp" & Process.GetCurrentProcess.Id)
         LoadConfiguration()
-        CompanyInfo = C_CI.LoadCompanyInfo()
+        CompanyInfo = C_CI.LoadCompanyInfo("")
 L1:
         Return "Sucess"
 L2:

@@ -218,6 +218,19 @@ Module GlobalConstant
     'Changed from BSPerAppOn_MRPTotal To BSPerAppOn_NotionalAmount on 19/01/2011
 
     Public YesNoClick As Integer = 0
+    ' Fallback decimal places for main quantities when Configuration2 has no item row.
+    Public gDecValue As Integer = 2
+
+    Public Enum Vouchers
+        Purchase1 = PURCHASE
+        JournalVch = JOURNAL
+        DebitNote = DR_NOTE
+        CRNote = CR_NOTE
+    End Enum
+
+    Public Enum Masters
+        Locality = ConstMasterState
+    End Enum
 
     ''' <summary>
     ''' Converts text to Double without ever raising an error. Empty text and the exact string NaN

@@ -111,7 +111,7 @@ Partial Public Class InventryVchRegenrate
                     List.Add(New Galaxy("VchType", rstTran2.Fields("VchType").Value))
                     List.Add(New Galaxy("RecType", rstTran2.Fields("RecType").Value))
                     List.Add(New Galaxy("SrNo", rstTran2.Fields("SrNo").Value))
-                    List.Add(New Galaxy("VchNo", KP_StringValue(rstTran2.Fields("VchNo").Value)))
+                    List.Add(New Galaxy("VchNo", C_NMS.KP_StringValue(rstTran2.Fields("VchNo").Value)))
                     ' A MasterCode of 0 on the loaded item is the signal checked below for a
                     ' missing item master.
                     Dim ItmM As NewMasterService.udtMasterItem = C_NMS.LoadItem_Config(rstTran2.Fields("MasterCode1").Value)
@@ -161,7 +161,7 @@ Partial Public Class InventryVchRegenrate
                     ' Columns are inserted in the order they are added to List. The same order is
                     ' used for names and values, so each value lines up with its column.
                     List.Add(New Galaxy("TaxCat", ItmM.TaxCategory))
-                    List.Add(New Galaxy("HSNCode", KP_StringValue(ItmM.HSNCodeGST)))
+                    List.Add(New Galaxy("HSNCode", C_NMS.KP_StringValue(ItmM.HSNCodeGST)))
                     List.Add(New Galaxy("SENo", 0))
                     List.Add(New Galaxy("STPTCode", STypes.MasterCode))
                     List.Add(New Galaxy("TaxOnMrp", 0))
@@ -326,7 +326,7 @@ Partial Public Class InventryVchRegenrate
                     List.Add(New Galaxy("CM3", 0))
                     List.Add(New Galaxy("TaxationType", STypes.TaxType))
                     List.Add(New Galaxy("TransactionType", STypes.TypeTrans))
-                    List.Add(New Galaxy("orgvchno", KP_StringValue(OrgVchNo)))
+                    List.Add(New Galaxy("orgvchno", C_NMS.KP_StringValue(OrgVchNo)))
                     List.Add(New Galaxy("orgvchDate", KP_DateQry(OrgVchDate, 0)))
                     ' The statement is built by concatenating each Galaxy's ColumnName and then
                     ' each ColumnValue, in List order. Adding a column to the summary means adding
@@ -521,7 +521,7 @@ Partial Public Class InventryVchRegenrate
                     List.Add(New Galaxy("VchType", rstTran2.Fields("VchType").Value))
                     List.Add(New Galaxy("RecType", rstTran2.Fields("RecType").Value))
                     List.Add(New Galaxy("SrNo", rstTran2.Fields("SrNo").Value))
-                    List.Add(New Galaxy("VchNo", KP_StringValue(rstTran2.Fields("VchNo").Value)))
+                    List.Add(New Galaxy("VchNo", C_NMS.KP_StringValue(rstTran2.Fields("VchNo").Value)))
                     Dim ItmM As NewMasterService.udtMasterItem = C_NMS.LoadItem_Config(rstTran2.Fields("MasterCode1").Value)
                     List.Add(New Galaxy("ItemCode", ItmM.MasterCode))
 
@@ -562,7 +562,7 @@ Partial Public Class InventryVchRegenrate
                     End If
 
                     List.Add(New Galaxy("TaxCat", ItmM.TaxCategory))
-                    List.Add(New Galaxy("HSNCode", KP_StringValue(ItmM.HSNCodeGST)))
+                    List.Add(New Galaxy("HSNCode", C_NMS.KP_StringValue(ItmM.HSNCodeGST)))
                     List.Add(New Galaxy("SENo", 0))
                     List.Add(New Galaxy("STPTCode", STypes.MasterCode))
                     List.Add(New Galaxy("TaxOnMrp", 0))
@@ -772,7 +772,7 @@ Partial Public Class InventryVchRegenrate
                     List.Add(New Galaxy("CM3", 0))
                     List.Add(New Galaxy("TaxationType", STypes.TaxType))
                     List.Add(New Galaxy("TransactionType", STypes.TypeTrans))
-                    List.Add(New Galaxy("orgvchno", KP_StringValue(OrgVchNo)))
+                    List.Add(New Galaxy("orgvchno", C_NMS.KP_StringValue(OrgVchNo)))
                     List.Add(New Galaxy("orgvchDate", KP_DateQry(OrgVchDate, 0)))
                     SQLSTR = ""
                     SQLSTR = SQLSTR & "Insert into  GSTSummary ("
@@ -850,7 +850,7 @@ Partial Public Class InventryVchRegenrate
                     List.Add(New Galaxy("VchType", rstTran2.Fields("VchType").Value))
                     List.Add(New Galaxy("RecType", rstTran2.Fields("RecType").Value))
                     List.Add(New Galaxy("SrNo", rstTran2.Fields("SrNo").Value))
-                    List.Add(New Galaxy("VchNo", KP_StringValue(rstTran2.Fields("VchNo").Value)))
+                    List.Add(New Galaxy("VchNo", C_NMS.KP_StringValue(rstTran2.Fields("VchNo").Value)))
                     Dim ItmM As NewMasterService.udtMasterItem = C_NMS.LoadItem_Config(rstTran2.Fields("MasterCode1").Value)
                     List.Add(New Galaxy("ItemCode", ItmM.MasterCode))
 
@@ -891,7 +891,7 @@ Partial Public Class InventryVchRegenrate
                     End If
 
                     List.Add(New Galaxy("TaxCat", ItmM.TaxCategory))
-                    List.Add(New Galaxy("HSNCode", KP_StringValue(ItmM.HSNCodeGST)))
+                    List.Add(New Galaxy("HSNCode", C_NMS.KP_StringValue(ItmM.HSNCodeGST)))
                     List.Add(New Galaxy("SENo", 0))
                     List.Add(New Galaxy("STPTCode", STypes.MasterCode))
                     List.Add(New Galaxy("TaxOnMrp", 0))
@@ -1178,7 +1178,7 @@ Partial Public Class InventryVchRegenrate
                     List.Add(New Galaxy("CM3", 0))
                     List.Add(New Galaxy("TaxationType", STypes.TaxType))
                     List.Add(New Galaxy("TransactionType", STypes.TypeTrans))
-                    List.Add(New Galaxy("orgvchno", KP_StringValue(OrgVchNo)))
+                    List.Add(New Galaxy("orgvchno", C_NMS.KP_StringValue(OrgVchNo)))
                     List.Add(New Galaxy("orgvchDate", KP_DateQry(OrgVchDate, 0)))
                     ' Same column-order rule as the other inserts: names and values come from List
                     ' in the same order.

@@ -25,35 +25,35 @@ Partial Public Class MasterService
         ' Filters that are empty or only spaces are skipped. Only the test is trimmed, so any
         ' surrounding spaces are still part of the compared value.
         If Len(Trim(Param1)) > 0 Then
-            Cond1 = Cond1 & " and para1= " & KP_StringValue(Param1) & ""
+            Cond1 = Cond1 & " and para1= " & C_NMS.KP_StringValue(Param1) & ""
         End If
 
         If Len(Trim(Param2)) > 0 Then
-            Cond1 = Cond1 & " and para2=" & KP_StringValue(Param2) & ""
+            Cond1 = Cond1 & " and para2=" & C_NMS.KP_StringValue(Param2) & ""
         End If
 
         If Len(Trim(Param3)) > 0 Then
-            Cond1 = Cond1 & " and para3=" & KP_StringValue(Param3) & ""
+            Cond1 = Cond1 & " and para3=" & C_NMS.KP_StringValue(Param3) & ""
         End If
 
         If Len(Trim(Param4)) > 0 Then
-            Cond1 = Cond1 & " and para4=" & KP_StringValue(Param4) & ""
+            Cond1 = Cond1 & " and para4=" & C_NMS.KP_StringValue(Param4) & ""
         End If
 
         If Len(Trim(Param5)) > 0 Then
-            Cond1 = Cond1 & " and para5=" & KP_StringValue(Param5) & ""
+            Cond1 = Cond1 & " and para5=" & C_NMS.KP_StringValue(Param5) & ""
         End If
 
         If Len(Trim(BatchNo)) > 0 Then
-            Cond1 = Cond1 & " and batchno=" & KP_StringValue(BatchNo) & ""
+            Cond1 = Cond1 & " and batchno=" & C_NMS.KP_StringValue(BatchNo) & ""
         End If
 
         If Len(Trim(BCN)) > 0 Then
-            Cond1 = Cond1 & " and bcn=" & KP_StringValue(BCN) & ""
+            Cond1 = Cond1 & " and bcn=" & C_NMS.KP_StringValue(BCN) & ""
         End If
 
         If Len(Trim(LotNo)) > 0 Then
-            Cond1 = Cond1 & " and LotNo=" & KP_StringValue(LotNo) & " "
+            Cond1 = Cond1 & " and LotNo=" & C_NMS.KP_StringValue(LotNo) & " "
         End If
 
         Dim rsStkBal As ADODB.Recordset

@@ -5,6 +5,13 @@ Imports ADODB.CursorLocationEnum
 
 Partial Public Class MasterService 
 
+    ' Voucher series (Master1 codes) whose vouchers stay out of stock balances; the same list as
+    ' the literal one in the other stock queries.
+    Private Const MaterialReceipt As Long = 1289, MaterialIssue As Long = 1290, Receipt As Long = 1291
+    Private Const Issue As Long = 1374, FixedAssetPurchase As Long = 1375, FixedAssetSales As Long = 1485
+    Private Const PaymentVoucher As Long = 1486, ReceiptVoucher As Long = 1487, JournalVoucher As Long = 1488
+    Private Const CreditNoteGST As Long = 1489, DebitNoteGST As Long = 1490, AdvanceDeductOther As Long = 1491
+
     ''' <summary>
     ''' Returns the stock balance of ItemMasterCode at location MCMasterCode in main, alternate and
     ''' sub units, plus a display text. When BothMC is set and MCMasterCode2 &gt; 0, the second

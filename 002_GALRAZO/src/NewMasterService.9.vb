@@ -21,8 +21,6 @@ Partial Public Class NewMasterService
         tmpsql As String, _
         rs1 As ADODB.Recordset
 
-        Dim objaccounts As IAccount
-
         Dim DataFound, LastPriceFound, OpenSaleChallan, OpensaleInvoice, OpenPurchaseChallan, DefaultPrice, OpenPurchaseInvoice, OpenPurchaseExpiry, OpenSaleExpiry, OpenSalePriceFlag, OpenPurchasePriceFlag As Boolean
 
 

@@ -12,7 +12,7 @@ Partial Public Class PrintFuntions
         ' The recordset is shared by every helper here, so each call closes it first; ADODB will
         ' not open a recordset that is already open. A caller cannot keep reading an earlier
         ' result after calling another helper.
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Discount_Amt_Grand_Total = ""
         ' Adds the five summed columns into one figure, e.g. 10 + 5 + 0 + 0 + 2.5 prints as 17.50.
         ' When the voucher has no matching lines, the first sum is NULL and an empty string is
@@ -25,7 +25,7 @@ Partial Public Class PrintFuntions
         ' This runs the same query as Markup_Grand_Total, so both return the same figure.
         Dim SQLstr As String = "SELECT  sum(V124),sum(V125),sum(V126),sum(V127),sum(V128)  FROM TRAN2 WHERE TRANTYPE=1 AND  VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Multiple_Markup_Amt_Grand_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Multiple_Markup_Amt_Grand_Total = KPCurrencyFormat(CDbl(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(1).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(2).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(3).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(4).Value), 2)
     End Function
@@ -34,7 +34,7 @@ Partial Public Class PrintFuntions
         Markup_Grand_Total = ""
         Dim SQLstr As String = "SELECT  sum(V124),sum(V125),sum(V126),sum(V127),sum(V128)  FROM TRAN2 WHERE TRANTYPE=1 AND  VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Markup_Grand_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Markup_Grand_Total = KPCurrencyFormat(CDbl(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(1).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(2).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(3).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(4).Value), 2)
     End Function
@@ -43,7 +43,7 @@ Partial Public Class PrintFuntions
         Markup_Sub_Total = ""
         Dim SQLstr As String = "SELECT SUM(V44)  FROM TRAN2 WHERE TRANTYPE=1 AND SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Markup_Sub_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Markup_Sub_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
     End Function
@@ -82,7 +82,7 @@ Partial Public Class PrintFuntions
         Dim SQLStr1 As String = " select sum(AccBal) as AccBalance from (select v12  as AccBal from master1 where code= " & MasterCode _
             & " union all Select sum(v3) as AccBal from tran2 where [Mastercode1]  = " & MasterCode & " and  [dated] <= " & getDate(RepDate) & " ) as v"
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLStr1, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLStr1, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                 ' When neither part yields a value, the outer sum is NULL and CurrentAmt is
@@ -101,7 +101,7 @@ Partial Public Class PrintFuntions
         Dim SQLStr1 As String = " select sum(AccBal) as AccBalance from (select v12  as AccBal from master1 where code= " & MasterCode _
             & " union all Select sum(v3) as AccBal from tran2 where [Mastercode1]  = " & MasterCode & " and  [dated] <= " & getDate(RepDate) & " and [vchcode] <> " & Vchcode & " ) as v"
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLStr1, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLStr1, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                 If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("AccBalance").Value) = False Then GetAccountPrevBalance = KPCurrencyFormat((GlobalConntion.KP_DBFY_Rs.Fields("AccBalance").Value + GetAccountPrevBalance), 2)
@@ -139,7 +139,7 @@ Partial Public Class PrintFuntions
 
 
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLQuery, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLQuery, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             Dim CrVal As Double = 0
 
@@ -174,7 +174,7 @@ Partial Public Class PrintFuntions
         ' The running amount total up to line TMPSRNO for TRANTYPE=1 lines.
         Dim SQLstr As String = "SELECT sum(V3)  FROM TRAN2 WHERE TRANTYPE=1 AND SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Amount_Total = ""
         ' The sign is dropped before printing, so a sum of -350 prints as 350.00 and +350 prints
         ' the same way.
@@ -186,7 +186,7 @@ Partial Public Class PrintFuntions
         ' This is the same query and sign handling as Amount_Total, so both print the same figure.
         Dim SQLstr As String = "SELECT sum(V3)  FROM TRAN2 WHERE TRANTYPE=1 AND SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Amount_Before_Tax_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then If GlobalConntion.KP_DBFY_Rs.Fields(0).Value < 0 Then Amount_Before_Tax_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value * -1, 2) Else Amount_Before_Tax_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
     End Function
@@ -197,7 +197,7 @@ Partial Public Class PrintFuntions
         ' used on TRAN2 does not apply here.
         Dim SQLstr As String = "SELECT sum(igstamt) FROM gstsummary WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         IGST_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -208,7 +208,7 @@ Partial Public Class PrintFuntions
             ' from gstsummary leaves an empty string and does not fall back.
             SQLstr = "SELECT sum(igstamt) FROM GSTSummaryOtherVch WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
             If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-            GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+            GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
             If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
                 If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                     IGST_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
@@ -223,7 +223,7 @@ Partial Public Class PrintFuntions
         ' Uses the same two-table lookup as IGST_Total, with the cgstamt column.
         Dim SQLstr As String = "SELECT sum(cgstamt) FROM gstsummary WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         CGST_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -232,7 +232,7 @@ Partial Public Class PrintFuntions
         Else
             SQLstr = "SELECT sum(cgstamt) FROM GSTSummaryOtherVch WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
             If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-            GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+            GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
             If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
                 If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                     CGST_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
@@ -246,7 +246,7 @@ Partial Public Class PrintFuntions
         ' Uses the same two-table lookup as IGST_Total, with the sgstamt column.
         Dim SQLstr As String = "SELECT sum(sgstamt) FROM gstsummary WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         SGST_Total = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -255,7 +255,7 @@ Partial Public Class PrintFuntions
         Else
             SQLstr = "SELECT sum(sgstamt) FROM GSTSummaryOtherVch WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
             If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-            GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+            GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
             If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
                 If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                     SGST_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
@@ -268,7 +268,7 @@ Partial Public Class PrintFuntions
         List_Price_Total = ""
         Dim SQLstr As String = "SELECT sum(V21) FROM TRAN2 WHERE TRANTYPE=1 AND SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, Conn:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
+        GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         List_Price_Total = ""
         ' List prices go through KPPriceFormat rather than KPCurrencyFormat with two decimals, so
         ' their rounding can differ from the other totals.

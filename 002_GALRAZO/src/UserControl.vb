@@ -594,4 +594,30 @@ Partial Public Class UserControl
     End Structure
 #End Region
 
+    ''' <summary>
+    ''' Loads the rights of user UserName from the company's UserControl table. A super user gets
+    ''' every right. Any other user gets the rights whose field names are listed in C1 (separated
+    ''' by commas, semicolons or line breaks, any case). An unknown user gets none.
+    ''' </summary>
+    Public Function loadUserControlSetting(ByVal UserName As String) As udtUserControl
+        Dim Res As New udtUserControl
+        Dim Rs As ADODB.Recordset = C_EQ.RunSqlQueryReturn("select SuperUser,C1 from UserControl where Name = " & C_NMS.KP_StringValue(UserName), 0)
+        If Rs Is Nothing OrElse Rs.EOF Then Return Res
+        Dim Super As Boolean = Not IsDBNull(Rs.Fields("SuperUser").Value) AndAlso CBool(Rs.Fields("SuperUser").Value)
+        Dim Tags As New HashSet(Of String)(Split(Replace(Replace(Rs.Fields("C1").Value & "", vbLf, ","), ";", ","), ",").Select(Function(T) T.Trim()), StringComparer.OrdinalIgnoreCase)
+        Res.MasterDetails = SetRights(Res.MasterDetails, Super, Tags)
+        Res.TransactionDetails = SetRights(Res.TransactionDetails, Super, Tags)
+        Res.ReportDetails = SetRights(Res.ReportDetails, Super, Tags)
+        Res.AdminDetails = SetRights(Res.AdminDetails, Super, Tags)
+        Res.GeneralDetails = SetRights(Res.GeneralDetails, Super, Tags)
+        Return Res
+    End Function
+
+    Private Function SetRights(ByVal Rights As Object, ByVal Super As Boolean, ByVal Tags As HashSet(Of String)) As Object
+        For Each Fld As Reflection.FieldInfo In Rights.GetType().GetFields()
+            If Fld.FieldType Is GetType(Boolean) Then Fld.SetValue(Rights, Super OrElse Tags.Contains(Fld.Name))
+        Next
+        Return Rights
+    End Function
+
 End Class
