@@ -167,11 +167,11 @@ Partial Public Class AccountingVoucherUDT
             ' as text, and EntryDate1 holds today's date only.
             If OldVchcode = 0 Then  'Save
                 str1 = "insert into CheckList ([Type],[TranMastType],[Vchcode],[Vchno],[Method],[VchDate],[EntryDate],[UserName],[ComputerName],[VchAmount],EntryDate1)"
-                str1 = str1 & " Values (2," & Tran_HeadDetails.VchType & "," & Tran_HeadDetails.VchCode & ",'" & Replace(Tran_HeadDetails.Vchno, "'", "''") & "',1," & C_MS.getLongDate(Tran_HeadDetails.VchDate) & ",'" & Format(Now, "dd-MM-yyyy hh:mm:ss tt") & "','" & Replace(CurrentUser, "'", "''") & "','" & System.Environment.MachineName.ToString & "'," & Tran_HeadDetails.Amount & "," & KP_DateQry(Format(Now, "dd-MM-yyyy"), 0) & ")"
+                str1 = str1 & " Values (2," & Tran_HeadDetails.VchType & "," & Tran_HeadDetails.VchCode & ",'" & Replace(Tran_HeadDetails.Vchno, "'", "''") & "',1," & C_MS.getLongDate(Tran_HeadDetails.VchDate) & ",'" & Format(Now, "dd-MM-yyyy hh:mm:ss tt") & "','" & Replace(CurrentUser, "'", "''") & "','" & System.Environment.MachineName.ToString & "'," & Tran_HeadDetails.Amount & "," & KP_DateQry(Today, 0) & ")"
                 C_EQ.RunSqlQueryExecute(str1, 1, 0, "")
             Else
                 str1 = "insert into CheckList ([Type],[TranMastType],[Vchcode],[Vchno],[Method],[VchDate],[EntryDate],[UserName],[ComputerName],[VchAmount],EntryDate1)"
-                str1 = str1 & " Values (2," & Tran_HeadDetails.VchType & "," & Tran_HeadDetails.VchCode & ",'" & Replace(Tran_HeadDetails.Vchno, "'", "''") & "',2," & C_MS.getLongDate(Tran_HeadDetails.VchDate) & ",'" & Format(Now, "dd-MM-yyyy hh:mm:ss tt") & "','" & Replace(CurrentUser, "'", "''") & "','" & System.Environment.MachineName.ToString & "'," & Tran_HeadDetails.Amount & "," & KP_DateQry(Format(Now, "dd-MM-yyyy"), 0) & ")"
+                str1 = str1 & " Values (2," & Tran_HeadDetails.VchType & "," & Tran_HeadDetails.VchCode & ",'" & Replace(Tran_HeadDetails.Vchno, "'", "''") & "',2," & C_MS.getLongDate(Tran_HeadDetails.VchDate) & ",'" & Format(Now, "dd-MM-yyyy hh:mm:ss tt") & "','" & Replace(CurrentUser, "'", "''") & "','" & System.Environment.MachineName.ToString & "'," & Tran_HeadDetails.Amount & "," & KP_DateQry(Today, 0) & ")"
                 C_EQ.RunSqlQueryExecute(str1, 1, 0, "")
             End If
         End If

@@ -613,7 +613,7 @@ Partial Public Class UserControl
         Return Res
     End Function
 
-    Private Function SetRights(ByVal Rights As Object, ByVal Super As Boolean, ByVal Tags As HashSet(Of String)) As Object
+    Private Function SetRights(ByVal Rights As ValueType, ByVal Super As Boolean, ByVal Tags As HashSet(Of String)) As ValueType
         For Each Fld As Reflection.FieldInfo In Rights.GetType().GetFields()
             If Fld.FieldType Is GetType(Boolean) Then Fld.SetValue(Rights, Super OrElse Tags.Contains(Fld.Name))
         Next
