@@ -2,8 +2,9 @@ Option Strict Off
 Option Explicit On
 
 ' Voucher type codes as stored in Tran1/Tran2.VchType (see the constants in GlobalConstant).
-' VoucherType, VchType and Cls_iVchType list the codes of the stock queries in MasterService.15
-' and MasterService.28 that their callers mirror, in the same order.
+' VoucherType, VchType and Cls_iVchType hold the codes of the literal stock queries their callers
+' mirror (MasterService.28, .15 and .6): each list gives the same set of codes, a name that matches
+' a GlobalConstant code takes that code, the others go in list order.
 
 Public Enum BarcodePriority
     ItemCode
