@@ -65,10 +65,6 @@ Namespace ADOX
     Public Interface Column
     End Interface
 End Namespace
-Namespace VBA
-    Public Interface Collection
-    End Interface
-End Namespace
 Namespace ADODB
     <AttributeUsage(AttributeTargets.All)> Friend Class TypeIdentifierAttribute
         Inherits Attribute

@@ -7,11 +7,11 @@ Partial Public Class FrmImportVouchers
 
     Dim C_MC As MasterConfig
     Dim InValMSG As String
-    Dim C_MS As MasterService
+    Dim C_MS As New MasterService
 
     Dim SeriesCodeAllowed As String
     Dim CompInfo As CompanyInfo.udtCompanyInfo
-    Dim C_CI As CompanyInfo
+    Dim C_CI As New CompanyInfo
 
     Dim M_Quit As Boolean
     Dim M_DirectQuit As Boolean
@@ -441,7 +441,7 @@ ExitLine:
                 Case 2, 3, 4, 9, 10, 11
                     SaveInventoryVoucher(l_OpeningRS, GetVchType2Name(P_MasterType))
                 Case 5, 8
-                    SaveStockJournalVoucher(l_OpeningRS, GetVchType2Name(P_MasterType))
+                    SaveInventoryVoucher(l_OpeningRS, GetVchType2Name(P_MasterType))
                 Case 14, 15, 16, 17, 18, 19
                     SaveAccountingVoucher(l_OpeningRS, GetVchType2Name(P_MasterType))
             End Select

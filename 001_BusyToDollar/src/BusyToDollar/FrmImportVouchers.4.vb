@@ -29,5 +29,12 @@ Partial Public Class FrmImportVouchers
         Return date1
     End Function
 
+    ''' <summary>
+    ''' Shows the progress SaveInvVoucher reports while it saves the current voucher.
+    ''' </summary>
+    Private Sub UpdateProgress(ByVal P_Value As Integer)
+        lblVchDetails.Text = lblVchDetails.Tag & " Saving Voucher " & P_Value
+    End Sub
+
 End Class
 End Namespace

@@ -1,8 +1,8 @@
 Imports ADODB
 Imports System.Math
-Imports GALRAZO.TranModule
-Imports GALRAZO.MasterCreateModule
-Imports GALRAZO.Publicvariables
+Imports BusyToDollar.TranModule
+Imports BusyToDollar.MasterCreateModule
+Imports BusyToDollar.Publicvariables
 Imports GALRAZO.AccountPostingRules
 Imports GALRAZO.StructureDefination
 Imports GALRAZO.VoucherPost
@@ -362,7 +362,7 @@ Namespace BusyToDollar
                     End If
                     TrnVchHead.GridInfo(VchGrid).PartyCode = TrnVchHead.Party
 
-                    Dim udtNewGO As NewMasterService.udtMasterItem = C_NMS.LoadItemInfo_Vch(TrnVchHead.GridInfo(VchGrid).ItemCode, "", False, 0, 9, Date.MinValue, 0, False, 0, False, False, 201, "", "", "", 1)
+                    Dim udtNewGO As GALRAZO.NewMasterService.udtMasterItem = C_NMS.LoadItemInfo_Vch(TrnVchHead.GridInfo(VchGrid).ItemCode, "", False, 0, 9, Date.MinValue, 0, False, 0, False, False, 201, "", "", "", 1)
 
                     TrnVchHead.GridInfo(VchGrid).MainUnit = udtNewGO.MainUnit
                     TrnVchHead.GridInfo(VchGrid).AltUnit = udtNewGO.AltUnit

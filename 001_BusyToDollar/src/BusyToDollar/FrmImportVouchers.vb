@@ -43,12 +43,14 @@ Partial Public Class FrmImportVouchers
     Friend WithEvents CheckBoxInv2 As System.Windows.Forms.CheckBox
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton2 As System.Windows.Forms.RadioButton
+    Public P_ImportType As Integer
+    Private IsFocused As Boolean
 
     ''' <summary>
     ''' Escape while ProgressBar1 is visible only raises M_Quit; the running import must poll
     ''' QuitProcess to stop. Otherwise the user confirms before the form is disposed.
     ''' </summary>
-    Private Sub FrmImportVouchers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FrmImportVouchers_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             If ProgressBar1.Visible Then
                 M_Quit = True
@@ -93,7 +95,7 @@ Partial Public Class FrmImportVouchers
             QuitProcess = False
         End If
     End Function
-    Private Sub FrmImportVouchers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrmImportVouchers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
         TopPicture.Width = Me.Width
         lblCompName.Width = Me.Width

@@ -240,7 +240,7 @@ Public Class FrmLoadCompany
             End If
         Next
     End Sub
-    Private Function IsDollarCompany(ByVal P_Directory, ByRef CompanyName As Object, ByRef CompanyCode) As Boolean
+    Private Function IsDollarCompany(ByVal P_Directory, ByRef CompanyName, ByRef CompanyCode) As Boolean
         On Error Resume Next
         CompanyName = "" : CompanyCode = ""
         Dim Pth As String

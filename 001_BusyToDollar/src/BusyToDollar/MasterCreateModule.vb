@@ -9,10 +9,10 @@ Namespace BusyToDollar
 Module MasterCreateModule
     Dim C_MC As New MasterConfig
     Dim InValMSG As String
-    Dim C_EQ As New ExecuteQuery
+    Public C_EQ As New ExecuteQuery
     Dim C_MS As New MasterService
-    Dim C_NMS As New NewMasterService
-    Dim C_Addon As New ExternalVoucherUDT
+    Public C_NMS As New NewMasterService
+    Public C_Addon As New ExternalVoucherUDT
     ''' <summary>
     ''' Every nested CreateMasterAuto call overwrites this, so read it only right after the call
     ''' that set it.
@@ -835,7 +835,7 @@ SaveLog:
             ObjMaster.MasterCode = DollarMasterName2Code(P_RS.Fields("Name").Value, P_RS.Fields("MasterType").Value)
         End If
         If ObjMaster.MasterCode > 0 And ObjMaster.MasterCode < 5000 Then
-            ObjMaster = MasterConfig.LoadBSundryMaster(ObjMaster.MasterCode)
+            ObjMaster = C_MC.LoadBSundryMaster(ObjMaster.MasterCode)
         Else
             If ModifyExistingMaster = False Then
                 MCode = DollarMasterName2Code(P_RS.Fields("Name").Value, P_RS.Fields("MasterType").Value)

@@ -90,6 +90,15 @@ Module Publicvariables
         Public FinYrStartDate As Date
     End Structure
 
+    ''' <summary>
+    ''' FrmImportOption.P_ImportType: 1 masters, 2 vouchers, 3 vouchers with masters (Data).
+    ''' </summary>
+    Public Enum enum_ImportType
+        Master = 1
+        Voucher = 2
+        Data = 3
+    End Enum
+
     Public YesNoID As Integer
     Public SelectedMasterCodes As String
 
