@@ -11,7 +11,7 @@ Partial Public Class InventryVchRegenrate
     ''' is logged, the user is asked, and the method returns either way. Rows inserted before that
     ''' point stay in the table.
     ''' </summary>
-    Private Sub RegenrateGSTSummary(ByRef Vchcode As Long, ByRef STypes As InventryVoucherUDT.udtMasterSaleType, Optional ByVal FormID As String = "", Optional ByVal CompStateName As String = "", Optional ByVal OrgVchNo As String = "", Optional ByVal OrgVchDate As Date = #12:00:00 AM#)
+    Private Sub RegenrateGSTSummary(ByRef Vchcode As Long, ByRef STypes As MasterConfig.udtMasterSalePurchaseType, Optional ByVal FormID As String = "", Optional ByVal CompStateName As String = "", Optional ByVal OrgVchNo As String = "", Optional ByVal OrgVchDate As Date = #12:00:00 AM#)
         Dim cnt As Integer
         Dim IGSTOnGST As Double = 0
         Dim SGSTOnGST As Double = 0

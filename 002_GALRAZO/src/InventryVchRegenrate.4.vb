@@ -4,7 +4,7 @@ Partial Public Class InventryVchRegenrate
     ''' that line's detail rows. VchType selects the formula, and tmpCostingBinNetDisValue is the
     ''' voucher-level discount that gets shared out.
     ''' </summary>
-    Private Sub CalculateItemCosting(ByRef Vchcode As Long, ByRef STypes As InventryVoucherUDT.udtMasterSaleType, ByRef VchSer As ConfigurationInfo.udtVoucherSeriesConfig, Optional ByVal FormID As String = "", Optional ByRef tmpCostingBinNetDisValue As Double = 0, Optional ByRef VchType As Long = 0)
+    Private Sub CalculateItemCosting(ByRef Vchcode As Long, ByRef STypes As MasterConfig.udtMasterSalePurchaseType, ByRef VchSer As ConfigurationInfo.udtVoucherSeriesConfig, Optional ByVal FormID As String = "", Optional ByRef tmpCostingBinNetDisValue As Double = 0, Optional ByRef VchType As Long = 0)
         Dim Rs As New ADODB.Recordset
         Dim Rs1 As New ADODB.Recordset
         Dim Rs2 As New ADODB.Recordset

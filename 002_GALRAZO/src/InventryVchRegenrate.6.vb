@@ -1,39 +1,6 @@
 Imports BL
 Imports DBCreate
 Partial Public Class InventryVchRegenrate
-    ''' <summary>
-    ''' A value type, so assigning or passing it by value copies every field, and edits to a
-    ''' copy never reach the original. Unset String fields stay Nothing, not empty.
-    ''' </summary>
-    Public Structure udtMasterSalesMan
-        Dim MasterCode As Long
-        Dim Name As String
-        Dim AliasName As String
-        Dim PrintName As String
-        Dim Add1 As String
-        Dim Add2 As String
-        Dim Add3 As String
-        Dim Add4 As String
-        Dim Telno As String
-        Dim MobNo As String
-        Dim Email As String
-        Dim CommDetails As Boolean
-        Dim CommMode As Long
-        Dim Commision As Double
-        Dim CommFrz As Boolean
-        Dim SalesManCreditAcc As Long
-        Dim SalesManDebitSaleAcc As Long
-        Dim SalesManDebitSaleAmt As Long
-        Dim SalesManAppliedOn As Integer
-        Dim SalesManDebitPurAcc As Long
-        Dim SalesManDebitPurAmt As Long
-        Dim SalesManType As Integer
-        Dim SalesManDebitReceiptMode As Long
-        Dim SalesManDebitReceiptAcc As Long
-        Dim SalesManDebitPaymentMode As Long
-        Dim SalesManDebitPaymentAcc As Long
-    End Structure
-
     '***************  Start Inventory Voucher Save from 5.0 to Core11.2 ************************
     Public Structure udtVchSaleman
         ''' <summary>

@@ -11,7 +11,7 @@ Partial Public Class InventryVchRegenrate
     Private CompanyInfoVij As New CompanyInfo.udtCompanyInfo
     Public udtVchSalemanDetail As udtVchSaleman
 
-    Public Function LoadSalesMan(ByVal Master_Code As Long, Optional ByVal PartyMaster As Long = 0, Optional ByVal FromConfigSetting As Boolean = False) As udtMasterSalesMan
+    Public Function LoadSalesMan(ByVal Master_Code As Long, Optional ByVal PartyMaster As Long = 0, Optional ByVal FromConfigSetting As Boolean = False) As NewMasterService.udtMasterSalesMan
         ' The names are preset so an unknown code returns empty strings.
         LoadSalesMan.Name = ""
         LoadSalesMan.AliasName = ""
@@ -100,10 +100,14 @@ Partial Public Class InventryVchRegenrate
         Else
             dataSet1 = C_EQ.RunSqlQueryReturn("select * from tran1 where  VchCode = " & Vchcode & " ", 1)
         End If
+        CompanyInfoVij = C_CI.LoadCompanyInfo("")
         Do While dataSet1.EOF = False
 
-            ' Each row's sale type is looked up from its v3 value.
-            Dim SalesTypeID As InventryVoucherUDT.udtMasterSaleType = InventryVoucherUDT.LoadSaleTypeMaster(dataSet1.Fields("v3").Value, 0)
+            ' Each row's sale type is looked up from its v3 value, and the voucher's GST summary is
+            ' rebuilt with it.
+            Dim SalesTypeID As MasterConfig.udtMasterSalePurchaseType = InventryVoucherUDT.LoadSaleTypeMaster(dataSet1.Fields("v3").Value, 0)
+            RegenrateErrorString = Trim(dataSet1.Fields("VchNo").Value)
+            RegenrateGSTSummary(Vchcode, SalesTypeID, FormID, CompanyInfoVij.State)
 
             dataSet1.MoveNext()
         Loop

@@ -109,7 +109,7 @@ Partial Public Class NewMasterService
 L0:
     End Function
 
-    Public Function LoadSaleTypeMaster(ByVal Master_Code As Long, Optional ByVal TaxPer As Long = 0) As udtMasterSaleType
+    Public Function LoadSaleTypeMaster(ByVal Master_Code As Long, Optional ByVal TaxPer As Long = 0) As udtMasterSalePurchaseType
         Dim rst2 As Recordset
         Dim i As Integer
 
@@ -120,6 +120,7 @@ L0:
         ' A missing Master1 row leaves the header fields at their defaults. The multi-tax rows are
         ' still loaded.
         If rst2.RecordCount > 0 Then
+            LoadSaleTypeMaster.MasterCode = Master_Code
             LoadSaleTypeMaster.Name = rst2("Name").Value
             LoadSaleTypeMaster.AccInfo = (rst2("V1").Value)
             LoadSaleTypeMaster.GoodsAcc = (rst2("V2").Value)

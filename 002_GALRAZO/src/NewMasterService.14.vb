@@ -229,9 +229,8 @@ Partial Public Class NewMasterService
 #Region "Master Opn "
 
     ''' <summary>
-    ''' One opening-balance reference row. udtMasterAcc.OpnInfo, udtMasterAcc.OpnInfohh,
-    ''' udtMasterItem.OpnInfo and udtMasterMultiCurrOp.AccRef all use it, so a field added here
-    ''' appears in each of them.
+    ''' One opening-balance reference row. udtMasterAcc.OpnInfo, udtMasterAcc.OpnInfohh and
+    ''' udtMasterItem.OpnInfo all use it, so a field added here appears in each of them.
     ''' </summary>
     Public Structure udtMasterOpn
         Dim SrNo As Integer
@@ -291,7 +290,7 @@ Partial Public Class NewMasterService
         Dim SaleManEnable1 As Boolean
         Dim SaleManEnable2 As Boolean
         Dim SaleManEnable3 As Boolean
-        Dim AccRef() As udtMasterOpn
+        Dim AccRef() As AccountingVoucherUDT.udtMasterOpn
     End Structure
 
 #End Region
@@ -500,6 +499,7 @@ Partial Public Class NewMasterService
         Dim SGSTPer As Double
         Dim IGSTPer As Double
         Dim TaxType As Long
+        Dim PriceBaseTaxBasis As Double
     End Structure
 
 #End Region
@@ -535,6 +535,11 @@ Partial Public Class NewMasterService
         Dim MainAmount As Double
         Dim MainAfterDiscount As Double
         Dim MainRsCosting As Double
+        Dim MainPrice As Double
+        Dim AltPrice As Double
+        Dim SubPrice As Double
+        Dim V1 As Double
+        Dim V5 As Double
 
 
         Dim Desc1 As String
@@ -985,6 +990,9 @@ Partial Public Class NewMasterService
         Dim V1 As Double
         Dim V2 As Double
         Dim V3 As Double
+        Dim V4 As Double
+        Dim V5 As Double
+        Dim AutoNumber As Double
         Dim DrugLic1 As String
         Dim DrugLic2 As String
         Dim ManufactureName As Long
@@ -1086,6 +1094,11 @@ Partial Public Class NewMasterService
         Dim V4 As Double
         Dim V5 As Double
         Dim SupplierName As Long
+        Dim TargetMcCode As Long
+        Dim TargetBinCode As Long
+        Dim HSNCode As String
+        Dim TrackingID As String
+        Dim TrackingNo As String
     End Structure
 
 #End Region

@@ -39,7 +39,7 @@ Partial Public Class NewMasterService
         Dim IGSTAcc As Long
     End Structure
 
-    Structure udtMasterSaleType
+    Structure udtMasterSalePurchaseType
         Dim MasterCode As Long
         Dim Name As String
         Dim AccInfo As Long
@@ -74,8 +74,8 @@ Partial Public Class NewMasterService
 
         ''' <summary>
         ''' This array is Nothing until it is ReDim'd, so check it before calling UBound or looping
-        ''' over it. Copying a udtMasterSaleType copies only the array reference, so both copies
-        ''' share the same tax rows.
+        ''' over it. Copying a udtMasterSalePurchaseType copies only the array reference, so both
+        ''' copies share the same tax rows.
         ''' </summary>
         Dim stptMultitax() As udtMasterSTPTMultiTax
     End Structure
@@ -118,9 +118,43 @@ Partial Public Class NewMasterService
         ''' udtMasterTaxCategory shares this array with the original.
         ''' </summary>
         Dim Info() As udtMasterCateTaxChange
+        Dim EnableGrid As Boolean
 
     End Structure
 #End Region
+
+    ''' <summary>
+    ''' A value type, so assigning or passing it by value copies every field, and edits to a
+    ''' copy never reach the original. Unset String fields stay Nothing, not empty.
+    ''' </summary>
+    Public Structure udtMasterSalesMan
+        Dim MasterCode As Long
+        Dim Name As String
+        Dim AliasName As String
+        Dim PrintName As String
+        Dim Add1 As String
+        Dim Add2 As String
+        Dim Add3 As String
+        Dim Add4 As String
+        Dim Telno As String
+        Dim MobNo As String
+        Dim Email As String
+        Dim CommDetails As Boolean
+        Dim CommMode As Long
+        Dim Commision As Double
+        Dim CommFrz As Boolean
+        Dim SalesManCreditAcc As Long
+        Dim SalesManDebitSaleAcc As Long
+        Dim SalesManDebitSaleAmt As Long
+        Dim SalesManAppliedOn As Integer
+        Dim SalesManDebitPurAcc As Long
+        Dim SalesManDebitPurAmt As Long
+        Dim SalesManType As Integer
+        Dim SalesManDebitReceiptMode As Long
+        Dim SalesManDebitReceiptAcc As Long
+        Dim SalesManDebitPaymentMode As Long
+        Dim SalesManDebitPaymentAcc As Long
+    End Structure
 
 #Region "Production "
     Structure udtPurchaseVch_Details
@@ -447,6 +481,8 @@ Partial Public Class NewMasterService
         Dim Amount As Double
         Dim Discount As Double
         Dim NetAmt As Double
+        Dim GridSrNo As Integer
+        Dim TargetBin As Long
         '------------
         Dim udtItemSerialNo As udtItemSerialNoSetting
         Dim udtItemSRNoRef() As udtItemSRNo
