@@ -362,7 +362,7 @@ Namespace BusyToDollar
                     End If
                     TrnVchHead.GridInfo(VchGrid).PartyCode = TrnVchHead.Party
 
-                    Dim udtNewGO As GALRAZO.NewMasterService.udtMasterItem = C_NMS.LoadItemInfo_Vch(TrnVchHead.GridInfo(VchGrid).ItemCode, "", False, 0, 9, Date.MinValue, 0, False, 0, False, False, 201, "", "", "", 1)
+                    Dim udtNewGO As GALRAZO.NewMasterService.udtMasterItem = C_NMS.LoadItemInfo_Vch2(TrnVchHead.GridInfo(VchGrid).ItemCode, "", False, 0, 9, Date.MinValue, 0, False, 0, False, False, 201, "", "", "")
 
                     TrnVchHead.GridInfo(VchGrid).MainUnit = udtNewGO.MainUnit
                     TrnVchHead.GridInfo(VchGrid).AltUnit = udtNewGO.AltUnit
