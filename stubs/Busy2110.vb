@@ -80,7 +80,7 @@ Namespace Busy2110
     ''' <summary>The open company's Company row in its year database.</summary>
     Public Class CCompany
         Implements _CCompany
-        Friend Shared ReadOnly Features() As String = {"EnableGST", "EnableItemLevelMC", "MaintainNonPartyAccBillByBill"}
+        Friend Shared ReadOnly Features() As String = {"EnableGST", "ItemLevelMC", "NonPartyBillByBill"}
         Friend ReadOnly Values As New Dictionary(Of String, Object)
 
         Public Function Load(ByRef p_strError As String, Optional ByRef p_FinYr As Short = 0) As Boolean Implements _CCompany.Load

@@ -1,7 +1,7 @@
 ' Stand-in for the source program's COM library ConfigXML (ConfigXML.GetXML, reached by CreateObject): the
 ' company's configuration as XML, one element per feature holding its value (true/false), e.g.
-' <CompanyConfig><EnableGST>true</EnableGST><EnableItemLevelMC>false</EnableItemLevelMC>
-' <MaintainNonPartyAccBillByBill>false</MaintainNonPartyAccBillByBill></CompanyConfig>
+' <CompanyConfig><EnableGST>true</EnableGST><ItemLevelMC>false</ItemLevelMC>
+' <NonPartyBillByBill>false</NonPartyBillByBill></CompanyConfig>, as MasterConfig.CheckConfig reads it.
 Namespace ConfigXML
     Public Class GetXML
         ''' <summary>g_CC is a loaded Busy2110.CCompany; a feature it could not read is false.</summary>

@@ -22,7 +22,7 @@ Public Class FrmMain
         MyAtConn.Open(MyAtConn_ConnectionString)
         If IsNew Then
             For Each SQLText As String In Split(File.ReadAllText(Path.Combine(My.Application.Info.DirectoryPath, "Schema.sql")), ";")
-                If Trim(SQLText) <> "" Then MyAtConn.Execute(SQLText)
+                If SQLText.Trim() <> "" Then MyAtConn.Execute(SQLText)
             Next
         End If
         Exit Sub
