@@ -835,7 +835,7 @@ SaveLog:
             ObjMaster.MasterCode = DollarMasterName2Code(P_RS.Fields("Name").Value, P_RS.Fields("MasterType").Value)
         End If
         If ObjMaster.MasterCode > 0 And ObjMaster.MasterCode < 5000 Then
-            ObjMaster = C_MC.LoadBSundryMaster(ObjMaster.MasterCode)
+            ObjMaster = MasterConfig.LoadBSundryMaster(ObjMaster.MasterCode)
         Else
             If ModifyExistingMaster = False Then
                 MCode = DollarMasterName2Code(P_RS.Fields("Name").Value, P_RS.Fields("MasterType").Value)
