@@ -53,7 +53,7 @@ Partial Public Class AccountingVoucherUDT
                 Tran_HeadDetails.VchCode = RVchCode
                 '---Get vch no-----------
                 If C_MS.GetVchNo_Type(Tran_HeadDetails.SeriesCode) = 0 Then
-                    vchSet1 = C_MS.GetVchNumber(Tran_HeadDetails.SeriesCode, Tran_HeadDetails.VchDate.ToString("dd.MM.yyyy"), "", BooksFrom_Roman, Nothing)
+                    vchSet1 = C_MS.GetVchNumber(Tran_HeadDetails.SeriesCode, Tran_HeadDetails.VchDate.ToString("dd.MM.yyyy"), "", BooksFrom_Roman, BooksFrom_Roman)
                     ' Right-aligning in 20 characters makes text order follow numeric order for
                     ' digit-only numbers of different length. "9" pads to 19 spaces plus "9",
                     ' which sorts before 18 spaces plus "10". A number longer than 20 characters

@@ -243,7 +243,7 @@ Public Class InventryVoucherUDT
             Else
                 .VchCode = New AccountingVoucherUDT().TranMaxCode()
                 If C_MS.GetVchNo_Type(.SeriesCode) = 0 Then
-                    Dim VchSet As MasterService.udtVchSetting = C_MS.GetVchNumber(.SeriesCode, .VchDate.ToString("dd.MM.yyyy"), "", BooksFrom_Roman, Nothing)
+                    Dim VchSet As MasterService.udtVchSetting = C_MS.GetVchNumber(.SeriesCode, .VchDate.ToString("dd.MM.yyyy"), "", BooksFrom_Roman, BooksFrom_Roman)
                     .Vchno = VchSet.VchNo.PadLeft(20, " "c)
                     .AutoVchNo = VchSet.AutoVchNo
                 End If

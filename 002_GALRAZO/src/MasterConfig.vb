@@ -582,12 +582,13 @@ Fail:
 
     ''' <summary>
     ''' Writes one material centre / bin entry of an item line (or of an item's opening stock when
-    ''' VchCode is 0) to MasterBinItem, with its batches, parameters and serial numbers. Batch rows
-    ''' are keyed by centre (MasterCode1) and item (MasterCode2). Slots left empty by the caller
-    ''' (no batch number, parameter Srno 0, no serial number) are skipped.
+    ''' VchCode is 0) to MasterBinItem, with its batches, parameters and serial numbers. MCSrNo
+    ''' takes the item line (or opening row) and SrNo the bin's number, as the bin print fields
+    ''' read them. Batch rows are keyed by centre (MasterCode1) and item (MasterCode2). Slots left
+    ''' empty by the caller (no batch number, parameter Srno 0, no serial number) are skipped.
     ''' </summary>
     Friend Shared Sub SaveBinRef(ByVal Bin As udtMasterOpnItemMCBin, ByVal BinSrNo As Integer, ByVal VchCode As Long, ByVal VchType As Long, ByVal VchNo As String, ByVal Dated As Date, ByVal ItemCode As Long, ByVal ItemSrNo As Integer)
-        SqlInsert("MasterBinItem", "VchCode", VchCode, "VchType", VchType, "VchNo", VchNo, "Dated", Dated, "MasterCode", ItemCode, "MCSrNo", BinSrNo, "SrNo", ItemSrNo, _
+        SqlInsert("MasterBinItem", "VchCode", VchCode, "VchType", VchType, "VchNo", VchNo, "Dated", Dated, "MasterCode", ItemCode, "MCSrNo", ItemSrNo, "SrNo", BinSrNo, _
                   "MasterCode1", Bin.MCCode, "MasterCode2", Bin.Bin, "TargetBin", Bin.TargetBin, "V1", Bin.MainQty, "V2", Bin.AltQty, "V3", Bin.SubQty, "V4", Bin.Amount, _
                   "V5", Bin.Discount, "V6", Bin.NetAmt)
         If Bin.udtItemBatchRef IsNot Nothing Then
