@@ -518,7 +518,7 @@ Fail:
         If Code > 0 Then
             KP_DBFY_Conn.Execute("Delete From Master1 Where Code = " & Code)
         Else
-            Dim Rs As ADODB.Recordset = C_EQ.RunSqlQueryReturn("Select Max(Code) From Master1", 1)
+            Dim Rs As ADODB.Recordset = KP_DBFY_Conn.Execute("Select Max(Code) From Master1")
             Code = 5000
             If Not IsDBNull(Rs.Fields(0).Value) AndAlso Rs.Fields(0).Value >= 5000 Then Code = Rs.Fields(0).Value + 1
         End If

@@ -1,0 +1,207 @@
+Imports GALRAZO
+Imports Xunit
+
+''' <summary>
+''' A target company opened the way the import tool opens it (MasterConfig.ActivateAddOn), with its
+''' company row, a "Main" series numbered over the books year for each voucher type used, and the
+''' masters the vouchers below use.
+''' </summary>
+Friend Module Books
+    Public Const Receipt As Integer = 14, Sale As Integer = 9, Purchase As Integer = 2
+    Public ReadOnly BooksFrom As Date = #4/1/2024#, YearEnd As Date = #3/31/2025#
+    Public MC As MasterConfig
+    Public Grp, Party, Cash, Unit, Store, Item, SaleType, Freight As Long
+
+    Public Sub Open()
+        TargetCompany.Create(2024)
+        MC = New MasterConfig
+        Assert.Equal("Sucess", MC.ActivateAddOn(KP_DBFY_Conn.ConnectionString, KP_DB_Conn.ConnectionString, "Acc_Model"))
+        KP_DB_Conn.Execute("INSERT INTO CompanyInfo (Name, Add1, FYBegin, BooksFrom) VALUES ('Acme Traders', 'Main Road', #01-Apr-2024#, #01-Apr-2024#)")
+        For Each t In {Receipt, Sale, Purchase}
+            KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V1, V6, V9) VALUES (" & 100 + t & ", 21, 'Main', " & t & ", 2, 1)")
+        Next
+        Grp = Saved(MC.SetAccountGrpMaster(New MasterConfig.udtMasterAccGrp With {.Name = "Sundry Debtors", .PrimaryGrp = True}, ""))
+        Party = Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.Name = "Ravi's Traders", .AliasName = "RT", .PrintName = "Ravi Traders Ltd", .UnderGrp = Grp, .OpnBal = 1000, .OpnBalDRCR = 1}, ""))
+        Cash = Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.Name = "Cash", .UnderGrp = Grp}, ""))
+        Unit = Saved(MC.SetUnitMaster(New MasterConfig.udtMasterUnit With {.Name = "Pcs", .PrintName = "Pcs"}, ""))
+        Store = Saved(MC.SetMCMaster(New MasterConfig.udtMasterMC With {.Name = "Main Store", .PrintName = "Main Store"}, ""))
+        Dim I As New NewMasterService.udtMasterItem With {.Name = "Widget", .PrintName = "Widget", .MainUnit = Unit, .MainSalePrice = 60}
+        I.OpnItm = {New NewMasterService.udtMasterOpnItem With {.SrNo = 1, .MC = Store, .MainQty = 10, .Amt = 500, .udtItemBinRef = {
+            New NewMasterService.udtMasterOpnItemMCBin With {.MCSrNo = 1, .MCCode = Store, .Bin = C_MS.MasterMC2BinDefCode(Store), .MainQty = 10}}}}
+        Item = Saved(MC.SetItemMaster(I, ""))
+        SaleType = Saved(MC.SetSaleTypeMaster(New NewMasterService.udtMasterSalePurchaseType With {.Name = "Sale Local", .InvHeading = "Tax Invoice"}, ""))
+        Freight = Saved(MC.SetBillSundryMaster(New MasterConfig.udtMasterBillSundry With {.Name = "Freight", .AffectGoodsInSale = True}, ""))
+    End Sub
+
+    Public Function Saved(ByVal Status As String) As Long
+        Assert.Equal("Saved", Status)
+        Return MC.AfterSaveMasterCode
+    End Function
+
+    ''' <summary>A receipt as the import tool builds it: the party credited, cash debited (a debit is a negative Amount).</summary>
+    Public Function ReceiptVch(ByVal Amt As Double, ByVal Dated As Date, Optional ByVal VchCode As Long = 0) As AccountingVoucherUDT.udtAccountingVch
+        Dim Line = Function(SrNo As Integer, Code As Long, A As Double) New AccountingVoucherUDT.udtPaymentGrid With {.SrNo = SrNo, .Mastercode1 = Code,
+            .Amount = A, .DC_Nature = If(A < 0, 1, 2), .DebitAmt = Math.Max(-A, 0), .CreditAmt = Math.Max(A, 0), .Narration = "", .InstNo = "", .TransactionType = "Regular"}
+        Return New AccountingVoucherUDT.udtAccountingVch With {.Vchcode = VchCode, .SeriesCode = 100 + Receipt, .VchType = Receipt, .VchDate = Dated, .PDCDate = Dated,
+            .VchNo = "", .GstNature = "Not Applicable", .Narr1 = "Cash received", .Narr2 = "", .VchRemark = "", .NepaliDate = "", .NepaliFY = "", .VchAmt = Amt,
+            .PartyCode = Party, .CurrencyCode = 1391, .CurrencyRate = 1, .OFld = New String(20) {}, .UdtTranBodyDetails = {Line(1, Party, Amt), Line(2, Cash, -Amt), Nothing}}
+    End Function
+
+    ''' <summary>A sale (or other inventory voucher) of Widget at 60 from Main Store's default bin, one line per quantity, the party debited.</summary>
+    Public Function InvVch(ByVal VchType As Integer, ByVal Dated As Date, ByVal ParamArray Qtys() As Double) As InventryVoucherUDT.TranSaleVchHeaderDetails
+        Dim Sign = If(VchType = Sale, -1, 1), Bin = C_MS.MasterMC2BinDefCode(Store)
+        Dim H As New InventryVoucherUDT.TranSaleVchHeaderDetails With {.SeriesCode = 100 + VchType, .VchType = VchType, .VchDate = Dated, .Vchno = "", .Party = Party,
+            .MatCent = Store, .SalePurType = SaleType, .VchNetAmt = Qtys.Sum() * 60, .CurrencyCode = 1391, .CurrencyRate = 1, .UserName = "Admin"}
+        H.GridInfo = Qtys.Select(Function(Q, i) New InventryVoucherUDT.TranSaleVchBodyDetails With {.SrNo = i + 1, .ItemCode = Item, .MatCentCode = Store, .PartyCode = Party,
+            .MainUnit = Unit, .MainQty = Q, .ListPrice = 60, .Price = 60, .Amount = Q * 60, .AmtBeforeTax = Q * 60, .NetAmt = Q * 60,
+            .udtVchItemMCBinRef = {New NewMasterService.udtMasterOpnItemMCBin With {.SrNo = 1, .MCCode = Store, .Bin = Bin, .MainQty = Sign * Q}}}).Concat({Nothing}).ToArray()
+        H.GridAccInfo = {New AccountingVoucherUDT.TranBodyDetails With {.SrNo = 1, .Mastercode1 = Party, .V1 = H.VchNetAmt, .V3 = -H.VchNetAmt, .V5 = 1}}
+        Return H
+    End Function
+
+    Public Function Rows(ByVal Sql As String) As Object()()
+        Dim Rs = C_EQ.RunSqlQueryReturn(Sql, 1), R As New List(Of Object())
+        While Not Rs.EOF
+            R.Add(Enumerable.Range(0, Rs.Fields.Count).Select(Function(i) Rs.Fields(i).Value).ToArray())
+            Rs.MoveNext()
+        End While
+        Return R.ToArray()
+    End Function
+End Module
+
+Public Class MasterVoucherTests
+    Public Sub New()
+        Books.Open()
+    End Sub
+
+    ' G5 + G4: a master saved through MasterConfig is found by MasterService's name, alias and code
+    ' look-ups within its type, read back by NewMasterService, and its opening is its balance.
+    <Fact> Public Sub SavedAccountIsFoundByNameAliasAndCode()
+        Assert.Equal(Party, C_MS.MasterName2Code("Ravi's Traders", ConstMasterAcc))
+        Assert.Equal(Party, C_MS.MasterName2Code("RT", ConstMasterAcc))
+        Assert.Equal(0L, C_MS.MasterName2Code("Ravi's Traders", ConstMasterItem))
+        Assert.Equal("Ravi's Traders", C_MS.MasterCode2Name(Party))
+        Dim A = C_NMS.LoadAccMaster(Party)
+        Assert.Equal(("Ravi Traders Ltd", Grp, 1000.0, 1L), (A.PrintName, A.UnderGrp, A.OpnBal, A.OpnBalDRCR))
+        Assert.Equal(-1000.0, C_MS.GetAccountBalance(Party, YearEnd))
+        Assert.Equal(10.0, CDbl(C_MS.GetStkBalance(Item, Store, YearEnd)))
+    End Sub
+
+    ' The import tool rewrites a master it already has by passing its code: the code stays, the row is
+    ' not doubled, and a credit opening counts positive.
+    <Fact> Public Sub SavingUnderAnExistingCodeRewritesTheMaster()
+        Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.MasterCode = Party, .Name = "Ravi & Sons", .UnderGrp = Grp, .OpnBal = 400, .OpnBalDRCR = 2}, ""))
+        Assert.Equal(Party, MC.AfterSaveMasterCode)
+        Assert.Equal(Party, C_MS.MasterName2Code("Ravi & Sons", ConstMasterAcc))
+        Assert.Equal(0L, C_MS.MasterName2Code("Ravi's Traders", ConstMasterAcc))
+        Assert.Equal(400.0, C_MS.GetAccountBalance(Party, YearEnd))
+    End Sub
+
+    ' A material centre gets one default bin, which stock lines are booked to; saving it again adds none.
+    <Fact> Public Sub MaterialCentreKeepsOneDefaultBin()
+        Dim Bin = C_MS.MasterMC2BinDefCode(Store)
+        Assert.NotEqual(0L, Bin)
+        Saved(MC.SetMCMaster(New MasterConfig.udtMasterMC With {.MasterCode = Store, .Name = "Main Store"}, ""))
+        Assert.Equal(Bin, C_MS.MasterMC2BinDefCode(Store))
+        Assert.Single(Rows("Select Code From Master1 Where MasterType = " & ConstMasterBin))
+    End Sub
+
+    ' A save that fails (here the company is closed) returns the database's message and no code.
+    <Fact> Public Sub FailedSaveReturnsTheErrorAndNoCode()
+        KP_DBFY_Conn.Close()
+        Dim Status = MC.SetUnitMaster(New MasterConfig.udtMasterUnit With {.Name = "Box"}, "")
+        Assert.Contains("connection", Status)
+        Assert.Equal(0L, MC.AfterSaveMasterCode)
+    End Sub
+
+    ' Vouchers find their series by name within their voucher type.
+    <Fact> Public Sub SeriesIsLookedUpByNameWithinItsVoucherType()
+        Assert.Equal(100L + Sale, C_MS.MasterSeriesName2Code("Main", Sale))
+        Assert.Equal(100L + Receipt, C_MS.MasterSeriesName2Code("Main", Receipt))
+        Assert.Equal(0L, C_MS.MasterSeriesName2Code("Main", 19))
+        Assert.Equal(0L, C_MS.MasterSeriesName2Code("Other", Sale))
+    End Sub
+
+    ' G6: accounting vouchers saved as the import tool saves them take the series' next numbers over
+    ' the books year and move both accounts; a balance counts only vouchers up to its date.
+    <Fact> Public Sub AccountingVouchersAreNumberedAndMoveBalances()
+        Dim Acc As New AccountingVoucherUDT
+        Acc.SetAccvchDetails(ReceiptVch(250, #5/10/2024#), Receipt, "Admin", BooksFrom)
+        Acc.SetAccvchDetails(ReceiptVch(100, #5/25/2024#), Receipt, "Admin", BooksFrom)
+        Assert.Equal({"1", "2"}, Rows("Select VchNo From Tran1 Order By VchCode").Select(Function(r) Trim(r(0))))
+        Assert.Equal({Party, Cash}, Rows("Select MasterCode1 From Tran2 Where VchCode = " & SaveAfterVchcode & " Order By SrNo").Select(Function(r) CLng(r(0))))
+        Assert.Equal(-650.0, C_MS.GetAccountBalance(Party, YearEnd))
+        Assert.Equal(-750.0, C_MS.GetAccountBalance(Party, #5/20/2024#))
+        Assert.Equal(-350.0, C_MS.GetAccountBalance(Cash, YearEnd))
+    End Sub
+
+    ' Saving again under a voucher's code rewrites it: one header, only the new lines.
+    <Fact> Public Sub ResavingAnAccountingVoucherReplacesItsLines()
+        Dim Acc As New AccountingVoucherUDT
+        Acc.SetAccvchDetails(ReceiptVch(250, #5/10/2024#), Receipt, "Admin", BooksFrom)
+        Dim Code = SaveAfterVchcode
+        Acc.SetAccvchDetails(ReceiptVch(300, #5/10/2024#, Code), Receipt, "Admin", BooksFrom)
+        Assert.Single(Rows("Select VchCode From Tran1"))
+        Assert.Equal(2, Rows("Select SrNo From Tran2 Where VchCode = " & Code).Length)
+        Assert.Equal(-700.0, C_MS.GetAccountBalance(Party, YearEnd))
+    End Sub
+
+    ' G7: a sale saved through SaveInvVoucher is in Tran1 and Tran2 as GALRAZO reads it back (its
+    ' quantity leaves stock, the party is debited), and AfterSaveRegenerate costs its line: a bill
+    ' sundry that affects the goods in a sale adds to their cost.
+    <Fact> Public Sub SaleIsSavedToTran1AndTran2AndRegenerated()
+        Dim H = InvVch(Sale, #5/20/2024#, 3)
+        H.GridBSInfo = {New InventryVoucherUDT.TranSaleVchBSDetails With {.SrNo = 1, .BSCode = Freight, .Amount = 20}, Nothing}
+        Dim Code = New InventryVoucherUDT().SaveInvVoucher(H, Sale, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Call New ExternalVoucherUDT().AfterSaveRegenerate(Code, Sale, H)
+        Dim T1 = Rows("Select VchNo, V1, V2, V3 From Tran1 Where VchCode = " & Code).Single()
+        Assert.Equal(("1", Party, Store, SaleType), (Trim(T1(0)), CLng(T1(1)), CLng(T1(2)), CLng(T1(3))))
+        Dim T2 = Rows("Select MasterCode1, MasterCode2, V1, V11, V151 From Tran2 Where TranType = 1 And VchCode = " & Code).Single()
+        Assert.Equal((Item, Store, -3.0, 180.0, 200.0), (CLng(T2(0)), CLng(T2(1)), CDbl(T2(2)), CDbl(T2(3)), CDbl(T2(4))))
+        Assert.Equal(7.0, CDbl(C_MS.GetStkBalance(Item, Store, YearEnd)))
+        Assert.Equal(-1180.0, C_MS.GetAccountBalance(Party, YearEnd))
+    End Sub
+
+    ' Stock moves by voucher type: a sale takes it out, a purchase brings it in, line by line and bin by bin.
+    <Theory, InlineData(Sale, 5.0), InlineData(Purchase, 15.0)>
+    Public Sub InventoryVoucherMovesStockByItsType(ByVal VchType As Integer, ByVal Stock As Double)
+        Call New InventryVoucherUDT().SaveInvVoucher(InvVch(VchType, #6/15/2024#, 2, 3), VchType, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Assert.Equal(Stock, CDbl(C_MS.GetStkBalance(Item, Store, YearEnd)))
+        Assert.Equal(Stock, C_MS.GetStk_Balance(Item, Store, YearEnd).StkBalance)
+        Assert.Equal(Stock, C_MS.GetBinStk_Balance(Item, Store, C_MS.MasterMC2BinDefCode(Store), YearEnd).MainStkBalance)
+    End Sub
+
+    ' A modified inventory voucher replaces its lines and bin entries under its own code.
+    <Fact> Public Sub ModifyingAnInventoryVoucherReplacesIt()
+        Dim Inv As New InventryVoucherUDT
+        Dim Code = Inv.SaveInvVoucher(InvVch(Sale, #5/20/2024#, 3), Sale, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Dim H = InvVch(Sale, #5/20/2024#, 4)
+        H.Vchno = "1".PadLeft(20)
+        Assert.Equal(Code, Inv.SaveInvVoucher(H, Sale, Nothing, Code, "", BooksFrom, False, True, Date.MinValue))
+        Assert.Single(Rows("Select VchCode From Tran1"))
+        Assert.Equal(6.0, CDbl(C_MS.GetStkBalance(Item, Store, YearEnd)))
+        Assert.Single(Rows("Select V1 From MasterBinItem Where VchCode = " & Code))
+    End Sub
+
+    ' With CheckDuplicate a new voucher may not take a number its series already has.
+    <Fact> Public Sub DuplicateVoucherNumberIsRefused()
+        Dim Inv As New InventryVoucherUDT
+        Inv.SaveInvVoucher(InvVch(Sale, #5/20/2024#, 3), Sale, Nothing, 0, "", BooksFrom, False, True, Date.MinValue)
+        Dim H = InvVch(Sale, #5/21/2024#, 1)
+        H.Vchno = "1".PadLeft(20)
+        Dim Ex = Assert.ThrowsAny(Of Exception)(Sub() Inv.SaveInvVoucher(H, Sale, Nothing, 0, "", BooksFrom, False, True, Date.MinValue))
+        Assert.Contains("already exist", Ex.Message)
+        Assert.Single(Rows("Select VchCode From Tran1"))
+    End Sub
+
+    ' CheckConfig lists each feature whose setting in the source company's file differs from the target's.
+    <Theory, InlineData(False, "GST!True!False"), InlineData(True, Nothing)>
+    Public Sub CheckConfigListsDisagreeingFeatures(ByVal TargetGST As Boolean, ByVal Listed As String)
+        KP_DB_Conn.Execute("UPDATE CompanyInfo SET EnableGST = " & TargetGST)
+        Dim Xml = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(Xml, "<CompanyConfig><EnableGST>true</EnableGST><ItemLevelMC>false</ItemLevelMC><NonPartyBillByBill>false</NonPartyBillByBill></CompanyConfig>")
+        MC.CheckConfig(Xml)
+        Assert.Equal(If(Listed Is Nothing, 1, 2), MC.UDT_COunt)
+        Assert.Equal(Listed, MC.UDT_MismatchConfig(1))
+    End Sub
+End Class
