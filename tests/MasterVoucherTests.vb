@@ -162,6 +162,18 @@ Public Class MasterVoucherTests
         Assert.Equal(-1180.0, C_MS.GetAccountBalance(Party, YearEnd))
     End Sub
 
+    ' Regenerating a local purchase under a GST purchase type rebuilds its GST summary from the item
+    ' line: the taxable amount is the line less its tax, split into CGST and SGST.
+    <Fact> Public Sub RegeneratedPurchaseGetsItsGSTSummary()
+        Dim H = InvVch(Purchase, #6/15/2024#, 2)
+        H.SalePurType = Saved(MC.SetPurchaseTypeMaster(New NewMasterService.udtMasterSalePurchaseType With {.Name = "Purchase GST", .TaxType = 2, .CGST = 9, .SGST = 9}, ""))
+        With H.GridInfo(0) : .CGSTPer = 9 : .SGSTPer = 9 : .CGSTAmt = 10.8 : .SGSTAmt = 10.8 : .NetAmt = 141.6 : End With
+        Dim Code = New InventryVoucherUDT().SaveInvVoucher(H, Purchase, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Call New ExternalVoucherUDT().AfterSaveRegenerate(Code, Purchase, H)
+        Dim G = Rows("Select ItemCode, ActualAmt, CGSTPer, CGSTAmt, SGSTAmt, IGSTAmt From GSTSummary Where VchCode = " & Code).Single()
+        Assert.Equal((Item, 120.0, 9.0, 10.8, 10.8, 0.0), (CLng(G(0)), CDbl(G(1)), CDbl(G(2)), CDbl(G(3)), CDbl(G(4)), CDbl(G(5))))
+    End Sub
+
     ' Stock moves by voucher type: a sale takes it out, a purchase brings it in, line by line and bin by bin.
     <Theory, InlineData(Sale, 5.0), InlineData(Purchase, 15.0)>
     Public Sub InventoryVoucherMovesStockByItsType(ByVal VchType As Integer, ByVal Stock As Double)

@@ -19,12 +19,10 @@ Partial Public Class NewMasterService
 
         Msg = ""
 
-        Dim u00535 As New Guid("00000535-0000-0010-8000-00AA006D2EA4")
 
-        rstTmp = Activator.CreateInstance(Type.GetTypeFromCLSID(u00535))
-        Dim u00535new As New Guid("00000535-0000-0010-8000-00AA006D2EA4")
+        rstTmp = New ADODB.Recordset
 
-        rst = Activator.CreateInstance(Type.GetTypeFromCLSID(u00535new))
+        rst = New ADODB.Recordset
         ' Must be set before Open. With a client-side cursor all matching rows are fetched locally
         ' and ADO serves a static cursor, whatever cursor type Open requests.
         rst.CursorLocation = ADODB.CursorLocationEnum.adUseClient
