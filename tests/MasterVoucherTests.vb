@@ -10,7 +10,7 @@ Friend Module Books
     Public Const Receipt As Integer = 14, Sale As Integer = 9, Purchase As Integer = 2
     Public ReadOnly BooksFrom As Date = #4/1/2024#, YearEnd As Date = #3/31/2025#
     Public MC As MasterConfig
-    Public Grp, Party, Cash, Unit, Store, Item, SaleType, Freight As Long
+    Public Grp, City, Currency, Party, Cash, Unit, Store, Item, SaleType, Freight As Long
 
     Public Sub Open()
         TargetCompany.Create(2024)
@@ -21,7 +21,9 @@ Friend Module Books
             KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V1, V6, V9) VALUES (" & 100 + t & ", 21, 'Main', " & t & ", 2, 1)")
         Next
         Grp = Saved(MC.SetAccountGrpMaster(New MasterConfig.udtMasterAccGrp With {.Name = "Sundry Debtors", .PrimaryGrp = True}, ""))
-        Party = Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.Name = "Ravi's Traders", .AliasName = "RT", .PrintName = "Ravi Traders Ltd", .UnderGrp = Grp, .OpnBal = 1000, .OpnBalDRCR = 1}, ""))
+        City = Saved(MC.SetGeneralMaster(New MasterConfig.udtMasterGeneral With {.Name = "Pune", .MasterType = 57}, ""))
+        Currency = Saved(MC.SetGeneralMaster(New MasterConfig.udtMasterGeneral With {.Name = "Rs", .PrintName = "Rupees", .MasterType = ConstMasterCurrency}, ""))
+        Party = Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.Name = "Ravi's Traders", .AliasName = "RT", .PrintName = "Ravi Traders Ltd", .UnderGrp = Grp, .City = City, .OpnBal = 1000, .OpnBalDRCR = 1}, ""))
         Cash = Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.Name = "Cash", .UnderGrp = Grp}, ""))
         Unit = Saved(MC.SetUnitMaster(New MasterConfig.udtMasterUnit With {.Name = "Pcs", .PrintName = "Pcs"}, ""))
         Store = Saved(MC.SetMCMaster(New MasterConfig.udtMasterMC With {.Name = "Main Store", .PrintName = "Main Store"}, ""))
@@ -44,7 +46,7 @@ Friend Module Books
             .Amount = A, .DC_Nature = If(A < 0, 1, 2), .DebitAmt = Math.Max(-A, 0), .CreditAmt = Math.Max(A, 0), .Narration = "", .InstNo = "", .TransactionType = "Regular"}
         Return New AccountingVoucherUDT.udtAccountingVch With {.Vchcode = VchCode, .SeriesCode = 100 + Receipt, .VchType = Receipt, .VchDate = Dated, .PDCDate = Dated,
             .VchNo = "", .GstNature = "Not Applicable", .Narr1 = "Cash received", .Narr2 = "", .VchRemark = "", .NepaliDate = "", .NepaliFY = "", .VchAmt = Amt,
-            .PartyCode = Party, .CurrencyCode = 1391, .CurrencyRate = 1, .OFld = New String(20) {}, .UdtTranBodyDetails = {Line(1, Party, Amt), Line(2, Cash, -Amt), Nothing}}
+            .PartyCode = Party, .CurrencyCode = Currency, .CurrencyRate = 1, .OFld = New String(20) {}, .UdtTranBodyDetails = {Line(1, Party, Amt), Line(2, Cash, -Amt), Nothing}}
     End Function
 
     ''' <summary>A sale (or other inventory voucher) of Widget at 60 from Main Store's default bin, one line per quantity, the party debited.</summary>

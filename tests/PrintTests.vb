@@ -14,7 +14,8 @@ Public Class PrintTests
         Call New AccountingVoucherUDT().SetAccvchDetails(ReceiptVch(1234.5, #5/10/2024#), Receipt, "Admin", BooksFrom)
         Dim V = SaveAfterVchcode
         Assert.Equal(("Acme Traders", "Main Road"), (P.Company_Name(V, 1), P.Company_Add_Line1(V, 1)))
-        Assert.Equal(("Ravi's Traders", "Ravi Traders Ltd", "Cash"), (P.Party_Name(V, 1), P.Party_Print_Name(V, 1), P.Account_Name(V, 2)))
+        Assert.Equal(("Ravi's Traders", "Ravi Traders Ltd", "Pune", "Cash"), (P.Party_Name(V, 1), P.Party_Print_Name(V, 1), P.Account_City(V, 1), P.Account_Name(V, 2)))
+        Assert.Equal(("Rs", "Rupees"), (P.Currency_Symbol(V, 1), P.Currency_String(V, 1)))
         Assert.Equal(("1", "10-05-2024", "Main"), (Trim(P.Voucher_Number(V, 1)), P.Voucher_Date(V, 1), P.Voucher_Series(V, 1)))
         Assert.Equal("One Thousand Two Hundred Thirty Four and Fifty Paise Only", P.Amount_In_Words(V, 1))
     End Sub

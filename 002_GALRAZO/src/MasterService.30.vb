@@ -92,9 +92,9 @@ Partial Public Class MasterService
         If Vchtype = 0 Then
             ' Doubling single quotes keeps a name such as Men's Shirt inside the SQL literal as
             ' 'Men''s Shirt'.
-            StrCode = "Select Code  from MasterMultiAlias where ([Name] = '" & Replace(MasterName, "'", "''") & "' ) and Mastertype = " & MasterType
+            StrCode = "Select MasterCode  from MasterMultiAlias where ([Name] = '" & Replace(MasterName, "'", "''") & "' ) and Mastertype = " & MasterType
         Else
-            StrCode = "Select Code  from MasterMultiAlias where ([Name] = '" & Replace(MasterName, "'", "''") & "' ) and Mastertype = " & MasterType & " "
+            StrCode = "Select MasterCode  from MasterMultiAlias where ([Name] = '" & Replace(MasterName, "'", "''") & "' ) and Mastertype = " & MasterType & " "
         End If
         Str = ""
         Dim Rs As New ADODB.Recordset

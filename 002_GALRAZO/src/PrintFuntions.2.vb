@@ -368,7 +368,7 @@ Partial Public Class PrintFuntions
         ' row, or a v23 that matches no master1 code, returns "".
         Str = "SELECT name from master1 where code in (select v23 from tran1 where vchcode=" & TMPVCHCODE & ")"
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(Str, GlobalConntion.KP_DB_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic, 0)
+        GlobalConntion.KP_DBFY_Rs.Open(Str, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic, 0)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
                 Currency_Symbol = GlobalConntion.KP_DBFY_Rs.Fields(0).Value
@@ -382,7 +382,7 @@ Partial Public Class PrintFuntions
         ' that the symbol and the wording come from the same master1 record.
         Str = "SELECT printname from master1 where code in (select v23 from tran1 where vchcode=" & TMPVCHCODE & ")"
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
-        GlobalConntion.KP_DBFY_Rs.Open(Str, GlobalConntion.KP_DB_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic, 0)
+        GlobalConntion.KP_DBFY_Rs.Open(Str, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic, 0)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
                 Currency_String = GlobalConntion.KP_DBFY_Rs.Fields(0).Value

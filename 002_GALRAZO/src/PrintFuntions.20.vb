@@ -13,7 +13,7 @@ Partial Public Class PrintFuntions
         ' The lookup goes three levels: line, then account row, then city row. For example, if the
         ' line's mastercode1 is 501 and row 501 has V18 = 77, the NAME of MASTER1 row 77 is
         ' returned. The codes are Long, so they enter the SQL as bare digits.
-        strSQL = "SELECT NAME FROM MASTER1 WHERE CODE IN (SELECT V18 FROM MASTER1 WHERE CODE IN (SELECT mastercode1 FROM TRAN1 WHERE srno=" & TMPSRNO & " and trantype=0 and VCHCODE=" & TMPVCHCODE & ")) "
+        strSQL = "SELECT NAME FROM MASTER1 WHERE CODE IN (SELECT V18 FROM MASTER1 WHERE CODE IN (SELECT mastercode1 FROM TRAN2 WHERE srno=" & TMPSRNO & " and trantype=0 and VCHCODE=" & TMPVCHCODE & ")) "
         ' Every function here shares KP_DBFY_Rs. ADO raises an error when an already open
         ' recordset is opened again, so it is closed first. Each call discards the previous call's
         ' result, so callers must keep the returned string, not the recordset.

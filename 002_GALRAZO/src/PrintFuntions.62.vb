@@ -223,7 +223,7 @@ Partial Public Class PrintFuntions
         Dim vPrice, vQty As String
         Dim vAmt As Double
 
-        vQuery = "SELECT V61,  FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        vQuery = "SELECT V61,v8  FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(vQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Price_Before_GST_Tax_Sub_Unit = ""

@@ -403,7 +403,7 @@ Partial Public Class PrintFuntions
         TMPSDESC = ""
         ' This reads the serial number stored with gridsn = 1 for this voucher, and only the first
         ' returned row is used.
-        SQLSTR = "select SerialNo from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and gridsn=1 and itemcode = (select mastercode1 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  "
+        SQLSTR = "select SerialNo from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and gridsn=1 and itemcode = (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  "
         If KP_DBFY_Rs.State = 1 Then
             KP_DBFY_Rs.Close()
         End If

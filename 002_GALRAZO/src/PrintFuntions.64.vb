@@ -10,7 +10,7 @@ Partial Public Class PrintFuntions
         Dim TMPFULLSTR As String
         ' Only the serial at gridsn 1 is read, so an item with several serials shows just the
         ' first one.
-        TMPFULLSTR = "select SerialNo,mrp,saleprice1 from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and gridsn=1 and itemcode = (select mastercode1 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  "
+        TMPFULLSTR = "select SerialNo,mrp,saleprice1 from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and gridsn=1 and itemcode = (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  "
 
         ' Every function here closes and reopens the shared KP_DBFY_Rs, so a caller must not be
         ' reading that recordset across a call to any of them. An ADO recordset that is already
@@ -33,7 +33,7 @@ Partial Public Class PrintFuntions
     Public Function Single_Serial_Number_MRP(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim TMPSTR As String = ""
         Dim TMPFULLSTR As String
-        TMPFULLSTR = "select SerialNo,mrp from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and gridsn=1 and itemcode = (select mastercode1 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  "
+        TMPFULLSTR = "select SerialNo,mrp from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and gridsn=1 and itemcode = (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Single_Serial_Number_MRP = ""
@@ -54,7 +54,7 @@ Partial Public Class PrintFuntions
         Dim TMPFULLSTR As String
         Dim TMPSRNO_LIST As String = ""
         ' Sorting by gridsn lists the serials in the order of the voucher grid.
-        TMPFULLSTR = "select SerialNo from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and itemcode = (select mastercode1 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  order by gridsn"
+        TMPFULLSTR = "select SerialNo from vchitemserialnumer where vchcode=" & TMPVCHCODE & " and itemcode = (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  order by gridsn"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Serial_Number_Continuous = ""
@@ -79,7 +79,7 @@ Partial Public Class PrintFuntions
         Dim TMPSTR As String = ""
         Dim TMPFULLSTR As String
         Dim TMPSRNO_LIST As String = ""
-        TMPFULLSTR = "select SerialNo,mrp from vchitemserialnumer where vchcode=" & TMPVCHCODE & "  and itemcode = (select mastercode1 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  order by gridsn"
+        TMPFULLSTR = "select SerialNo,mrp from vchitemserialnumer where vchcode=" & TMPVCHCODE & "  and itemcode = (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  order by gridsn"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Serial_Number_Continuous_MRP = ""
@@ -103,7 +103,7 @@ Partial Public Class PrintFuntions
         Dim TMPSTR As String = ""
         Dim TMPFULLSTR As String
         Dim TMPSRNO_LIST As String = ""
-        TMPFULLSTR = "select SerialNo,mrp,saleprice1 from vchitemserialnumer where vchcode=" & TMPVCHCODE & "  and itemcode = (select mastercode1 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  order by gridsn "
+        TMPFULLSTR = "select SerialNo,mrp,saleprice1 from vchitemserialnumer where vchcode=" & TMPVCHCODE & "  and itemcode = (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and trantype= 1 and srno=" & TMPSRNO & ")  order by gridsn "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Serial_Number_Continuous_MRP_SP = ""

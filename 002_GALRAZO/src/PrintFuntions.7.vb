@@ -240,17 +240,16 @@ Partial Public Class PrintFuntions
     Function AccNameFromGrp() As String
         Dim strVcured As String
         Dim TMPCODE As String
-        TMPCODE = ""
-        AccNameFromGrp = "0,"
+        TMPCODE = ","
+        AccNameFromGrp = "0"
         ' Takes every master1 code whose parentgrp is 111, 112 or 128. Total_Cash_Bank_Amount uses
         ' this list to pick the cash and bank accounts.
         strVcured = "select code from  master1 where parentgrp in (111,112,128) "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(strVcured, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         While GlobalConntion.KP_DBFY_Rs.EOF = False
-            ' The list starts as "0," and the first code follows that comma directly; after that
-            ' each code gets a leading comma. For example, codes 5 and 9 give "0,5,9", ready for a
-            ' SQL IN (...) clause.
+            ' The list starts as "0" and each code gets a leading comma. For example, codes 5 and 9
+            ' give "0,5,9", ready for a SQL IN (...) clause.
             AccNameFromGrp = AccNameFromGrp & TMPCODE & "" & GlobalConntion.KP_DBFY_Rs.Fields(0).Value
             TMPCODE = ","
             GlobalConntion.KP_DBFY_Rs.MoveNext()
