@@ -148,6 +148,21 @@ Public Class MasterVoucherTests
         Assert.Equal(-700.0, C_MS.GetAccountBalance(Party, YearEnd))
     End Sub
 
+    ' Bill by bill: a receipt adjusting an opening bill takes that bill's reference, so the bill's
+    ' references net to what is left of it.
+    <Fact> Public Sub ReceiptAdjustingABillTakesItsReference()
+        Dim Bill = Function(Method As String, Amt As Double) New AccountingVoucherUDT.udtMasterOpn With {.SrNo = 1, .AccountRow = 1, .Method = Method,
+            .MasterCode = Party, .RefNo = "INV-7", .Dated = BooksFrom, .Amount = Amt, .DC_Nature = If(Amt > 0, 1, 2), .DebitAmt = Math.Max(Amt, 0), .CreditAmt = Math.Max(-Amt, 0)}
+        Saved(MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.MasterCode = Party, .Name = "Ravi's Traders", .UnderGrp = Grp, .OpnBal = 1000, .OpnBalDRCR = 1,
+            .OpnInfoMultiCurr = {New NewMasterService.udtMasterMultiCurrOp With {.AccRef = {Bill("New Ref.", 1000)}}}}, ""))
+        Dim V = ReceiptVch(250, #5/10/2024#)
+        V.udtMasterOpnDetails = {Bill("Adj. Ref.", -250), Nothing}
+        Call New AccountingVoucherUDT().SetAccvchDetails(V, Receipt, "Admin", BooksFrom)
+        Dim Ref = C_MS.GetAdjustment_RefCode(Party, "INV-7")
+        Assert.Equal({0L, SaveAfterVchcode}, Rows("Select VchCode From MasterOpening Where RefCode = " & Ref & " Order By VchCode").Select(Function(r) CLng(r(0))))
+        Assert.Equal(750.0, CDbl(Rows("Select Sum(Amount) From MasterOpening Where RefCode = " & Ref).Single()(0)))
+    End Sub
+
     ' G7: a sale saved through SaveInvVoucher is in Tran1 and Tran2 as GALRAZO reads it back (its
     ' quantity leaves stock, the party is debited), and AfterSaveRegenerate costs its line: a bill
     ' sundry that affects the goods in a sale adds to their cost.
