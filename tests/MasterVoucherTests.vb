@@ -99,6 +99,14 @@ Public Class MasterVoucherTests
         Assert.Equal(400.0, C_MS.GetAccountBalance(Party, YearEnd))
     End Sub
 
+    ' A new master (code 0) whose name its type already has is refused, and the existing one kept.
+    <Fact> Public Sub AddingAMasterThatExistsIsRefused()
+        Dim Status = MC.SetAccountMaster(New NewMasterService.udtMasterAcc With {.Name = "Ravi's Traders", .UnderGrp = Grp}, "")
+        Assert.Equal(("Ravi's Traders already exists", 0L), (Status, MC.AfterSaveMasterCode))
+        Assert.Single(Rows("Select Code From Master1 Where Name = 'Ravi''s Traders'"))
+        Saved(MC.SetItemGrpMaster(New MasterConfig.udtMasterItemGrp With {.Name = "Ravi's Traders", .PrimaryGrp = True}, ""))
+    End Sub
+
     ' A material centre gets one default bin, which stock lines are booked to; saving it again adds none.
     <Fact> Public Sub MaterialCentreKeepsOneDefaultBin()
         Dim Bin = C_MS.MasterMC2BinDefCode(Store)

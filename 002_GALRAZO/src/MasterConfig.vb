@@ -7,7 +7,7 @@ Imports System.Globalization
 ''' them from. The account, item, tax category, salesman and sale/purchase type structures are
 ''' the ones NewMasterService declares. Every Set...Master returns "Saved" or the error text and
 ''' leaves the saved code (0 on failure) in AfterSaveMasterCode. A MasterCode above 0 rewrites
-''' that master under its own code; 0 adds a new master.
+''' that master under its own code; 0 adds a new master, unless one of that name and type exists.
 ''' </summary>
 Public Class MasterConfig
     Inherits NewMasterService
@@ -511,13 +511,14 @@ Fail:
 
     ''' <summary>
     ''' Deletes the Master1 row of a master being rewritten (Code above 0) or takes the next free
-    ''' code (Code 0), then inserts the row. New codes start at 5000; lower codes are the
-    ''' company's predefined masters.
+    ''' code (Code 0, refused when a master of that name or alias and type exists), then inserts the
+    ''' row. New codes start at 5000; lower codes are the company's predefined masters.
     ''' </summary>
     Private Sub SaveMaster1(ByRef Code As Long, ByVal MasterType As Integer, ByVal Name As String, ByVal AliasName As String, ByVal PrintName As String, ByVal ParentGrp As Long, ByVal ParamArray ColVal() As Object)
         If Code > 0 Then
             KP_DBFY_Conn.Execute("Delete From Master1 Where Code = " & Code)
         Else
+            If C_MS.MasterName2Code(Name, MasterType) > 0 Then Err.Raise(5, , Name & " already exists")
             Dim Rs As ADODB.Recordset = KP_DBFY_Conn.Execute("Select Max(Code) From Master1")
             Code = 5000
             If Not IsDBNull(Rs.Fields(0).Value) AndAlso Rs.Fields(0).Value >= 5000 Then Code = Rs.Fields(0).Value + 1
