@@ -78,7 +78,7 @@ Public Class MasterVoucherTests
 
     ' G5 + G4: a master saved through MasterConfig is found by MasterService's name, alias and code
     ' look-ups within its type, read back by NewMasterService, and its opening is its balance.
-    <Fact> Public Sub SavedAccountIsFoundByNameAliasAndCode()
+    <Fact> Public Sub SavedMastersAreFoundByNameAliasAndCode()
         Assert.Equal(Party, C_MS.MasterName2Code("Ravi's Traders", ConstMasterAcc))
         Assert.Equal(Party, C_MS.MasterName2Code("RT", ConstMasterAcc))
         Assert.Equal(0L, C_MS.MasterName2Code("Ravi's Traders", ConstMasterItem))
@@ -86,6 +86,8 @@ Public Class MasterVoucherTests
         Dim A = C_NMS.LoadAccMaster(Party)
         Assert.Equal(("Ravi Traders Ltd", Grp, 1000.0, 1L), (A.PrintName, A.UnderGrp, A.OpnBal, A.OpnBalDRCR))
         Assert.Equal(-1000.0, C_MS.GetAccountBalance(Party, YearEnd))
+        Dim I = C_NMS.LoadItemMaster(Item)
+        Assert.Equal(("Widget", Unit, 60.0), (I.Name, I.MainUnit, I.MainSalePrice))
         Assert.Equal(10.0, CDbl(C_MS.GetStkBalance(Item, Store, YearEnd)))
     End Sub
 
