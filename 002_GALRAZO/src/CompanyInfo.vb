@@ -253,10 +253,11 @@ ErrHandle:
 
         Dim MdlModel As String
         Dim KP_DB_ConnGuid As New Guid("00000514-0000-0010-8000-00AA006D2EA4")
-        KP_DB_Conn = Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(KP_DB_ConnGuid))
+        ' The class of that CLSID, ADODB.Connection, made directly: Mono creates no COM class by CLSID.
+        KP_DB_Conn = New ADODB.Connection
 
         Dim KP_DBFY_ConnGuid As New Guid("00000514-0000-0010-8000-00AA006D2EA4")
-        KP_DBFY_Conn = Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(KP_DB_ConnGuid))
+        KP_DBFY_Conn = New ADODB.Connection
 
         If KP_DB_Conn.State = 1 Then
             KP_DB_Conn.Close()
@@ -269,7 +270,7 @@ ErrHandle:
         ' KP_Model takes the argument, which defaults to Acc_Model.
         KP_Model = KPModel
 
-        MdlModel = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\CybeVia\", "StringModel", Nothing))
+        MdlModel = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\DollarERP\", "StringModel", Nothing))
         KP_DB_Conn.ConnectionString = CurrentDBPath
         KP_DB_Conn.ConnectionTimeout = 100000
         KP_DB_Conn.Open()
