@@ -18,6 +18,7 @@ Public Class CompanyTests
         C_DB.TmpDatabase(Tmp)
         Try
             Assert.Equal(0, C_EQ.RunTmpSqlQueryReturn("select count(*) from ReportLoadData").Fields(0).Value)
+            C_DB.NepaliDatabase("")
             Assert.Equal(0, C_EQ.RunNepaliSqlQueryReturn("select count(*) from Nepalidate").Fields(0).Value)
         Finally
             C_CI.DeActiveTempDatase()
