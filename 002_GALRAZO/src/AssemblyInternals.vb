@@ -1,1 +1,0 @@
-<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("Tests")>
