@@ -16,7 +16,7 @@ Friend Module Books
         TargetCompany.Create(2024)
         MC = New MasterConfig
         Assert.Equal("Sucess", MC.ActivateAddOn(KP_DBFY_Conn.ConnectionString, KP_DB_Conn.ConnectionString, "Acc_Model"))
-        KP_DB_Conn.Execute("INSERT INTO CompanyInfo (Name, Add1, FYBegin, BooksFrom) VALUES ('Acme Traders', 'Main Road', #01-Apr-2024#, #01-Apr-2024#)")
+        KP_DB_Conn.Execute("UPDATE CompanyInfo SET Name = 'Acme Traders', Add1 = 'Main Road'")
         For Each t In {Receipt, Sale, Purchase}
             KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V1, V6, V9) VALUES (" & 100 + t & ", 21, 'Main', " & t & ", 2, 1)")
         Next
