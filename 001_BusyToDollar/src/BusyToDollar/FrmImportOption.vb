@@ -29,7 +29,7 @@ Public Class FrmImportOption
             FrmAskYesNo.Caption = "Quit"
             FrmAskYesNo.MSG = "Do you want to quit ?"
             FrmAskYesNo.ShowDialog()
-            If YesNoID = 1 Then Me.Dispose()
+            If YesNoID = 1 Then Me.Close() : Me.Dispose()
         End If
     End Sub
 
@@ -134,7 +134,8 @@ Public Class FrmImportOption
     End Sub
 
     Private Sub CmdQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdQuit.Click
-        Me.Dispose()
+        ' Closed before disposed: Mono enables again the forms a dialog disabled only when it closes.
+        Me.Close() : Me.Dispose()
     End Sub
 
     Private Sub CmdSelect2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSelect2.Click

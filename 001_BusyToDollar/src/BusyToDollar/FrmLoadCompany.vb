@@ -79,7 +79,8 @@ Public Class FrmLoadCompany
 
 
     Private Sub CmdQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdQuit.Click
-        Me.Dispose()
+        ' Closed before disposed: Mono enables again the forms a dialog disabled only when it closes.
+        Me.Close() : Me.Dispose()
     End Sub
 
     ''' <summary>
@@ -285,7 +286,7 @@ Public Class FrmLoadCompany
         IsSaved = True
         RetCompanyName = LoginCName
         RetCompanyCode = LoginCCode
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 
     Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick

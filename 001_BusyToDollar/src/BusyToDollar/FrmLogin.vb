@@ -40,7 +40,8 @@ Public Class FrmLogin
 
 #Region "Buttons Click Event"
     Private Sub CmdQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdQuit.Click
-        Me.Dispose()
+        ' Closed before disposed: Mono enables again the forms a dialog disabled only when it closes.
+        Me.Close() : Me.Dispose()
     End Sub
 
     Private Sub CmdSelect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdSelect.Click
@@ -89,7 +90,7 @@ Public Class FrmLogin
             Exit Sub
         Else
             IsSaved = True
-            Me.Dispose()
+            Me.Close() : Me.Dispose()
         End If
     End Sub
 #End Region
