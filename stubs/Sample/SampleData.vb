@@ -115,7 +115,7 @@ Public Module SampleData
     ''' <summary>
     ''' Points the tool's settings at the sample: DollarCompConfig row 1 at the source data folder SourceDir (year
     ''' SourceYear), row 2 at TargetDir (year FinYear), files mode, or server mode on Server when one is given.
-    ''' MdbPath is made from Schema.sql beside it when missing, as FrmMain does.
+    ''' MdbPath is made when missing, as FrmMain does, from the Schema.sql beside it or else beside this program.
     ''' </summary>
     Public Sub Configure(ByVal MdbPath As String, ByVal SourceDir As String, ByVal TargetDir As String, Optional ByVal Server As String = "", Optional ByVal SourceYear As Integer = FinYear)
         Dim ConnStr As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & MdbPath & ";", IsNew As Boolean = Not File.Exists(MdbPath)
@@ -127,7 +127,9 @@ Public Module SampleData
         Dim Cn As New ADODB.Connection
         Cn.Open(ConnStr)
         If IsNew Then
-            For Each SQLText As String In Split(File.ReadAllText(Path.Combine(Path.GetDirectoryName(MdbPath), "Schema.sql")), ";")
+            Dim Schema As String = Path.Combine(Path.GetDirectoryName(MdbPath), "Schema.sql")
+            If Not File.Exists(Schema) Then Schema = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema.sql")
+            For Each SQLText As String In Split(File.ReadAllText(Schema), ";")
                 If SQLText.Trim() <> "" Then Cn.Execute(SQLText)
             Next
         End If
