@@ -5,11 +5,12 @@ Public Class FrmAskYesNo
     Private Sub FrmAskYesNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             YesNoID = 0
-            Me.Dispose()
+            ' Closed before disposed: Mono enables again the forms a dialog disabled only when it closes.
+            Me.Close() : Me.Dispose()
         End If
         If e.KeyCode = Keys.F2 Then
             YesNoID = 1
-            Me.Dispose()
+            Me.Close() : Me.Dispose()
         End If
 
     End Sub
@@ -26,12 +27,12 @@ Public Class FrmAskYesNo
 
     Private Sub CmdYes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdYes.Click
         YesNoID = 1
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 
     Private Sub CmdNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdNo.Click
         YesNoID = 2
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 End Class
 End Namespace
