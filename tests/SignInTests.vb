@@ -12,10 +12,8 @@ Public Class SignInTests
     Private Shared Function NewSample(ByVal Server As Boolean) As String
         Dim Dir As String = Path.Combine(Path.GetTempPath(), "sample-" & Guid.NewGuid().ToString("N"))
         Dim Source As String = SampleData.MakeSource(Path.Combine(Dir, "Busy")), Target As String = SampleData.MakeTarget(Path.Combine(Dir, "Dollar"))
-        If Server Then
-            SampleData.LayOnServer(Path.Combine(Dir, "Sql"), Source, Target)
-            Environment.SetEnvironmentVariable("ADODB_SQLSERVER_DIR", Path.Combine(Dir, "Sql"))
-        End If
+        If Server Then SampleData.LayOnServer(Path.Combine(Dir, "Sql"), Source, Target)
+        Environment.SetEnvironmentVariable("ADODB_SQLSERVER_DIR", If(Server, Path.Combine(Dir, "Sql"), Nothing))
         SampleData.Configure(Path.Combine(Dir, "BusyToDollar.mdb"), Path.Combine(Dir, "Busy"), Path.Combine(Dir, "Dollar"), If(Server, SampleData.ServerName, ""))
         MyAtConn = New ADODB.Connection
         MyAtConn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Dir, "BusyToDollar.mdb"))

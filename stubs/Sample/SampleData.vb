@@ -14,13 +14,15 @@ Public Module SampleData
     Public Const ServerName As String = "SAMPLESQL", ServerCode As String = "Comp0001"
 
     ''' <summary>
-    ''' Sample.exe &lt;folder&gt; [&lt;App folder&gt;] [--server]: makes &lt;folder&gt;/Busy and &lt;folder&gt;/Dollar anew and points
-    ''' BusyToDollar.mdb in the App folder (default: the current one) at them. --server also lays both out in the
-    ''' ADODB stand-in's server folder ($ADODB_SQLSERVER_DIR, default SqlServer in the App folder) and selects that mode.
+    ''' Sample.exe &lt;folder&gt; [&lt;App folder&gt;] [--server] [--mismatch]: makes &lt;folder&gt;/Busy and &lt;folder&gt;/Dollar anew
+    ''' and points BusyToDollar.mdb in the App folder (default: the current one) at them. --server also lays both out
+    ''' in the ADODB stand-in's server folder ($ADODB_SQLSERVER_DIR, default SqlServer in the App folder) and selects
+    ''' that mode; --mismatch selects the source's year MismatchYear.
     ''' </summary>
     Public Sub Main(ByVal Args As String())
-        Dim Server As Boolean = Args.Contains("--server"), Rest = Args.Where(Function(a) a <> "--server").ToArray()
-        If Rest.Length = 0 Then Console.Error.WriteLine("Usage: Sample.exe <folder> [<App folder>] [--server]") : Environment.Exit(2)
+        Dim Server As Boolean = Args.Contains("--server"), Rest = Args.Where(Function(a) Not a.StartsWith("--")).ToArray()
+        Dim SourceYear As Integer = If(Args.Contains("--mismatch"), MismatchYear, FinYear)
+        If Rest.Length = 0 Then Console.Error.WriteLine("Usage: Sample.exe <folder> [<App folder>] [--server] [--mismatch]") : Environment.Exit(2)
         Dim Root As String = Path.GetFullPath(Rest(0)), AppDir As String = Path.GetFullPath(If(Rest.Length > 1, Rest(1), "."))
         Dim SourceDir As String = Path.Combine(Root, "Busy"), TargetDir As String = Path.Combine(Root, "Dollar")
         For Each d In {SourceDir, TargetDir}
@@ -32,8 +34,8 @@ Public Module SampleData
             If String.IsNullOrEmpty(SqlDir) Then SqlDir = Path.Combine(AppDir, "SqlServer")
             LayOnServer(SqlDir, Source, Target)
         End If
-        Configure(Path.Combine(AppDir, "BusyToDollar.mdb"), SourceDir, TargetDir, If(Server, ServerName, ""))
-        Console.WriteLine("Source " & Source & " (user " & SourceUser & "/" & SourcePassword & "), target " & Target & " (user " & TargetUser & "/" & TargetPassword & "), year " & FinYear & If(Server, ", on server " & ServerName, ""))
+        Configure(Path.Combine(AppDir, "BusyToDollar.mdb"), SourceDir, TargetDir, If(Server, ServerName, ""), SourceYear)
+        Console.WriteLine("Source " & Source & " (user " & SourceUser & "/" & SourcePassword & ", year " & SourceYear & "), target " & Target & " (user " & TargetUser & "/" & TargetPassword & ", year " & FinYear & ")" & If(Server, ", on server " & ServerName, ""))
     End Sub
 
     ''' <summary>Makes DataDir/COMP0001 with db.BDS, db12024.bds and db12025.bds from Source.sql; returns that folder.</summary>
