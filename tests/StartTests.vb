@@ -5,10 +5,7 @@ Imports Xunit
 ''' J1: the main window opens the tool's own database, and its import buttons open FrmImportOption.
 ''' </summary>
 Public Class StartTests
-    ' xunit runs a shadow copy of App.exe, so Schema.sql, which the build puts beside App.exe, goes beside the copy.
     Friend Shared Function ShowMain() As FrmMain
-        Dim Dir = IO.Path.GetDirectoryName(GetType(FrmMain).Assembly.Location)
-        If Not IO.File.Exists(IO.Path.Combine(Dir, "Schema.sql")) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Schema.sql"), IO.Path.Combine(Dir, "Schema.sql"))
         Dim Main As New FrmMain
         Main.Show()
         Return Main

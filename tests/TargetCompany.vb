@@ -20,9 +20,6 @@ Public Module TargetCompany
         ' What the company's setup writes: its first year (GST on) and a super user Admin with no password.
         KP_DB_Conn.Execute("INSERT INTO CompanyInfo ([Name],[Country],[State],[FYBegin],[BooksFrom],[EnableGST],[SrNo]) VALUES ('Target Company','India','Delhi'," & FYBegin & "," & FYBegin & ",True,1)")
         KP_DB_Conn.Execute("INSERT INTO UserControl ([Name],[SuperUser]) VALUES ('Admin',True)")
-        ' NepaliDate.dds ships beside GALRAZO.dll; the test runner loads a shadow copy of the dll.
-        Dim AppDir As String = IO.Path.GetDirectoryName(GetType(CreateCompDB).Assembly.Location)
-        If Not IO.File.Exists(IO.Path.Combine(AppDir, "NepaliDate.dds")) Then IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NepaliDate.dds"), IO.Path.Combine(AppDir, "NepaliDate.dds"))
         Return IO.Path.Combine(DataDir, Db.CompanyCode)
     End Function
 End Module
