@@ -4,7 +4,7 @@ Public Class FrmConfigNotMatch
     Public P_UDTCount As Long
 
     Private Sub CmdQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdQuit.Click
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 
     Private Sub FrmConfigNotMatch_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -13,7 +13,7 @@ Public Class FrmConfigNotMatch
             My.Forms.FrmAskYesNo.MSG = "Do you want to quit ?"
             My.Forms.FrmAskYesNo.ShowDialog()
             If YesNoID = 1 Then
-                Me.Dispose()
+                Me.Close() : Me.Dispose()
                 Exit Sub
             End If
         End If

@@ -184,7 +184,7 @@ Partial Public Class FrmImportVouchers
             FrmConfigNotMatch.P_UDTCount = i_Counter
             FrmConfigNotMatch.Udt_MistMatch = AryMst
             FrmConfigNotMatch.ShowDialog()
-            Dispose()
+            Me.Close() : Me.Dispose()
             Exit Sub
         End If
 
@@ -197,7 +197,7 @@ Partial Public Class FrmImportVouchers
             FrmConfigNotMatch.P_UDTCount = C_MC.UDT_COunt
             FrmConfigNotMatch.Udt_MistMatch = C_MC.UDT_MismatchConfig
             FrmConfigNotMatch.ShowDialog()
-            Dispose()
+            Me.Close() : Me.Dispose()
             Exit Sub
         End If
         ProgressBar1.Visible = True
@@ -312,7 +312,7 @@ ExitLine:
 
         FrmErrorList.P_Type = 2
         FrmErrorList.ShowDialog(Me)
-        Dispose()
+        Me.Close() : Me.Dispose()
 
     End Sub
 

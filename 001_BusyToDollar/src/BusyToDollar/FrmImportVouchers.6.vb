@@ -49,7 +49,7 @@ Partial Public Class FrmImportVouchers
             FrmAskYesNo.ShowDialog()
             ' YesNoID is read after the modal dialog closes. Only 1 disposes the form; any other
             ' value keeps it open.
-            If YesNoID = 1 Then Me.Dispose()
+            If YesNoID = 1 Then Me.Close() : Me.Dispose()
         End If
     End Sub
     Public Function SetRomanDate_2_NepaliDate(ByVal RomanDate As Date) As String

@@ -59,7 +59,7 @@ Partial Public Class FrmImportVouchers
                 FrmAskYesNo.MSG = "Do you want to quit ?"
                 FrmAskYesNo.ShowDialog()
                 If YesNoID = 1 Then
-                    Me.Dispose()
+                    Me.Close() : Me.Dispose()
                 End If
             End If
         End If
