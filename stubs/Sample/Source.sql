@@ -127,14 +127,15 @@ INSERT INTO y2024.Tran1 (VchCode, VchType, VchSeriesCode, Date, VchNo, MasterCod
 
 -- Voucher lines (Tran2): RecType 1 account lines (Value1 negative = debit; I2 instrument, C2 its number),
 -- 2 item lines (Value1/Value2 main/alternate quantity, negative when goods go out; CM3 unit; D4 list and D2 net
--- price, D3 alternate price, D5 and Value3 amount, D14/D34 CGST/SGST amount) and 3 bill sundries (Value3 amount).
+-- price, D3 alternate price, D5 amount with tax and Value3 without, D14/D34 CGST/SGST amount) and 3 bill sundries
+-- (Value3 amount).
 CREATE TABLE y2024.Tran2 (VchCode INTEGER, RecType INTEGER, SrNo INTEGER, MasterCode1 INTEGER DEFAULT 0,
   MasterCode2 INTEGER DEFAULT 0, CM3 INTEGER DEFAULT 0, Value1 DOUBLE DEFAULT 0, Value2 DOUBLE DEFAULT 0,
   Value3 DOUBLE DEFAULT 0, D2 DOUBLE DEFAULT 0, D3 DOUBLE DEFAULT 0, D4 DOUBLE DEFAULT 0, D5 DOUBLE DEFAULT 0,
   D14 DOUBLE DEFAULT 0, D34 DOUBLE DEFAULT 0, I2 INTEGER DEFAULT 0, C2 TEXT DEFAULT '', ShortNar TEXT DEFAULT '');
 INSERT INTO y2024.Tran2 (VchCode, RecType, SrNo, MasterCode1, MasterCode2, CM3, Value1, Value2, Value3, D2, D3, D4, D5, D14, D34) VALUES
-  (1, 2, 1, 501, 601, 401, -10, -1, 1000, 100, 1000, 100, 1000, 90, 90),
-  (2, 2, 1, 501, 601, 401, 20, 2, 1600, 80, 800, 80, 1600, 144, 144);
+  (1, 2, 1, 501, 601, 401, -10, -1, 1000, 100, 1000, 100, 1180, 90, 90),
+  (2, 2, 1, 501, 601, 401, 20, 2, 1600, 80, 800, 80, 1888, 144, 144);
 INSERT INTO y2024.Tran2 (VchCode, RecType, SrNo, MasterCode1, Value3) VALUES (1, 3, 1, 901, 100);
 INSERT INTO y2024.Tran2 (VchCode, RecType, SrNo, MasterCode1, Value1, I2, C2, ShortNar) VALUES
   (3, 1, 1, 203, 1280, 0, '', 'Against bill 1'), (3, 1, 2, 202, -1280, 1, 'CHQ-1001', ''),
