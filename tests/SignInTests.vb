@@ -9,7 +9,7 @@ Imports Xunit
 ''' </summary>
 Public Class SignInTests
     ''' <summary>Makes the sample in a fresh folder, points a settings database at it and opens it as MyAtConn.</summary>
-    Private Shared Function NewSample(ByVal Server As Boolean) As String
+    Friend Shared Function NewSample(ByVal Server As Boolean) As String
         Dim Dir As String = Path.Combine(Path.GetTempPath(), "sample-" & Guid.NewGuid().ToString("N"))
         Dim Source As String = SampleData.MakeSource(Path.Combine(Dir, "Busy")), Target As String = SampleData.MakeTarget(Path.Combine(Dir, "Dollar"))
         If Server Then SampleData.LayOnServer(Path.Combine(Dir, "Sql"), Source, Target)
@@ -27,7 +27,7 @@ Public Class SignInTests
     ''' topmost form once it is ready (Nothing to wait), and each form is answered once. The answer is posted, not
     ''' run in the tick, as Mono fires no tick while one runs and an answer may open the next dialog.
     ''' </summary>
-    Private Shared Sub Answering(ByVal Act As Action, ByVal Reply As Func(Of Form, Action))
+    Friend Shared Sub Answering(ByVal Act As Action, ByVal Reply As Func(Of Form, Action))
         Dim Done As New HashSet(Of Form), T As New Timer With {.Interval = 50}
         AddHandler T.Tick, Sub()
                                Dim F As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault()
@@ -43,7 +43,7 @@ Public Class SignInTests
     End Sub
 
     ''' <summary>Picks the first company FrmLoadCompany lists (noting each as "name;code") and signs in with User and Password.</summary>
-    Private Shared Function SignIn(ByVal User As String, ByVal Password As String, ByVal Listed As List(Of String)) As Func(Of Form, Action)
+    Friend Shared Function SignIn(ByVal User As String, ByVal Password As String, ByVal Listed As List(Of String)) As Func(Of Form, Action)
         Return Function(F As Form) As Action
                    Dim List = TryCast(F, FrmLoadCompany), Login = TryCast(F, FrmLogin)
                    If List IsNot Nothing AndAlso List.ListView1.Visible AndAlso List.ListView1.Items.Count > 0 Then

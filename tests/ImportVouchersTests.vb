@@ -1,0 +1,159 @@
+Imports System.IO
+Imports BusyToDollar
+Imports Xunit
+
+''' <summary>
+''' J5, J6 and J8 on the sample companies (stubs/Sample): FrmImportOption signs in to both, its Import opens
+''' FrmImportVouchers, whose Import checks series and configuration and saves through GALRAZO, as the program joins them.
+''' </summary>
+Public Class ImportVouchersTests
+    ''' <summary>
+    ''' Signs in to both sample companies and presses Import on FrmImportOption (ImportType 2 vouchers, 3 with
+    ''' masters); Choose ticks types and dates on FrmImportVouchers before its Import. FrmAskYesNo is answered with
+    ''' Yes when Agree, FrmConfigNotMatch's lines and the run's log rows (type | number | status, from DollarTBSummary
+    ''' while FrmErrorList shows) are returned.
+    ''' </summary>
+    Private Shared Function Run(ByVal ImportType As Integer, ByVal Choose As Action(Of FrmImportVouchers), Optional ByVal Agree As Boolean = True) As List(Of String)
+        Dim Seen As New List(Of String)
+        Using Opt As New FrmImportOption With {.P_ImportType = ImportType}
+            Opt.Show()
+            SignInTests.Answering(Sub() Opt.CmdSelect.PerformClick(), SignInTests.SignIn(SampleData.SourceUser, SampleData.SourcePassword, New List(Of String)))
+            SignInTests.Answering(Sub() Opt.CmdSelect2.PerformClick(), SignInTests.SignIn(SampleData.TargetUser, SampleData.TargetPassword, New List(Of String)))
+            SignInTests.Answering(Sub() Opt.CmdSave.PerformClick(),
+                Function(F As Form) As Action
+                    Dim Vch = TryCast(F, FrmImportVouchers), Ask = TryCast(F, FrmAskYesNo), Cfg = TryCast(F, FrmConfigNotMatch), Log = TryCast(F, FrmErrorList)
+                    If Vch IsNot Nothing AndAlso Vch.Visible Then Return Sub()
+                                                                             Choose(Vch)
+                                                                             Vch.CmdSave.PerformClick()
+                                                                         End Sub
+                    If Ask IsNot Nothing Then Return Sub() Call If(Agree, Ask.CmdYes, Ask.CmdNo).PerformClick()
+                    If Cfg IsNot Nothing AndAlso Cfg.Visible Then Return Sub()
+                                                                             Seen.AddRange(Cfg.ListBox1.Items.Cast(Of String)().Skip(2).Select(Function(s) System.Text.RegularExpressions.Regex.Replace(s, " +", " ").Trim()))
+                                                                             Cfg.CmdQuit.PerformClick()
+                                                                         End Sub
+                    If Log IsNot Nothing AndAlso Log.Visible Then Return Sub()
+                                                                             Dim Rs = MyAtConn.Execute("Select C1, C3, CStatus From DollarTBSummary Where RecType=2 And C1<>'Voucher' And FormID='" & FormID & "'")
+                                                                             While Not Rs.EOF
+                                                                                 Seen.Add(Rs.Fields(0).Value & " | " & Rs.Fields(1).Value & " | " & Rs.Fields(2).Value)
+                                                                                 Rs.MoveNext()
+                                                                             End While
+                                                                             Log.CmdQuit.PerformClick()
+                                                                         End Sub
+                    Return Nothing
+                End Function)
+            Assert.True(Opt.Enabled)
+        End Using
+        Return Seen
+    End Function
+
+    ''' <summary>Rows of SQL on the target's year database, each row's fields joined by " | ".</summary>
+    Private Shared Function Target(ByVal Sql As String) As List(Of String)
+        Dim Cn As New ADODB.Connection, Rows As New List(Of String)
+        Cn.Open(DollarConn_ConnectionString)
+        Dim Rs = Cn.Execute(Sql)
+        While Not Rs.EOF
+            Rows.Add(String.Join(" | ", Enumerable.Range(0, Rs.Fields.Count).Select(Function(i) Trim(Rs.Fields(i).Value.ToString()))))
+            Rs.MoveNext()
+        End While
+        Cn.Close()
+        Return Rows
+    End Function
+
+    ''' <summary>Only the ticked types dated within the range (both ends kept) land, with their amounts and signs.</summary>
+    <Fact>
+    Public Sub J5_ImportsTheChosenTypesWithinTheDates()
+        SignInTests.NewSample(False)
+        Dim Log = Run(2, Sub(F)
+                             F.CheckBoxAcc1.Checked = True : F.CheckBoxAcc3.Checked = True
+                             F.txtStartDate.Text = "01-06-2024" : F.txtEndDate.Text = "30-06-2024"
+                         End Sub)
+        Assert.Equal({"Journal | J-1 | Voucher Save Successfully !", "Receipt | R-1 | Voucher Save Successfully !"}, Log)
+        Assert.Equal({"R-1 | 14 | 1280", "J-1 | 16 | 5000"}, Target("Select VchNo, VchType, Amount From Tran1 Order By Dated"))
+        ' Value1 above 0 in the source is a credit (V2, V3 positive), below 0 a debit (V1, V3 negative).
+        Assert.Equal({"R-1 | Alpha Traders | 0 | 1280 | 1280", "R-1 | State Bank | 1280 | 0 | -1280", "J-1 | Rent | 5000 | 0 | -5000", "J-1 | Cash | 0 | 5000 | 5000"},
+                     Target("Select T.VchNo, M.Name, T.V1, T.V2, T.V3 From Tran2 T, Master1 M Where M.Code=T.Mastercode1 Order By T.Dated, T.SrNo"))
+    End Sub
+
+    ''' <summary>Vouchers dated before the start or after the end stay out, on files and on the server alike.</summary>
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub TheDateRangeLeavesOutVouchersOutsideIt(ByVal Server As Boolean)
+        SignInTests.NewSample(Server)
+        Dim Log = Run(2, Sub(F)
+                             F.CmdSelectAcc.Checked = True
+                             F.txtStartDate.Text = "02-06-2024" : F.txtEndDate.Text = "29-06-2024"
+                         End Sub)
+        Assert.Equal({"Payment | PY-1 | Voucher Save Successfully !"}, Log)
+        Assert.Equal({"PY-1"}, Target("Select VchNo From Tran1"))
+    End Sub
+
+    ''' <summary>Vouchers with masters creates the party, material centre, purchase type and item the purchase uses.</summary>
+    <Fact>
+    Public Sub J6_CreatesTheMastersTheVouchersUse()
+        SignInTests.NewSample(False)
+        Dim Log = Run(3, Sub(F) F.CheckBoxInv2.Checked = True)
+        Assert.Equal({"Purchase | P-1 | Voucher Save Successfully !"}, Log)
+        Assert.Equal({"Beta Supplies | 2", "Widget | 6", "Main Store | 11", "GST Local Purchase | 14"},
+                     Target("Select Name, MasterType From Master1 Where Name In ('Beta Supplies', 'Widget', 'Main Store', 'GST Local Purchase') And MasterType In (2, 6, 11, 14) Order By MasterType"))
+        ' Twenty widgets at 80: 1600 before tax (V3), 1888 with it (V11), into stock (V1 positive).
+        Assert.Equal({"P-1 | 1888 | Widget | Main Store | 20 | 1600 | 1888"},
+                     Target("Select T1.VchNo, T1.Amount, I.Name, C.Name, T2.V1, T2.V3, T2.V11 From Tran1 T1, Tran2 T2, Master1 I, Master1 C Where T2.vchcode=T1.vchcode And I.Code=T2.Mastercode1 And C.Code=T2.Mastercode2"))
+    End Sub
+
+    ''' <summary>The source's year 2025 keeps item-level material centres and the target does not: listed, nothing saved.</summary>
+    <Fact>
+    Public Sub J8_ListsTheConfigurationMismatch()
+        Dim Dir As String = SignInTests.NewSample(False)
+        SampleData.Configure(Path.Combine(Dir, "BusyToDollar.mdb"), Path.Combine(Dir, "Busy"), Path.Combine(Dir, "Dollar"), "", SampleData.MismatchYear)
+        Dim Log = Run(2, Sub(F) F.CmdSelectAll.Checked = True)
+        Assert.Equal({"Item Level Material Centre ! True ! False"}, Log)
+        Assert.Empty(Target("Select VchNo From Tran1"))
+    End Sub
+
+    ''' <summary>A source series with no series of that name and type in the target stops the whole import.</summary>
+    <Fact>
+    Public Sub ASeriesMissingInTheTargetIsListedAndNothingImported()
+        Dim Dir As String = SignInTests.NewSample(False), Cn As New ADODB.Connection
+        Cn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Dir, "Dollar", SampleData.CompanyCode, "db" & SampleData.FinYear & ".dds"))
+        Cn.Execute("Delete From Master1 Where MasterType=21 And V1=14")
+        Cn.Close()
+        Dim Log = Run(2, Sub(F) F.CmdSelectAcc.Checked = True)
+        Assert.Equal({"Receipt Series 'Main' Not Exist ! True ! False"}, Log)
+        Assert.Empty(Target("Select VchNo From Tran1"))
+    End Sub
+
+    ''' <summary>A series the target numbers by itself is imported only when the user agrees to drop the source's numbers.</summary>
+    <Theory, InlineData(True), InlineData(False)>
+    Public Sub AnAutomaticallyNumberedSeriesIsImportedOnlyWhenTheUserAgrees(ByVal Agree As Boolean)
+        Dim Dir As String = SignInTests.NewSample(False), Cn As New ADODB.Connection
+        Cn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Dir, "Dollar", SampleData.CompanyCode, "db" & SampleData.FinYear & ".dds"))
+        Cn.Execute("Update Master1 Set V3=0 Where MasterType=21 And V1=16")
+        Cn.Close()
+        Dim Log = Run(2, Sub(F) F.CheckBoxAcc3.Checked = True, Agree)
+        Assert.Equal(If(Agree, {"Journal | J-1 | Voucher Save Successfully !"}, New String() {}), Log)
+        Assert.Equal(If(Agree, 1, 0), Target("Select VchNo From Tran1 Where VchType=16").Count)
+    End Sub
+
+    ''' <summary>Vouchers without masters saves no voucher whose material centre, party or item the target lacks.</summary>
+    <Fact>
+    Public Sub AVoucherWhoseMasterIsMissingIsLoggedNotSaved()
+        SignInTests.NewSample(False)
+        Dim Log = Run(2, Sub(F) F.CheckBoxInv2.Checked = True)
+        Assert.Equal({"Purchase | P-1 | Material Center Not Found  (Name : Main Store)"}, Log)
+        Assert.Empty(Target("Select VchNo From Tran1"))
+    End Sub
+
+    ''' <summary>An incremental run takes only vouchers not imported since their last change (D1 differs from Stamp).</summary>
+    <Fact>
+    Public Sub AnIncrementalRunSkipsVouchersAlreadyImported()
+        Dim Dir As String = SignInTests.NewSample(False)
+        Assert.Equal(3, Run(2, Sub(F) F.CmdSelectAcc.Checked = True).Count)
+        Dim Cn As New ADODB.Connection
+        Cn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Path.Combine(Dir, "Busy", SampleData.CompanyCode, "db1" & SampleData.FinYear & ".bds"))
+        Cn.Execute("Update Tran1 Set Stamp=Stamp+1 Where VchNo='PY-1'")
+        Cn.Close()
+        Dim Log = Run(2, Sub(F)
+                             F.CmdSelectAcc.Checked = True : F.RadioButton2.Checked = True
+                         End Sub)
+        Assert.Equal({"Payment | PY-1 | Voucher Save Successfully !"}, Log)
+    End Sub
+End Class
