@@ -9,7 +9,7 @@ Public Class FrmErrorList
             FrmAskYesNo.ShowDialog()
             ' Only a YesNoID of 1 after the dialog closes this form.
             If YesNoID = 1 Then
-                Me.Dispose()
+                Me.Close() : Me.Dispose()
             End If
         End If
     End Sub
@@ -185,7 +185,7 @@ Public Class FrmErrorList
         Me.ListBox1.Items.Add(C1 & " | " & C21 & " | " & P_Status)
     End Sub
     Private Sub CmdQuit_Click(sender As Object, e As EventArgs) Handles CmdQuit.Click
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
     Private Sub ListBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles ListBox1.KeyDown
         On Error Resume Next

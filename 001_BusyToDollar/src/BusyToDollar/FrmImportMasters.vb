@@ -37,7 +37,7 @@ Public Class FrmImportMasters
         FrmAskYesNo.Caption = "Quit"
         FrmAskYesNo.MSG = "Do you want to quit ?"
         FrmAskYesNo.ShowDialog()
-        If YesNoID = 1 Then Me.Dispose()
+        If YesNoID = 1 Then Me.Close() : Me.Dispose()
     End Sub
 
     ''' <summary>
@@ -82,8 +82,9 @@ Public Class FrmImportMasters
 
     ''' <summary>
     ''' Sends each chosen source master through CreateMasterAuto, which creates it (and the parents it
-    ''' needs) in the Dollar company and logs each through SaveLog; a master it neither creates nor logs is
-    ''' logged here. Because of Resume Next, a failing step does not stop the run.
+    ''' needs) in the Dollar company and logs each through SaveLog; one already there (made before the run,
+    ''' or earlier in it as a parent and logged then) is not logged, and one it neither creates nor logs is
+    ''' logged here as Not Created. Because of Resume Next, a failing step does not stop the run.
     ''' </summary>
     Private Sub CmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdSave.Click
         On Error Resume Next
@@ -122,7 +123,7 @@ Public Class FrmImportMasters
                 lblStatus.Text = "Please Wait While Saving " & Kinds(i, 1) & "   (" & n & " Out Of " & Rs.RecordCount & ")"
                 Application.DoEvents()
                 Dim NewCode As Long = CreateMasterAuto(Rs.Fields("Code").Value, Kinds(i, 0))
-                If UDT_Row = 0 Then SaveLog(Kinds(i, 1), Rs.Fields("Name").Value, IIf(NewCode > 0, "Already Exists", "Not Created"))
+                If UDT_Row = 0 And NewCode = 0 Then SaveLog(Kinds(i, 1), Rs.Fields("Name").Value, "Not Created")
                 ShowLog()
                 Rs.MoveNext()
             Loop
@@ -134,7 +135,7 @@ ExitLine:
 
         FrmErrorList.P_Type = 1
         FrmErrorList.ShowDialog(Me)
-        Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 End Class
 End Namespace

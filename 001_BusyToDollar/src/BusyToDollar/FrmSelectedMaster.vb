@@ -78,7 +78,7 @@ Public Class FrmSelectedMaster
     Private Sub CmdQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdQuit.Click
         ' Closing without rebuilding SelectedMasterCodes leaves whatever value it held when the
         ' form opened.
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
@@ -169,7 +169,7 @@ Public Class FrmSelectedMaster
                 SelectedMasterCodes = SelectedMasterCodes & "," & Me.ListView1.Items.Item(i).Tag
         Next
 
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 End Class
 End Namespace
