@@ -46,7 +46,7 @@ Namespace ADODB
         End Property
 
         Shared Sub New()
-            For Each f In {GetType(JetVal), GetType(JetText), GetType(JetYear), GetType(JetMonth), GetType(JetDay)}
+            For Each f In {GetType(JetVal), GetType(JetText), GetType(JetYear), GetType(JetMonth), GetType(JetDay), GetType(JetNoCase)}
                 SqliteFunction.RegisterFunction(f)
             Next
         End Sub
@@ -690,6 +690,15 @@ Namespace ADODB
         End Function
     End Module
 
+    ' Jet compares text without case and, padding as SQL-92 does, without trailing spaces ('a' = 'a  '): the text
+    ' columns' collation NOCASE does both here.
+    <SqliteFunction(Name:="NOCASE", FuncType:=FunctionType.Collation)>
+    Friend Class JetNoCase
+        Inherits SqliteFunction
+        Public Overrides Function Compare(ByVal a As String, ByVal b As String) As Integer
+            Return String.Compare(a.TrimEnd(" "c), b.TrimEnd(" "c), StringComparison.OrdinalIgnoreCase)
+        End Function
+    End Class
     ' Jet functions SQLite lacks.
     <SqliteFunction(Name:="VAL", Arguments:=1, FuncType:=FunctionType.Scalar)>
     Friend Class JetVal
