@@ -9,7 +9,7 @@ Public Class FrmErrorList
             FrmAskYesNo.ShowDialog()
             ' Only a YesNoID of 1 after the dialog closes this form.
             If YesNoID = 1 Then
-                Me.Dispose()
+                Me.Close() : Me.Dispose()
             End If
         End If
     End Sub
