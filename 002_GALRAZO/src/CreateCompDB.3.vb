@@ -12,10 +12,11 @@ Partial Public Class CreateCompDB
         tmpRestoreCode = "COMP" & Format(xyz, "0000")
         Dim i As String
         Dim dirs() As String = System.IO.Directory.GetDirectories(BaseDirectory, "COMP*")
+        Array.Sort(dirs, StringComparer.OrdinalIgnoreCase)
         For Each i In dirs
             ' Counts up while each listed folder matches the next code in turn; the first mismatch
             ' ends the search, so COMP0001, COMP0002, COMP0004 gives COMP0003.
-            If Replace(i, BaseDirectory & "\", "", , , CompareMethod.Binary) = "COMP" & Format(xyz, "0000") Then
+            If System.IO.Path.GetFileName(i) = "COMP" & Format(xyz, "0000") Then
                 xyz = xyz + 1
                 tmpRestoreCode = "COMP" & Format(xyz, "0000")
             Else

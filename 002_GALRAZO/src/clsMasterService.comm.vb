@@ -452,7 +452,7 @@ Partial Public Class NewMasterService
         Dim MainQty As Double
         Dim AltQty As Double
         Dim SubQty As Double
-        Dim Amt As Integer
+        Dim Amt As Double
         Dim EnableBin As Boolean
         '----------
         Dim udtItemBinRef() As udtMasterOpnItemMCBin
