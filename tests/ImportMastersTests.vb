@@ -140,8 +140,11 @@ Public Class ImportMastersTests
     <Fact>
     Public Sub J4_ImportsEveryKindOfMaster()
         Import(Enumerable.Range(0, 13).ToArray())
-        ' Each source master once, under its parent, and nothing else but the bin of the material centre.
-        Assert.Equal({"Bank Accounts|Current Assets", "Cash-in-hand|Current Assets", "Current Assets|", "Duties & Taxes|", "Expenses (Indirect)|", "Purchase Accounts|", "Sales Accounts|", "Sundry Creditors|", "Sundry Debtors|Current Assets"}, Masters(1))
+        ' Each source master once, under its parent, and nothing else but the bin of the material centre; the party groups the
+        ' target holds from the start (116, 117) are used as they stand, not made again nor logged.
+        Assert.Equal({"Bank Accounts|Current Assets", "Cash-in-hand|Current Assets", "Current Assets|", "Duties & Taxes|", "Expenses (Indirect)|", "Purchase Accounts|", "Sales Accounts|", "Sundry Creditors|", "Sundry Debtors|"}, Masters(1))
+        Assert.Equal({"116|Sundry Creditors", "117|Sundry Debtors"}, Target1("Select Code, Name From Master1 Where Name Like 'Sundry%' Order By Code"))
+        Assert.DoesNotContain(Logged, Function(r) r.StartsWith("Account Group|Sundry"))
         Assert.Equal({"Alpha Traders|Sundry Debtors", "Beta Supplies|Sundry Creditors", "Cash|Cash-in-hand", "CGST|Duties & Taxes", "Freight Charges|Expenses (Indirect)", "IGST|Duties & Taxes", "Purchase|Purchase Accounts", "Rent|Expenses (Indirect)", "Sales|Sales Accounts", "SGST|Duties & Taxes", "State Bank|Bank Accounts"}, Masters(2))
         Assert.Equal({"Gadget|General Goods", "Widget|General Goods"}, Masters(6))
         Assert.Equal({"Main Store|Stores"}, Masters(11))
@@ -149,15 +152,17 @@ Public Class ImportMastersTests
         Assert.Equal(CInt(Kinds) + 2, CInt(Target1("Select Count(*) From Master1 Where MasterType<>21")(0)))    ' + the bin and the transport
         Assert.Empty(Target1("Select Name From Master1 Where MasterType<>21 Group By Name, MasterType Having Count(*) > 1"))
         ' Links are the target's codes: party's sale type, salesman and opening balance (debit negative), the item's units, tax
-        ' category and opening stock in Main Store's bin, the bill of material's produce and consumption, the tax rates.
+        ' category and opening stock (value with its paise) in Main Store's bin, the bill of material's produce and consumption,
+        ' the tax rates, and the parties' opening bills, as their groups are party groups.
         Assert.Equal({"GST Local Sale|Ravi Kumar|-5000|City Transport"}, Target1("Select S.Name, R.Name, A.V12, A.T16 From (Master1 A Inner Join Master1 S On S.Code=A.V5) Inner Join Master1 R On R.Code=A.V38 Where A.Name='Alpha Traders'"))
-        Assert.Equal({"Pcs|Box|GST 18%|Main Store|50|4000|Main Store"}, Target1("Select U.Name, A.Name, T.Name, C.Name, O.V1, O.V4, B.Name From Master1 I, Master1 U, Master1 A, Master1 T, MasterOpnItem O, Master1 C, MasterBinItem X, Master1 B Where I.Name='Widget' And U.Code=I.V1 And A.Code=I.V4 And T.Code=I.V40 And O.MasterCode1=I.Code And C.Code=O.MasterCode2 And X.MasterCode=I.Code And B.Code=X.MasterCode2"))
+        Assert.Equal({"Pcs|Box|GST 18%|Main Store|50|1962.5|Main Store|1962.5|1962.5"}, Target1("Select U.Name, A.Name, T.Name, C.Name, O.V1, O.V4, B.Name, X.V4, X.V6 From Master1 I, Master1 U, Master1 A, Master1 T, MasterOpnItem O, Master1 C, MasterBinItem X, Master1 B Where I.Name='Widget' And U.Code=I.V1 And A.Code=I.V4 And T.Code=I.V40 And O.MasterCode1=I.Code And C.Code=O.MasterCode2 And X.MasterCode=I.Code And B.Code=X.MasterCode2"))
         Assert.Equal({"Gadget|Widget|2|Pcs"}, Target1("Select P.Name, I.Name, B.Qty, U.Name From BomMaster B, Master1 P, Master1 I, Master1 U Where P.Code=B.ItemProduce And I.Code=B.MasterCode And U.Code=B.Unit"))
         Assert.Equal({"18|9|9"}, Target1("Select IGSTTax, CGSTTax, SGSTTax From TaxCateChangeTax"))
+        Assert.Equal({"Alpha Traders|OB-1|5000|1", "Beta Supplies|OB-2|-3000|2"}, Target1("Select M.Name, O.Refno, O.Amount, O.DC From MasterOpening O Inner Join Master1 M On M.Code=O.MasterCode Order By M.Name"))
         ' Each saved once in the log, parents made on the way under their own kind, and so in the summary.
         Assert.Equal(Logged.Count, Logged.Distinct().Count())
         Assert.All(Logged, Sub(r) Assert.EndsWith("|Saved", r))
-        Assert.Equal(34, Logged.Count)
+        Assert.Equal(32, Logged.Count)
         Assert.Contains("Account|11|11|0", Lists(0))
         Assert.Contains("Transport|1|1|0", Lists(0))
     End Sub
@@ -181,11 +186,11 @@ Public Class ImportMastersTests
         Source1("Update Master1 Set ParentGrp=999 Where Name='Rent'")
         Import({1}, Open:={2, 3})
         Dim Dashes As New String("-"c, 211)
-        Assert.Equal({"Master Name|Total Count|Imported|Failed", Dashes, "Account|11|10|1", "Account Group|9|9|0", "Purc. Type|1|1|0",
+        Assert.Equal({"Master Name|Total Count|Imported|Failed", Dashes, "Account|11|10|1", "Account Group|7|7|0", "Purc. Type|1|1|0",
                       "Sale Type|1|1|0", "Sales Man|1|1|0", "Transport|1|1|0", Dashes}, Lists(0))
         Assert.Equal({"Account|Status", Dashes, "Rent|Account Group Not Found", "Alpha Traders|Saved", "Beta Supplies|Saved", "Cash|Saved", "CGST|Saved",
                       "Freight Charges|Saved", "IGST|Saved", "Purchase|Saved", "Sales|Saved", "SGST|Saved", "State Bank|Saved", Dashes}, Lists(1))
-        Assert.Equal(12, Lists(2).Length)
+        Assert.Equal(10, Lists(2).Length)
         Assert.Equal({"Account Group|Status", Dashes, "Bank Accounts|Saved"}, Lists(2).Take(3))
         Assert.Equal({True, True}, Enabled)   ' the summary is enabled again after each detail list
     End Sub
@@ -207,19 +212,5 @@ Public Class ImportMastersTests
         Dim Dashes As New String("-"c, 211)
         Assert.Equal({"Voucher|Total Count|Imported|Failed", Dashes, "Receipt|1|1|0", "Sales|2|1|1", Dashes}, Lists(0))
         Assert.Equal({"Date  (Sales)|VchNo|Status", Dashes, "11-05-2024|2|Party Not Found", "10-05-2024|1|Voucher Save Successfully !", Dashes}, Lists(1))
-    End Sub
-
-    ''' <summary>
-    ''' A master the target already has is used, not made again nor logged: the sample's Sundry Debtors here stands as the
-    ''' target's own group 116, so Alpha Traders goes under it and, the group being a party group, takes its opening bill.
-    ''' </summary>
-    <Fact>
-    Public Sub AMasterTheTargetHasIsUsedNotDuplicated()
-        Target1("Insert Into Master1 (Code, MasterType, Name, PrintName, ParentGrp) Values (116, 1, 'Sundry Debtors', 'Sundry Debtors', 0)")
-        Import({0, 1})
-        Assert.Equal({"116"}, Target1("Select Code From Master1 Where Name='Sundry Debtors'"))
-        Assert.Equal("Alpha Traders|Sundry Debtors", Masters(2)(0))
-        Assert.DoesNotContain(Logged, Function(r) r.Contains("Sundry Debtors"))
-        Assert.Equal({"OB-1|5000|1"}, Target1("Select O.Refno, O.Amount, O.DC From MasterOpening O Inner Join Master1 M On M.Code=O.MasterCode Where M.Name='Alpha Traders'"))
     End Sub
 End Class

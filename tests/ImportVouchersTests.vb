@@ -59,6 +59,9 @@ Public Class ImportVouchersTests
         Return Rows
     End Function
 
+    ''' <summary>The target's bill references of its vouchers (MasterOpening rows with the voucher's VchCode).</summary>
+    Private Const BillRefs As String = "Select T.VchNo, M.Name, O.Method, O.Refno, O.Amount, O.DC From MasterOpening O, Master1 M, Tran1 T Where M.Code=O.MasterCode And T.VchCode=O.VchCode Order By T.Dated"
+
     ''' <summary>Only the ticked types dated within the range (both ends kept) land, with their amounts and signs.</summary>
     <Fact>
     Public Sub J5_ImportsTheChosenTypesWithinTheDates()
@@ -72,6 +75,8 @@ Public Class ImportVouchersTests
         ' Value1 above 0 in the source is a credit (V2, V3 positive), below 0 a debit (V1, V3 negative).
         Assert.Equal({"R-1 | Alpha Traders | 0 | 1280 | 1280", "R-1 | State Bank | 1280 | 0 | -1280", "J-1 | Rent | 5000 | 0 | -5000", "J-1 | Cash | 0 | 5000 | 5000"},
                      Target("Select T.VchNo, M.Name, T.V1, T.V2, T.V3 From Tran2 T, Master1 M Where M.Code=T.Mastercode1 Order By T.Dated, T.SrNo"))
+        ' The receipt's bill reference (against the sale's bill 1, a credit) lands, Alpha Traders being under the party group 117.
+        Assert.Equal({"R-1 | Alpha Traders | Adj. Ref. | 1 | -1280 | 2"}, Target(BillRefs))
     End Sub
 
     ''' <summary>Vouchers dated before the start or after the end stay out, on files and on the server alike.</summary>
@@ -97,6 +102,8 @@ Public Class ImportVouchersTests
         ' Twenty widgets at 80: 1600 before tax (V3), 1888 with it (V11), into stock (V1 positive).
         Assert.Equal({"P-1 | 1888 | Widget | Main Store | 20 | 1600 | 1888"},
                      Target("Select T1.VchNo, T1.Amount, I.Name, C.Name, T2.V1, T2.V3, T2.V11 From Tran1 T1, Tran2 T2, Master1 I, Master1 C Where T2.vchcode=T1.vchcode And I.Code=T2.Mastercode1 And C.Code=T2.Mastercode2"))
+        ' The supplier's new bill B-77, a credit, under the party group 116.
+        Assert.Equal({"P-1 | Beta Supplies | New Ref. | B-77 | -1888 | 2"}, Target(BillRefs))
     End Sub
 
     ''' <summary>The source's year 2025 keeps item-level material centres and the target does not: listed, nothing saved.</summary>

@@ -66,8 +66,9 @@ Public Module SampleData
 
     ''' <summary>
     ''' Makes a target company with GALRAZO's CreateCompDB in DataDir (registry HKCU\DollarERP\SetDataDir set to it,
-    ''' so DataDir must hold no company yet), then adds the company's year to CompanyInfo, the user TargetUser and
-    ''' the series 'Main' of the sample's voucher types. Returns the company folder (db.dds, db2024.dds).
+    ''' so DataDir must hold no company yet), then adds the company's year to CompanyInfo, the user TargetUser, the
+    ''' series 'Main' of the sample's voucher types and the built-in party groups 116 Sundry Creditors and 117 Sundry
+    ''' Debtors. Returns the company folder (db.dds, db2024.dds).
     ''' </summary>
     Public Function MakeTarget(ByVal DataDir As String) As String
         Directory.CreateDirectory(DataDir)
@@ -85,6 +86,9 @@ Public Module SampleData
         For i As Integer = 0 To VchTypes.Length - 1
             Cn.Execute("INSERT INTO Master1 (Code, MasterType, Name, PrintName, V1, V3) VALUES (" & 251 + i & ", 21, 'Main', 'Main', " & VchTypes(i) & ", 1)")
         Next
+        ' A company of the target holds its party groups from the start; IsDebtorCredtor knows them by these codes.
+        Cn.Execute("INSERT INTO Master1 (Code, MasterType, Name, PrintName) VALUES (116, 1, 'Sundry Creditors', 'Sundry Creditors')")
+        Cn.Execute("INSERT INTO Master1 (Code, MasterType, Name, PrintName) VALUES (117, 1, 'Sundry Debtors', 'Sundry Debtors')")
         Cn.Close()
         Return Folder
     End Function

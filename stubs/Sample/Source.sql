@@ -94,9 +94,9 @@ INSERT INTO y2024.MasterAddressInfo (MasterCode, Address1, Address2, PinCode, Em
 -- Opening balances (accounts: D1 this year, D4 last year, negative = debit; items: D1 value, D2 alternate and
 -- D3 main quantity) and item stock per material centre (Tran4: D1/D2 quantities, D3 value).
 CREATE TABLE y2024.Folio1 (MasterCode INTEGER, D1 DOUBLE DEFAULT 0, D2 DOUBLE DEFAULT 0, D3 DOUBLE DEFAULT 0, D4 DOUBLE DEFAULT 0);
-INSERT INTO y2024.Folio1 VALUES (203, -5000, 0, 0, -5000), (204, 3000, 0, 0, 3000), (201, -10000, 0, 0, 0), (501, 4000, 5, 50, 0);
+INSERT INTO y2024.Folio1 VALUES (203, -5000, 0, 0, -5000), (204, 3000, 0, 0, 3000), (201, -10000, 0, 0, 0), (501, 1962.50, 5, 50, 0);
 CREATE TABLE y2024.Tran4 (MasterCode1 INTEGER, MasterCode2 INTEGER, SrNo INTEGER, D1 DOUBLE DEFAULT 0, D2 DOUBLE DEFAULT 0, D3 DOUBLE DEFAULT 0);
-INSERT INTO y2024.Tran4 VALUES (501, 601, 1, 50, 5, 4000);
+INSERT INTO y2024.Tran4 VALUES (501, 601, 1, 50, 5, 1962.50);
 
 -- MasterSupport: tax rates (row dated up to 2000 the base rates D1 CGST, D8 SGST, D2 IGST; later rows dated
 -- rates), the bill of material's consumption (I1 2: CM1 item, D1 quantity, CM2 unit) and item stock levels
