@@ -125,15 +125,31 @@ Namespace ADODB
             Return Rs
         End Function
 
-        ' Runs the statement(s) after translation; a result set goes to Names/Rows. Returns the rows changed.
-        Friend Function Run(ByVal Sql As String, ByRef Names As String(), ByVal Rows As List(Of Object())) As Integer
+        ' Runs the statement(s) after translation, Values(k) standing for @pk; a result set goes to Names/Rows. Returns
+        ' the rows changed. Jet's [MS Access;…;DATABASE=<file>].table is that table of that file, attached meanwhile.
+        Friend Function Run(ByVal Sql As String, ByRef Names As String(), ByVal Rows As List(Of Object()), ParamArray Values As Object()) As Integer
             If Db Is Nothing Then Fail("The connection cannot be used to perform this operation. It is either closed or invalid in this context.", BadConn)
             If IsMaster Then Sql = Regex.Replace(Sql, "\b(master\s*\.\s*(dbo\s*)?\.?\s*)?(sys\s*\.\s*databases|sysdatabases)\b", "sysdatabases", RegexOptions.IgnoreCase)
+            Dim Ext = Regex.Match(Sql, "\[MS Access;[^\]]*?DATABASE=([^\]]*)\]\s*\.", RegexOptions.IgnoreCase)
+            If Ext.Success Then
+                Run("ATTACH DATABASE @p0 AS jetext", Nothing, Nothing, LocalPath(Ext.Groups(1).Value))
+                Try
+                    Return Run(Sql.Remove(Ext.Index, Ext.Length).Insert(Ext.Index, "jetext."), Names, Rows, Values)
+                Finally
+                    Run("DETACH DATABASE jetext", Nothing, Nothing)
+                End Try
+            End If
             Dim n = 0
             Try
                 For Each s In JetSql.Translate(Sql, IsServer)
                     Using Cmd = Db.CreateCommand()
                         Cmd.CommandText = s
+                        For k = 0 To Values.Length - 1  ' stored as the SQL sent stores them: dates as text, True as -1
+                            Dim v = Values(k)
+                            If TypeOf v Is Date Then v = CDate(v).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+                            If TypeOf v Is Boolean Then v = If(CBool(v), -1, 0)
+                            Cmd.Parameters.AddWithValue("@p" & k, v)
+                        Next
                         Using r = Cmd.ExecuteReader()
                             If r.FieldCount > 0 AndAlso Rows IsNot Nothing Then
                                 Names = Enumerable.Range(0, r.FieldCount).Select(Function(i) r.GetName(i)).ToArray()
