@@ -43,6 +43,24 @@ Public Class CompanyTests
     End Sub
 
     <Fact>
+    Public Sub G1_NextCompanyTakesTheFirstFreeCodeAndCopiesAnotherCompanysMasters()
+        Dim First = TargetCompany.Create(2024)
+        KP_DBFY_Conn.Execute("INSERT INTO Master1 ([Code],[MasterType],[Name]) VALUES (201,2,'Ravi Traders')")
+        KP_DBFY_Conn.Execute("INSERT INTO MasterMiscInfo ([Code],[Date1]) VALUES (201,#15-May-2024#)")
+        Dim Masters = Count("Master1", 1)
+        Dim Db As New CreateCompDB
+        Assert.True(Db.ACCDatabase("01/04/2025"))
+        Assert.Equal("COMP0002", Db.CompanyCode)
+        Db.CopyMasterFromAnotherDB(First & "\db2024.dds")
+        Assert.Equal(Masters, Count("Master1", 1))
+        Assert.Equal("Ravi Traders", C_EQ.RunSqlQueryReturn("select Name from Master1 where Code = 201").Fields(0).Value)
+        Assert.Equal(New Date(2024, 5, 15), C_EQ.RunSqlQueryReturn("select Date1 from MasterMiscInfo where Code = 201").Fields(0).Value)
+        IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetDirectoryName(First), "COMP0004"))
+        Assert.True(Db.ACCDatabase("01/04/2025"))
+        Assert.Equal("COMP0003", Db.CompanyCode)
+    End Sub
+
+    <Fact>
     Public Sub G3_ActiveDatase_OpensCompanyAndLoadsItsInfo()
         Dim Folder = TargetCompany.Create(2024)
         Dim Cs = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder & "\db"
