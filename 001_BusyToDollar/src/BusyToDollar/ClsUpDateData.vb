@@ -16,7 +16,7 @@ Public Class ClsUpDateData
     Public Sub ThrowData(P_ColumnName, P_DataValue)
         P_DataValue = Replace(P_DataValue, "'", "''")
         ColumnStr = ColumnStr & "," & P_ColumnName
-        DataStr = DataStr & ",'" & SStr(P_DataValue) & "'"
+        DataStr = DataStr & ",'" & P_DataValue & "'"
     End Sub
 
     Public Sub ThrowDate(P_ColumnName, P_DataValue)
