@@ -60,7 +60,7 @@ Public Class FrmErrorList
         ' A client-side cursor gives a real RecordCount, so the zero check below can be trusted.
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         Rs.Open(mq, MyAtConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-        If Rs.RecordCount = 0 Then Exit Sub
+        If Rs.RecordCount = 0 Then Rs.Close() : Exit Sub
 
         AddList1("Master Name", "Total Count", "Imported", "Failed")
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
@@ -70,6 +70,7 @@ Public Class FrmErrorList
         Loop
 
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
+        Rs.Close()
     End Sub
     Private Sub LoadType11()
         On Error Resume Next
@@ -77,9 +78,10 @@ Public Class FrmErrorList
         Dim mq As String
         Dim MasterName As String
 
-        ' The 40 matches the name column width written by AddList1, so this recovers the padded
-        ' group name from the selected row. Change both together.
-        MasterName = P_AdditionalText.Substring(0, 40)
+        ' AddList1 writes the padded name, then three 20-wide columns each after " | " (69
+        ' characters), so this recovers the padded group name from the selected row, even one
+        ' holding " | ". Change both together.
+        MasterName = P_AdditionalText.Substring(0, P_AdditionalText.Length - 69)
 
         ' Failures come first (RecType 1), then saved rows (RecType 2), each sorted by C2. Doubled
         ' quotes keep names containing an apostrophe inside the SQL literal.
@@ -90,7 +92,7 @@ Public Class FrmErrorList
 
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         Rs.Open(mq, MyAtConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-        If Rs.RecordCount = 0 Then Exit Sub
+        If Rs.RecordCount = 0 Then Rs.Close() : Exit Sub
 
         AddList11(MasterName, "Status")
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
@@ -100,6 +102,7 @@ Public Class FrmErrorList
         Loop
 
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
+        Rs.Close()
     End Sub
     Private Sub LoadType2()
         On Error Resume Next
@@ -112,7 +115,7 @@ Public Class FrmErrorList
 
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         Rs.Open(mq, MyAtConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-        If Rs.RecordCount = 0 Then Exit Sub
+        If Rs.RecordCount = 0 Then Rs.Close() : Exit Sub
 
         AddList1("Voucher", "Total Count", "Imported", "Failed")
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
@@ -122,6 +125,7 @@ Public Class FrmErrorList
         Loop
 
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
+        Rs.Close()
     End Sub
     Private Sub LoadType21()
         On Error Resume Next
@@ -129,9 +133,9 @@ Public Class FrmErrorList
         Dim mq As String
         Dim MasterName As String
 
-        ' The 40 matches the name column width in AddList1, because the selected row comes from a
-        ' type 2 list.
-        MasterName = P_AdditionalText.Substring(0, 40)
+        ' The 69 matches the three columns after the name in AddList1, because the selected row
+        ' comes from a type 2 list.
+        MasterName = P_AdditionalText.Substring(0, P_AdditionalText.Length - 69)
 
         ' Unsaved vouchers are listed before saved ones, each ordered by C2.
         mq = "Select  1 as RecType,  C2,C3,CStatus From DollarTBSummary   Where FormID='" & Replace(FormID, "'", "''") & "' and C1='" & Replace(MasterName, "'", "''") & "' and CStatus<>'Voucher Save Successfully !'"
@@ -141,7 +145,7 @@ Public Class FrmErrorList
 
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         Rs.Open(mq, MyAtConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-        If Rs.RecordCount = 0 Then Exit Sub
+        If Rs.RecordCount = 0 Then Rs.Close() : Exit Sub
 
         ' The group name is trimmed of its padding before it goes into the heading.
         AddList21("Date  (" & MasterName.Trim & ")", "VchNo", "Status")
@@ -152,6 +156,7 @@ Public Class FrmErrorList
         Loop
 
         Me.ListBox1.Items.Add("-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------")
+        Rs.Close()
     End Sub
     Private Sub AddList1(P_MastName As String, P_Total As String, P_Success As String, P_Failed As String)
         On Error Resume Next
@@ -161,9 +166,9 @@ Public Class FrmErrorList
         If P_Total = "" Then P_Total = Val(P_Success) + Val(P_Failed)
 
         Dim C1, C21, C22, C23 As String
-        ' LSet pads or cuts to a fixed width. With the Courier New font this keeps the " | "
+        ' LSet pads or cuts to a fixed width, and the name is padded but kept whole. With the Courier New font this keeps the " | "
         ' columns lined up.
-        C1 = LSet(P_MastName, 40)
+        C1 = P_MastName.PadRight(40)
         C21 = LSet(P_Total, 20)
         C22 = LSet(P_Success, 20)
         C23 = LSet(P_Failed, 20)
