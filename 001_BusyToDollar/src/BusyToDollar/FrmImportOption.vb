@@ -83,7 +83,7 @@ Public Class FrmImportOption
         ' A company chosen earlier in the session is shown again, so reopening the screen does not
         ' ask for it a second time.
         If Busy_Comp_Dets.IsLogin = True Then
-            DollarConn_ConnectionString = Busy_Comp_Dets.MainConnectionString
+            BusyConn_ConnectionString = Busy_Comp_Dets.MainConnectionString
             DollarDBConn_ConnectionString = Busy_Comp_Dets.DbConnectionString
             lblCompCode.Text = Busy_Comp_Dets.LoginCompanyCode
             lblCompName.Text = Busy_Comp_Dets.LoginCompanyName
@@ -125,7 +125,7 @@ Public Class FrmImportOption
             Busy_Comp_Dets.DbType = DbType
             Busy_Comp_Dets.IsLogin = True
             Busy_Comp_Dets.MainConnectionString = BusyConn_ConnectionString
-            Busy_Comp_Dets.FinYr = DollarFinYr
+            Busy_Comp_Dets.FinYr = FinYr
             Busy_Comp_Dets.LoginCompanyCode = lblCompCode.Text
             Busy_Comp_Dets.LoginCompanyName = lblCompName.Text
             Busy_Comp_Dets.LoginUserName = BusyUserName
