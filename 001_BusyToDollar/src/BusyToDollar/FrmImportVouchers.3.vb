@@ -14,6 +14,10 @@ Partial Public Class FrmImportVouchers
         Dim mRptMode As Integer
         Dim mErr As String = ""
         Dim C_AccVch As New GALRAZO.AccountingVoucherUDT
+        Dim RSVchOtherInfo As New ADODB.Recordset
+        Dim RSVch As New ADODB.Recordset
+        Dim RSAgnstRef As New ADODB.Recordset
+        Dim RSItemGST As New ADODB.Recordset
         Try
             ' Drops the first two characters of the series name before it is looked up by name, so
             ' "ABMain" becomes "Main". A name shorter than two characters gives Right a negative
@@ -91,7 +95,6 @@ Partial Public Class FrmImportVouchers
                 mVchData.GstNature = "Composition Expense"
             End If
 
-            Dim RSVchOtherInfo As New ADODB.Recordset
             Dim IsRowDefault As Integer = 0
             RSVchOtherInfo.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             RSVchOtherInfo.Open("Select * From VchOtherInfo  Where VchCode=" & RS.Fields("VchCode").Value.ToString, BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
@@ -147,7 +150,6 @@ Partial Public Class FrmImportVouchers
                 End If
             End If
             '================= Party Details ================================
-            Dim RSVch As New ADODB.Recordset
             RSVch.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             ' Party lines come from Tran2 rows with RecType 1 or 5, in SrNo order. The header
             ' party is taken from the first of these rows. If there are none, reading Fields at
@@ -219,7 +221,6 @@ Partial Public Class FrmImportVouchers
             End While
 
             '======================== Against Ref ===========================
-            Dim RSAgnstRef As New ADODB.Recordset
             Dim mAgRefSrNo As Integer = 0
             RSAgnstRef.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             ' BrkCode is the CM3 of the line's account in Master1. The ordering groups the
@@ -247,6 +248,7 @@ Partial Public Class FrmImportVouchers
                         End If
                         RsRF.Open("Select SrNo From Tran2 Where RecType=1  and MasterCode1=" & RSAgnstRef.Fields("MasterCode1").Value.ToString & " and   VchCode=" & RS.Fields("VchCode").Value.ToString & "      ", BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
                         mVchData.udtMasterOpnDetails(mAgRefSrNo).AccountRow = RsRF.Fields("SrNo").Value.ToString()
+                        RsRF.Close()
                     End If
                     ' Method 1 maps to New Ref. and 2 to Adj. Ref. Anything else, including an
                     ' empty value, maps to Append Ref.
@@ -297,7 +299,7 @@ Partial Public Class FrmImportVouchers
                     ' keep the source sign of Value1, so they have opposite signs.
                     mVchData.udtMasterOpnDetails(mAgRefSrNo).MiltiCurrAmt = mVchData.udtMasterOpnDetails(mAgRefSrNo).Amount
                     mVchData.udtMasterOpnDetails(mAgRefSrNo).RefGrp = C_MS.MasterName2Code("Default", 115)
-                    mVchData.udtMasterOpnDetails(mAgRefSrNo).Narration = RSAgnstRef.Fields("Narration").Value
+                    mVchData.udtMasterOpnDetails(mAgRefSrNo).Narration = RSAgnstRef.Fields("Narration").Value.ToString()
                     mVchData.udtMasterOpnDetails(mAgRefSrNo).MultiCurrSrno = 0
                     mVchData.udtMasterOpnDetails(mAgRefSrNo).DefaultAmtRS = RSAgnstRef.Fields("Value1").Value
                     mVchData.udtMasterOpnDetails(mAgRefSrNo).CurrencyCode = mVchData.CurrencyCode
@@ -327,7 +329,6 @@ Partial Public Class FrmImportVouchers
 
 
             '================= ITEM WISE GST SUMMARIZED VOUCHER ============================
-            Dim RSItemGST As New ADODB.Recordset
 
             RSItemGST.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             ' Only types 17 and 18 take the item-wise GST rows. If the query returns no rows, the
@@ -603,6 +604,11 @@ SkipbyItemWiseGSt4RCM:
             SaveErrorToErrorLogFile(CurrentRunningPosition, Trim(RS.Fields("VchNo").Value), Trim(RS.Fields("Date").Value), GetErrorDetails(Ex))
             SaveTextFile("Error", "Saving Error " & Ex.ToString)
             SaveLog(P_VchName, mVchData.VchDate, mVchData.VchNo, Ex.ToString)
+        Finally
+            If RSVchOtherInfo.State = ADODB.ObjectStateEnum.adStateOpen Then RSVchOtherInfo.Close()
+            If RSVch.State = ADODB.ObjectStateEnum.adStateOpen Then RSVch.Close()
+            If RSAgnstRef.State = ADODB.ObjectStateEnum.adStateOpen Then RSAgnstRef.Close()
+            If RSItemGST.State = ADODB.ObjectStateEnum.adStateOpen Then RSItemGST.Close()
         End Try
         Exit Sub
 ' Reached only through GoTo. It logs the same three entries as Catch, with mErr in place of the
