@@ -22,9 +22,10 @@ Partial Public Class FrmImportVouchers
 
 
     Private Function ConvertStrToDate(ByVal P_Str) As Date
-        On Error Resume Next
-        ' If CDate fails, On Error Resume Next skips the assignment, so Now is returned.
+        ' An empty or null date (none given in the source) gives the current date; a date that
+        ' CDate cannot read raises the error to the caller.
         Dim date1 As Date = Now
+        If Trim(P_Str & "") = "" Then Return date1
         date1 = CDate(P_Str)
         Return date1
     End Function
