@@ -36,6 +36,7 @@ Namespace BusyToDollar
             Dim SrNo As Integer
             Dim NewVchCode As Long
             Dim UdtRefRect As udtRecTypeID
+            Dim OpenRSList As New System.Collections.Generic.List(Of ADODB.Recordset)
             Try
                 ' VchType is an Integer converted from text. A non-numeric value throws, and the
                 ' Catch logs it.
@@ -83,6 +84,7 @@ Namespace BusyToDollar
 
                 Dim RS1 As ADODB.Recordset
                 RS1 = New ADODB.Recordset
+                OpenRSList.Add(RS1)
                 RS1.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 RS1.Open("Select * From Tran2  Where RecType In (2,7) and VchCode=" & CLng(RS.Fields("VchCode").Value) & " Order by Srno", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
 
@@ -257,6 +259,7 @@ Namespace BusyToDollar
 
                 Dim RS978 As ADODB.Recordset
                 RS978 = New ADODB.Recordset
+                OpenRSList.Add(RS978)
                 Dim TmpPad As Integer = 0
                 '''''''''''''''''''''''''''
                 RS978.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -290,6 +293,7 @@ Namespace BusyToDollar
 
                 Dim RS12 As ADODB.Recordset
                 RS12 = New ADODB.Recordset
+                OpenRSList.Add(RS12)
                 RS12.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 RS12.Open("Select * From BillingDet Where  VchCode=" & CLng(RS.Fields("VchCode").Value), BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
                 If RS12.RecordCount > 0 Then
@@ -431,6 +435,7 @@ Namespace BusyToDollar
                     'GST VALUES CODE
                     Dim RS23 As ADODB.Recordset
                     RS23 = New ADODB.Recordset
+                    OpenRSList.Add(RS23)
                     If RS23.State = 1 Then RS23.Close()
                     RS23.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     RS23.Open("Select   * From VchGStSumItemWise Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and ItemSrNo=" & VchGrid + 1, BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
@@ -476,6 +481,7 @@ Namespace BusyToDollar
 
                     Dim RS16 As ADODB.Recordset
                     RS16 = New ADODB.Recordset
+                    OpenRSList.Add(RS16)
                     If RS16.State = 1 Then RS16.Close()
                     RS16.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
@@ -550,6 +556,7 @@ A:
 
                     Dim RS180 As ADODB.Recordset
                     RS180 = New ADODB.Recordset
+                    OpenRSList.Add(RS180)
                     If RS180.State = 1 Then RS180.Close()
                     RS180.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Parameter rows belong to this line through VchItemSn, which equals the
@@ -617,6 +624,7 @@ A:
                     ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemBatchRef(0)
                     Dim RS7755 As ADODB.Recordset
                     RS7755 = New ADODB.Recordset
+                    OpenRSList.Add(RS7755)
                     If RS7755.State = 1 Then RS7755.Close()
                     RS7755.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Tran3 RecType 2 rows are the batches of this line, matched on ItemSrNo.
@@ -691,6 +699,7 @@ A:
 
                     Dim RS56 As ADODB.Recordset
                     RS56 = New ADODB.Recordset
+                    OpenRSList.Add(RS56)
                     If RS56.State = 1 Then RS56.Close()
                     RS56.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Serial numbers for this line are read in GridSN order.
@@ -733,6 +742,7 @@ A:
                         SrNo = SrNo + 1
                         RS56.MoveNext()
                     Loop
+                    RS23.Close() : RS16.Close() : RS180.Close() : RS7755.Close() : RS56.Close()
                     VchGrid = VchGrid + 1
                     RS1.MoveNext()
                 End While
@@ -804,8 +814,8 @@ A:
                     TrnVchHead.GridBSInfo(VchGrid).BSType = MstAddonInfo.Type
 
                     TrnVchHead.GridBSInfo(VchGrid).BSPerRs = MstAddonInfo.BSFedAs
-                    TrnVchHead.GridBSInfo(VchGrid).AccountPost = MstAddonInfo.SaleAccHeadPost
-                    TrnVchHead.GridBSInfo(VchGrid).AccountPartyPost = MstAddonInfo.SalePartyHeadPost
+                    TrnVchHead.GridBSInfo(VchGrid).AccountPost = SaleAdjustInAmt
+                    TrnVchHead.GridBSInfo(VchGrid).AccountPartyPost = SalePartyAdjustInAmt
                     TrnVchHead.GridBSInfo(VchGrid).BS_NonAffectiveNature = 1 '1 For Effective
 
                     VchGrid = VchGrid + 1
@@ -815,6 +825,7 @@ A:
 
                 Dim RS5682 As ADODB.Recordset
                 RS5682 = New ADODB.Recordset
+                OpenRSList.Add(RS5682)
                 RS5682.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 ' A PosDet row turns on settlement; without one, settlement is off. CDbl on a null
                 ' amount throws, and the Catch logs it.
@@ -847,8 +858,10 @@ A:
 
                 Dim RS2698 As ADODB.Recordset
                 RS2698 = New ADODB.Recordset
+                OpenRSList.Add(RS2698)
                 Dim RS582 As ADODB.Recordset
                 RS582 = New ADODB.Recordset
+                OpenRSList.Add(RS582)
                 Dim VchAcc As Integer = 0
                 Dim VchBillByAcc As Integer = 0
                 RS2698.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -968,7 +981,7 @@ A:
                                     ' Every reference row goes into the reference group named
                                     ' "Default".
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefGrp = C_MS.MasterName2Code("Default", 115, 0)
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Narration = RS582.Fields("Narration").Value
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Narration = RS582.Fields("Narration").Value.ToString()
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).AccountRow = 0
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).MultiCurrSrno = 0
                                     ' Unlike Amount, these two keep the sign of the source Value1.
@@ -997,9 +1010,9 @@ A:
                                 Loop
                             End If
                             '*****************************************'
+                            VchAcc = VchAcc + 1
                         End If
                         '*****************************************'
-                        VchAcc = VchAcc + 1
                     End If
 NXTCode:
                     RS2698.MoveNext()
@@ -1040,6 +1053,10 @@ NXTCode:
                 SaveErrorToErrorLogFile(CurrentRunningPosition, Trim(RS.Fields("VchNo").Value), Trim(RS.Fields("Date").Value), GetErrorDetails(ex), "")
                 SaveTextFile("Error", "Saving Error1 " & ex.ToString)
                 SaveLog(P_VchName, TrnVchHead.VchDate, TrnVchHead.Vchno, GetErrorDetails(ex))
+            Finally
+                For Each OpenedRS As ADODB.Recordset In OpenRSList
+                    If OpenedRS.State = 1 Then OpenedRS.Close()
+                Next
             End Try
             ' Keeps the Catch path from falling through into err_Path2 and logging the voucher
             ' twice.
