@@ -11,6 +11,7 @@ Partial Public Class FrmImportVouchers
         ' Because of Resume Next, a failed query or a missing row leaves the result at 0.
         RDollarMaster.Open("Select RefCode From MasterOpening Where    Ltrim(RefNo)='" & Replace(CStr(P_refNo), "'", "''") & "' and MasterCode=" & Val(P_MasterCode) & "", DollarConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         getRefCode = RDollarMaster.Fields("RefCode").Value.ToString
+        RDollarMaster.Close()
 
     End Function
     Private Function IsBillByBillEnable(ByVal P_MasterCode) As Boolean
@@ -22,6 +23,7 @@ Partial Public Class FrmImportVouchers
         ' B1 text is converted to Boolean. A missing row or a failed conversion leaves the result
         ' False.
         IsBillByBillEnable = RDollarMaster.Fields("B1").Value.ToString
+        RDollarMaster.Close()
 
     End Function
     Private Sub SaveLog(ByVal VchType, ByVal StrDate, ByVal VoucherNo, ByVal Status)
@@ -62,7 +64,7 @@ Partial Public Class FrmImportVouchers
         If Len(Trim(DateString)) > 10 Then
         Else
             If CompInfo.NepaliCompany Then
-                RNepali = C_EQ.RunNepaliSqlQueryReturn("SELECT * FROM Nepalidate where RomanDate = #" & RomanDate & "#  ", 1)
+                RNepali = C_EQ.RunNepaliSqlQueryReturn("SELECT * FROM Nepalidate where RomanDate = #" & RomanDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "#  ", 1)
                 If RNepali.RecordCount > 0 Then
                     DollarDate = RNepali.Fields("NepaliDate").Value
                 Else
