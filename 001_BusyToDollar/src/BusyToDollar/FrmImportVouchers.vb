@@ -188,7 +188,9 @@ Partial Public Class FrmImportVouchers
         If e.KeyValue = Keys.CapsLock Then Exit Sub
         If e.KeyValue = Keys.Left Then Exit Sub
         If e.KeyValue = Keys.NumLock Then Exit Sub
+        If e.KeyValue = Keys.End Then Exit Sub
         If e.Alt = True Then Exit Sub
+        If e.Control = True Then Exit Sub
         ' With the caret at the start, the first real keystroke wipes the box, so a typed date
         ' replaces the old one instead of being inserted before it.
         If CType(sender, TextBox).SelectionStart = 0 And CType(sender, TextBox).Text.ToString.Length > 0 Then CType(sender, TextBox).Text = ""
