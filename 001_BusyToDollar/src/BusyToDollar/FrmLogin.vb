@@ -103,6 +103,7 @@ Public Class FrmLogin
         Dim g_CF_obj As Busy2110.CFixedInterface
         Dim g_OS_obj As Busy2110.COtherServices
         Dim BusyCompanyCode, uncode As String
+        Dim IsDbOpen As Boolean
 
         objBusyDataManager = New Busy2110.CDataManager
         objBusyCompany = New Busy2110.CCompany
@@ -123,12 +124,14 @@ Public Class FrmLogin
 
             objBusyDataManager.OpenCompCSDataBase(SoftwareAppPath, SelectedServer, LoginCompanyCode, txtUserName.Text, txtPassword.Text, Int(FinYr))
         End If
+        IsDbOpen = True
         BusyCompanyCode = ""
         uncode = ""
         objBusyCompany.Load(BusyCompanyCode, 0)
         uncode = objBusyDataManager.CompCode
 
         GenerateConfigFile(objBusyCompany, g_OS_obj, g_CF_obj)
+        IsDbOpen = False
         objBusyDataManager.CloseCompDataBase()
 
         If DbType = 1 Then
@@ -141,6 +144,7 @@ Public Class FrmLogin
 
 err1:
         MsgBox(Err.Description, MsgBoxStyle.Critical, "Login Error")
+        If IsDbOpen Then objBusyDataManager.CloseCompDataBase()
 
     End Function
     Private Sub GenerateConfigFile(ByVal g_CC, ByVal g_OS, ByVal G_fi)
@@ -166,6 +170,7 @@ err1:
             fs = File.CreateText(fpath)
             fs.WriteLine(ss)
         Else
+            MsgBox("Unable to replace " & fpath, MsgBoxStyle.Critical, "")
             fs = File.AppendText(fpath)
         End If
         fs.Close()
@@ -175,6 +180,7 @@ err1:
             Fs2 = File.CreateText(fpath2)
             Fs2.WriteLine(SS2)
         Else
+            MsgBox("Unable to replace " & fpath2, MsgBoxStyle.Critical, "")
             Fs2 = File.AppendText(fpath2)
         End If
         Fs2.Close()
@@ -257,6 +263,10 @@ err1:
         DollarConn_ConnectionString = "PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" + sConn_str
 
         conn.Open(DollarDBConn_ConnectionString)
+        If Err.Number <> 0 Then
+            LoginError = Err.Description
+            Return False
+        End If
         rs.Open("Select Name,Password From UserControl  Where Name='" & Replace(txtUserName.Text, "'", "''") & "' ", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         UserName = rs.Fields("Name").Value
@@ -299,6 +309,10 @@ err1:
         DollarConn_ConnectionString = "Provider = SQLOLEDB.1;Data Source=" & SQlServerName & ";" & "Initial Catalog= " & Temp & ";" & "User ID=" & SQLServerUser & ";" & "Password=" & SQLServerPWD & ";"
 
         conn.Open(DollarDBConn_ConnectionString)
+        If Err.Number <> 0 Then
+            LoginError = Err.Description
+            Return False
+        End If
         rs.Open("Select Name,Password From UserControl  Where Name='" & Replace(txtUserName.Text, "'", "''") & "' ", conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         UserName = rs.Fields("Name").Value
