@@ -64,13 +64,14 @@ Public Class FrmSelectedMaster
                              ADODB.LockTypeEnum.adLockBatchOptimistic)
             ' With no parent records, ListAGrp keeps its designer items "All Master" and "Selected
             ' Master".
-            If tmpRs.RecordCount = 0 Then Exit Sub
+            If tmpRs.RecordCount = 0 Then tmpRs.Close() : Exit Sub
             Me.ListAGrp.Items.Clear()
 
             Do While Not tmpRs.EOF
                 ListAGrp.Items.Add(tmpRs.Fields("Name").Value)
                 tmpRs.MoveNext()
             Loop
+            tmpRs.Close()
         End If
 
     End Sub
@@ -109,7 +110,7 @@ Public Class FrmSelectedMaster
         Me.ListView1.Items.Clear()
 
         ' With no records, ListView1 stays empty and hidden, so Ok stores just "-1".
-        If tmpRs.RecordCount = 0 Then Exit Sub
+        If tmpRs.RecordCount = 0 Then tmpRs.Close() : Exit Sub
 
         Me.ListView2.Visible = True
         Me.ListView1.Visible = False
@@ -127,6 +128,7 @@ Public Class FrmSelectedMaster
             Me.ListView1.Items.Add(sp)
             tmpRs.MoveNext()
         Loop
+        tmpRs.Close()
 
         Me.ListView2.Visible = False
         Me.ListView1.Visible = True
@@ -142,7 +144,7 @@ Public Class FrmSelectedMaster
         On Error Resume Next
         Dim i As Integer
 
-        For i = 0 To Me.ListView1.Items.Count
+        For i = 0 To Me.ListView1.Items.Count - 1
             Me.ListView1.Items.Item(i).Checked = Me.CheckBox1.Checked
         Next
 
@@ -164,7 +166,7 @@ Public Class FrmSelectedMaster
         SelectedMasterCodes = "-1"
         Dim i As Integer
 
-        For i = 0 To Me.ListView1.Items.Count
+        For i = 0 To Me.ListView1.Items.Count - 1
             If Me.ListView1.Items.Item(i).Checked Then _
                 SelectedMasterCodes = SelectedMasterCodes & "," & Me.ListView1.Items.Item(i).Tag
         Next
