@@ -24,8 +24,11 @@ Public Class OleDbConnection
     Public Sub Open()
         Conn.Open()
     End Sub
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Sub Close()
         If Conn.State = 1 Then Conn.Close()
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Close()
     End Sub
 
     ' Runs Sql, opening the connection for it and closing it again when it was closed, as the adapter does.

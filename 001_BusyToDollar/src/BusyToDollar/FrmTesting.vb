@@ -23,6 +23,7 @@ Public Class FrmTesting
             .SelectCommand = New OleDbCommand(strSQL, BConn)
             .Fill(DataSet)
         End With
+        BConn.Close()
 
         ' Fill creates table 0 even when the query returns no rows, so the label then shows zero.
         DataGridView1.DataSource = DataSet.Tables(0)
@@ -64,6 +65,7 @@ Public Class FrmTesting
             .SelectCommand = New OleDbCommand(strSQL, BConn)
             .Fill(DataSet)
         End With
+        BConn.Close()
 
         DataGridView1.DataSource = DataSet.Tables(0)
         Label1.Text = "Total Records : " & DataSet.Tables(0).Rows.Count
@@ -80,6 +82,7 @@ Public Class FrmTesting
         Exit Sub
 
 mylabel:
+        If BConn IsNot Nothing Then BConn.Close()
         MsgBox(Err.Description)
 
 
