@@ -74,11 +74,13 @@ Module MasterCreateModule
         RS.Open("Select * From Master1  Where   Code=" & P_MastCode & " and MasterType=" & P_MasterType, BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         If RS.RecordCount = 0 Then
             CreateMasterAuto = 0
+            RS.Close()
             Exit Function
         End If
         ' The dispatch uses the row's own MasterType, which equals P_MasterType because of the
         ' filter above.
         InitMasterUdt(RS("MasterType").Value, RS)
+        RS.Close()
         CreateMasterAuto = Last_Master_Created
 
     End Function
@@ -558,8 +560,8 @@ MoveNextMaterialProduced:
 
                 .SaleCompMarkup = P_RS.Fields("C5").Value
                 .PurCompMarkup = P_RS.Fields("C6").Value
-                If .SaleCompDis = "" Then
-                    .SaleCompDis = P_RS.Fields("D11").Value
+                If .SaleCompMarkup = "" Then
+                    .SaleCompMarkup = P_RS.Fields("D11").Value
                 End If
                 If .PurCompDis = "" Then
                     .PurCompDis = P_RS.Fields("D17").Value
@@ -576,6 +578,7 @@ MoveNextMaterialProduced:
                 If RS5.RecordCount > 0 Then
                     .PurSpcMarkup = C_MS.MasterName2Code(BusyMasterCode2Name(RS5("CM1").Value), 31)
                 End If
+                If RS5.State = ADODB.ObjectStateEnum.adStateOpen Then RS5.Close()
                 ' Source values 0, 1 and 2 map to 0, 1 and 3. Any other value leaves
                 ' SalePriceAppON at its default; the purchase side below works the same.
                 If P_RS.Fields("I7").Value = 0 Then
@@ -594,6 +597,7 @@ MoveNextMaterialProduced:
                     .PurPriceAppON = 3
                 End If
 
+                If RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
                 RS = New ADODB.Recordset
                 RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 ' Rows with I1 above 900 carry the minimum, maximum and reorder levels for each
@@ -655,8 +659,8 @@ MoveNextMaterialProduced:
                     ObjMaster.OpnItm(i).udtItemBinRef(j).Amount = ObjMaster.OpnItm(i).Amt
                     ObjMaster.OpnItm(i).udtItemBinRef(j).NetAmt = ObjMaster.OpnItm(i).Amt
 
-                    RS2 = New ADODB.Recordset
                     If RS2.State = ADODB.ObjectStateEnum.adStateOpen Then RS2.Close()
+                    RS2 = New ADODB.Recordset
                     RS2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Batch rows of the opening voucher (RecType 2, VchType 1) for this item and
                     ' this source centre.
@@ -710,8 +714,8 @@ MoveNextMaterialProduced:
                         RS2.MoveNext()
                     Loop
 
+                    If RS9 IsNot Nothing AndAlso RS9.State = ADODB.ObjectStateEnum.adStateOpen Then RS9.Close()
                     RS9 = New ADODB.Recordset
-                    If RS9.State = ADODB.ObjectStateEnum.adStateOpen Then RS9.Close()
                     RS9.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Serial numbers of the opening voucher for this item and this source centre.
                     RS9.Open("Select * From ItemSerialNo Where VchType=1 and ItemCode=" & P_RS.Fields("Code").Value & " and MCCode=" & RS4("MasterCode2").Value & "       ", BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
@@ -803,7 +807,12 @@ MoveNextMaterialProduced:
                     i = i + 1
                     RS4.MoveNext()
                 Loop
+                If RS8.State = ADODB.ObjectStateEnum.adStateOpen Then RS8.Close()
             End With
+            If RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
+            If RS2.State = ADODB.ObjectStateEnum.adStateOpen Then RS2.Close()
+            If RS4.State = ADODB.ObjectStateEnum.adStateOpen Then RS4.Close()
+            If RS9 IsNot Nothing AndAlso RS9.State = ADODB.ObjectStateEnum.adStateOpen Then RS9.Close()
 
             ' An item whose group or main unit could not be resolved is not saved. The reason goes
             ' to the log instead.
@@ -1065,6 +1074,7 @@ SaveLog:
             If ModifyExistingMaster = False Then
                 MCode = DollarMasterName2Code(P_RS.Fields("Name").Value, P_RS.Fields("MasterType").Value)
                 If MCode > 0 And MCode < 5000 Then
+                    If RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
                     Exit Sub
                 End If
             End If
@@ -1119,6 +1129,7 @@ SaveLog:
             Status = C_MC.SetTaxCategoryMaster(ObjMaster, DollarUserName)
             SaveLog("Tax Category", ObjMaster.Name, Status)
         End If
+        If RS.State = ADODB.ObjectStateEnum.adStateOpen Then RS.Close()
     End Sub
 
     ''' <summary>
@@ -1591,6 +1602,7 @@ SaveLog:
         For i = 1 To 999
             If P_GrpCode = 116 Or P_GrpCode = 117 Or P_GrpCode = 121 Then ''Customer Sunfry Creditors = 116
                 IsDebtorCredtor = True
+                If RS4.State = ADODB.ObjectStateEnum.adStateOpen Then RS4.Close()
                 Exit Function
             End If
             If RS4.State = ADODB.ObjectStateEnum.adStateOpen Then RS4.Close()
@@ -1598,6 +1610,7 @@ SaveLog:
             RS4.Open("Select ParentGrp From Master1  Where Code=" & P_GrpCode, DollarConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
             If RS4.RecordCount = 0 Then
                 IsDebtorCredtor = False
+                RS4.Close()
                 Exit Function
             Else
                 ' P_GrpCode is ByVal, so moving it up the chain leaves the caller's value as it
@@ -1605,6 +1618,7 @@ SaveLog:
                 P_GrpCode = RS4("ParentGrp").Value.ToString
             End If
         Next
+        If RS4.State = ADODB.ObjectStateEnum.adStateOpen Then RS4.Close()
     End Function
 
     ''' <summary>
