@@ -118,6 +118,7 @@ Module Publicvariables
         ' leaves the result unset.
         rsTmp.Open("Select Code From Master1  Where MasterType=" & CLng(MasterType) & " and Name='" & Replace(CStr(P_Name), "'", "''") & "'", DollarConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         DollarMasterName2Code = rsTmp.Fields("Code").Value
+        rsTmp.Close()
     End Function
 
     Public Function BusyMasterCode2Name(ByVal P_Code) As String
@@ -127,6 +128,7 @@ Module Publicvariables
         ' unset.
         rsTmp.Open("Select Name From Master1  Where Code=" & CLng(P_Code), BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         BusyMasterCode2Name = rsTmp.Fields("Name").Value
+        rsTmp.Close()
     End Function
 
     'This function is used to Save Error To Error Log File
