@@ -426,10 +426,10 @@ Module TranModule
                 vchmode.AdjRectypeID = RecTypeID_SaleOrd_OpenMode
 
                 'JOB WORK TRANSFER
-            Case CStr(5) & "Fixed ModeDirect"
+            Case CStr(JOB_WORK_TRANSFER) & "Fixed ModeDirect"
                 vchmode.newRectypeID = RecTypeID_JobWorkTransfer_FixMode
                 vchmode.AdjRectypeID = RecTypeID_JobWorkTransfer_FixMode
-            Case CStr(5) & "Fixed ModeAgainst Job Order"
+            Case CStr(JOB_WORK_TRANSFER) & "Fixed ModeAgainst Job Order"
                 vchmode.newRectypeID = RecTypeID_JobWorkTransfer_FixMode
                 vchmode.AdjRectypeID = RecTypeID_JobWorkTransfer_FixMode
                 'JOB CARD
@@ -536,7 +536,7 @@ Module TranModule
                 vchmode.newRectypeID = RecTypeID_PackList_FixedModeDirect
                 vchmode.AdjRectypeID = RecTypeID_PackList_FixedModeAgainstOpenWorkOrder
             Case CStr(39) & "Fixed ModeAgainst Job Work"
-                ' Type 39 has only this key. The new code is 59, apart from the job work transfer
+                ' This key covers type 39 against Job Work. The new code is 59, apart from the job work transfer
                 ' code 40, and it adjusts against 29.
                 vchmode.AdjRectypeID = RecTypeID_MRN_RecAfterJobWork
                 vchmode.newRectypeID = RecTypeID_JOBWORKTransFixedModeAgainstJobWork
