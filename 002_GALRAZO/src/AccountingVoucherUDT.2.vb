@@ -47,6 +47,7 @@ Partial Public Class AccountingVoucherUDT
             tmpTranHeader.V15 = CDbl(rsVch.Fields("v15").Value)
             rsVch.MoveNext()
         Loop
+        rsVch.Close()
 
         Dim rsTran2 As New ADODB.Recordset
         rsTran2.CursorLocation = CursorLocationEnum.adUseClient
@@ -108,6 +109,7 @@ Partial Public Class AccountingVoucherUDT
             c1 = c1 + 1
 
         Loop
+        rsTran2.Close()
 
         Dim rsVchOpn As New ADODB.Recordset
         rsVchOpn.CursorLocation = CursorLocationEnum.adUseClient
@@ -133,6 +135,7 @@ Partial Public Class AccountingVoucherUDT
             rsVchOpn.MoveNext()
             c1 = c1 + 1
         Loop
+        rsVchOpn.Close()
 
         Dim rsVchGST As New ADODB.Recordset
         rsVchGST.CursorLocation = CursorLocationEnum.adUseClient
@@ -151,6 +154,7 @@ Partial Public Class AccountingVoucherUDT
                 tmpTranHeader.RegB2B(c1).PurInvNo = rsVchGST.Fields("RefNo").Value
                 tmpTranHeader.RegB2B(c1).PurInvDate = rsVchGST.Fields("Dated").Value
                 tmpTranHeader.RegB2B(c1).HSNCode = rsVchGST.Fields("HSNCode").Value
+                ' Unit keeps the unit code, as the import tool fills it; the save writes it back to CM2.
                 tmpTranHeader.RegB2B(c1).Unit = rsVchGST.Fields("CM2").Value
                 tmpTranHeader.RegB2B(c1).UnitCode = rsVchGST.Fields("Cm2").Value
                 tmpTranHeader.RegB2B(c1).Taxableamt = rsVchGST.Fields("TaxAmt").Value
@@ -212,6 +216,7 @@ Partial Public Class AccountingVoucherUDT
             Loop
 
         End If
+        rsVchGST.Close()
 
         ' Tax adjustments load the full GSTInfo record, including cess, additional cess,
         ' percentages and the total interest, penalty and late fee. Only the first matching row is
@@ -303,6 +308,7 @@ Partial Public Class AccountingVoucherUDT
                     End Select
                 End If
             End If
+            rsVchGSTInfo.Close()
         End If
 
         ' Payment vouchers load only the CGST, SGST and IGST tax, interest, penalty and late fee
@@ -395,6 +401,7 @@ Partial Public Class AccountingVoucherUDT
                 tmpTranHeader.GstPayment.LateFIGST = Format(rsVchGSTInfo.Fields("D13").Value, "0.00")
 
             End If
+            rsVchGSTInfo.Close()
         End If
 
         ' OFld gets 21 slots, 0 to 20. Only 0 to 19 are cleared here and filled below, so this
@@ -418,6 +425,7 @@ Partial Public Class AccountingVoucherUDT
             Next
             rsVchOfld.MoveNext()
         Loop
+        rsVchOfld.Close()
 
         On Error GoTo L1
 L1:
