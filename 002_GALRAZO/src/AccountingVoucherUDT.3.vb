@@ -72,8 +72,8 @@ Partial Public Class AccountingVoucherUDT
 
             .OFld = Nothing
             ' Each section sets its own On Error target to the label at the start of the next
-            ' section. A runtime error while copying one section abandons the rest of that
-            ' section. Rows already copied stay in place, and the next section still runs.
+            ' section. A runtime error while copying one section is raised again at that
+            ' label, so the voucher is not saved.
             On Error GoTo ErrGrid
             Dim Itemcnt As Integer
             ' A voucher with no body rows skips straight to the opening section and leaves
@@ -141,9 +141,10 @@ Partial Public Class AccountingVoucherUDT
                 .GridInfo(Itemcnt).NepaliDate = AccVch.UdtTranBodyDetails(Itemcnt).NepaliDate '11
                 .GridInfo(Itemcnt).NepaliFY = AccVch.UdtTranBodyDetails(Itemcnt).NepaliFY
             Next
-' Target for errors in the body section. The opening section starts here whether or not the body
-' copied in full.
+' Target for errors in the body section. An error raised in the body is passed on to the caller
+' here; otherwise the opening section starts here.
 ErrGrid:
+            If Err.Number <> 0 Then Throw Err.GetException()
             On Error GoTo ErrOpn
             'Opening {If Changed}
             If IsNothing(AccVch.udtMasterOpnDetails) = True Then GoTo ErrOpn
@@ -175,6 +176,7 @@ ErrGrid:
                 .OpnInfo(Itemcnt).CurrencyRate = AccVch.udtMasterOpnDetails(Itemcnt).CurrencyRate
             Next
 ErrOpn:
+            If Err.Number <> 0 Then Throw Err.GetException()
             On Error GoTo ErrAdv
             ' No advance receipt details means AdvReceipt stays Nothing.
             If IsNothing(AccVch.udtAdvReceiptDetails) = True Then GoTo ErrAdv
@@ -207,6 +209,7 @@ ErrOpn:
 
             Next
 ErrAdv:
+            If Err.Number <> 0 Then Throw Err.GetException()
 
             'GST Payment {Sp. Case}
 
@@ -321,6 +324,7 @@ ErrAdv:
                 .AccTDS(Itemcnt).NepaliFY = AccVch.NepaliFY
             Next
 ErrTDS:
+            If Err.Number <> 0 Then Throw Err.GetException()
             On Error GoTo ErrTcs
             'Tcs
             If IsNothing(AccVch.udtAccTCSDetails) = True Then GoTo ErrTcs
@@ -358,6 +362,7 @@ ErrTDS:
 
             Next
 ErrTcs:
+            If Err.Number <> 0 Then Throw Err.GetException()
             On Error GoTo ErrCC
             'Cost Center
             If IsNothing(AccVch.udtAccTranCostCenterDetails) = True Then GoTo ErrCC
@@ -374,6 +379,7 @@ ErrTcs:
                 .AccTranCostCenter(Itemcnt).Narration = AccVch.udtAccTranCostCenterDetails(Itemcnt).Narration
             Next
 ErrCC:
+            If Err.Number <> 0 Then Throw Err.GetException()
             On Error GoTo ErrGSTSum
             'GSt Summary
             If IsNothing(AccVch.udtAccGSTSummaryDetails) = True Then GoTo ErrGSTSum
@@ -428,6 +434,7 @@ ErrCC:
                 .AccGSTSummary(Itemcnt).OrgVchDate = AccVch.udtAccGSTSummaryDetails(Itemcnt).OrgVchDate
             Next
 ErrGSTSum:
+            If Err.Number <> 0 Then Throw Err.GetException()
             On Error GoTo ErrB2B
             ' No supplier invoice details means RegB2B stays Nothing.
             If IsNothing(AccVch.udtRegB2BDetails) = True Then GoTo ErrB2B
@@ -466,9 +473,10 @@ ErrGSTSum:
                 .RegB2B(Itemcnt).TypeOfDealer = AccVch.udtRegB2BDetails(Itemcnt).TypeOfDealer
 
             Next
-' Target for errors in the supplier invoice section. The other fields are copied after it in every
-' case.
+' Target for errors in the supplier invoice section. The other fields are copied after it when no
+' error was raised.
 ErrB2B:
+            If Err.Number <> 0 Then Throw Err.GetException()
 
 
             'Others
@@ -480,9 +488,9 @@ ErrB2B:
             Next
 
         End With
-        ' Runs after every section, including those that were skipped or stopped by an error.
-        ' The record saved can therefore lack rows from a section that failed partway.
-        SaveAllTransaction(TempTranDetails, Vchtype, CurrentUser, BooksFrom_Roman)
+        ' Runs after every section was copied or skipped without an error.
+        ' The save result is returned to the caller.
+        Return SaveAllTransaction(TempTranDetails, Vchtype, CurrentUser, BooksFrom_Roman)
     End Function
 
 End Class
