@@ -4,8 +4,8 @@ Partial Public Class AccountingVoucherUDT
     ''' Saves a whole voucher: the header in Tran1, the lines in Tran2, then each side table. Every
     ''' side table is cleared for this VchCode and rewritten, so the same call serves a new voucher
     ''' (VchCode 0) and an edit (VchCode set). MasterType replaces whatever VchType the caller put
-    ''' in Tran_HeadDetails. Returns True once the header row is confirmed; the results of later
-    ''' statements are not inspected.
+    ''' in Tran_HeadDetails. Returns True once the header row is confirmed, False when its insert
+    ''' fails ten times; the results of later statements are not inspected.
     ''' </summary>
     Public Function SaveAllTransaction(Tran_HeadDetails As TranHeaderDetails, ByVal MasterType As Long, ByVal CurrentUser As String, Optional ByRef BooksFrom_Roman As Date = Nothing) As Boolean
         Dim RVchCode As Long
@@ -36,7 +36,8 @@ Partial Public Class AccountingVoucherUDT
         Rvch_Rst.CursorLocation = CursorLocationEnum.adUseClient
         cnt = 0
         ' Header insert loop. It exits only when the read-back below finds the row with this
-        ' VchCode and this process's id. A failed insert or a missing row goes round again.
+        ' VchCode and this process's id. A failed insert or a missing row goes round again; after
+        ' ten failed inserts the save ends with False.
         Do While True
             ' Once this call has drawn a code, a retry discards it, so TranMaxCode is asked for a
             ' fresh one instead of reusing a code another save may have taken.
@@ -103,9 +104,12 @@ Partial Public Class AccountingVoucherUDT
             End If
             ErrChk = 0
             ' A non-zero ErrChk after the call is taken as a failed insert, and the loop starts
-            ' over.
+            ' over, so a code taken by another save meanwhile is drawn afresh; cnt counts the
+            ' failures.
             C_EQ.RunSqlQueryExecute(StrSQL, 1, ErrChk, "")
             If ErrChk <> 0 Then
+                cnt = cnt + 1
+                If cnt >= 10 Then Return False
                 Continue Do
             End If
             ' On a retry, the recordset from the previous pass is still open and is closed before
@@ -149,7 +153,7 @@ Partial Public Class AccountingVoucherUDT
                        " VALUES  ("
                 StrSQL = StrSQL & " " & Tran_HeadDetails.SeriesCode & "," & C_MS.getLongDate(Tran_HeadDetails.VchDate) & "," & Tran_HeadDetails.VchType & "," & Tran_HeadDetails.TranType & "," & Tran_HeadDetails.VchCode & "," & Tran_HeadDetails.GridInfo(i).SrNo & ",'" & Replace(Tran_HeadDetails.Vchno, "'", "''") & "'," & Tran_HeadDetails.GridInfo(i).Mastercode1 & " ," & Tran_HeadDetails.GridInfo(i).Mastercode2 & ",'" & Replace(Tran_HeadDetails.GridInfo(i).Narration, "'", "''") & "' "
                 StrSQL = StrSQL & " ," & Tran_HeadDetails.GridInfo(i).V1 & "," & Tran_HeadDetails.GridInfo(i).V2 & "," & Tran_HeadDetails.GridInfo(i).V3 & "," & Tran_HeadDetails.GridInfo(i).V4 & "," & Tran_HeadDetails.GridInfo(i).V5 & "," & Tran_HeadDetails.GridInfo(i).V6 & "," & Tran_HeadDetails.GridInfo(i).V7 & "," & Tran_HeadDetails.GridInfo(i).V8 & "," & Tran_HeadDetails.GridInfo(i).V9 & "," & Tran_HeadDetails.GridInfo(i).V10 & " "
-                StrSQL = StrSQL & " ," & Tran_HeadDetails.GridInfo(i).V11 & "," & Tran_HeadDetails.GridInfo(i).V12 & "," & Tran_HeadDetails.GridInfo(i).V13 & "," & Tran_HeadDetails.GridInfo(i).V14 & "," & Tran_HeadDetails.GridInfo(i).V15 & "," & Tran_HeadDetails.GridInfo(i).V16 & "," & Tran_HeadDetails.GridInfo(i).V17 & "," & Tran_HeadDetails.GridInfo(i).V18 & "," & Tran_HeadDetails.V19 & "," & Tran_HeadDetails.GridInfo(i).V20 & "," & Tran_HeadDetails.GridInfo(i).V21 & "," & Tran_HeadDetails.GridInfo(i).V22 & " "
+                StrSQL = StrSQL & " ," & Tran_HeadDetails.GridInfo(i).V11 & "," & Tran_HeadDetails.GridInfo(i).V12 & "," & Tran_HeadDetails.GridInfo(i).V13 & "," & Tran_HeadDetails.GridInfo(i).V14 & "," & Tran_HeadDetails.GridInfo(i).V15 & "," & Tran_HeadDetails.GridInfo(i).V16 & "," & Tran_HeadDetails.GridInfo(i).V17 & "," & Tran_HeadDetails.GridInfo(i).V18 & "," & Tran_HeadDetails.GridInfo(i).V19 & "," & Tran_HeadDetails.GridInfo(i).V20 & "," & Tran_HeadDetails.GridInfo(i).V21 & "," & Tran_HeadDetails.GridInfo(i).V22 & " "
                 StrSQL = StrSQL & " ," & Tran_HeadDetails.GridInfo(i).Saleman1 & "," & Tran_HeadDetails.GridInfo(i).Saleman2 & "," & Tran_HeadDetails.GridInfo(i).Saleman3 & " ," & Tran_HeadDetails.GridInfo(i).SalemanMode1 & "," & Tran_HeadDetails.GridInfo(i).SalemanMode2 & "," & Tran_HeadDetails.GridInfo(i).SalemanMode3 & "," & Tran_HeadDetails.GridInfo(i).SalemanPer1 & "," & Tran_HeadDetails.GridInfo(i).SalemanPer2 & "," & Tran_HeadDetails.GridInfo(i).SalemanPer3 & "," & Tran_HeadDetails.GridInfo(i).SalemanAmt1 & "," & Tran_HeadDetails.GridInfo(i).SalemanAmt2 & "," & Tran_HeadDetails.GridInfo(i).SalemanAmt3 & " ," & Tran_HeadDetails.GridInfo(i).SpcSalemanApplied1 & "," & Tran_HeadDetails.GridInfo(i).SpcSalemanApplied2 & "," & Tran_HeadDetails.GridInfo(i).SpcSalemanApplied3 & "," & Tran_HeadDetails.GridInfo(i).CurrencyCode & "," & Tran_HeadDetails.GridInfo(i).CurrencyRate & " "
                 ' ClrDated is always the voucher date. ClrVch goes through MasterYesNo2TrueFalse
                 ' before it is stored.
@@ -601,7 +605,7 @@ Partial Public Class AccountingVoucherUDT
                     StrSQL = StrSQL & " 0,0," & Tran_HeadDetails.AccGSTSummary(i).ActualAmt & "," & Tran_HeadDetails.AccGSTSummary(i).TaxAmt & "," & Tran_HeadDetails.AccGSTSummary(i).TaxRate & " ,''," & Tran_HeadDetails.AccGSTSummary(i).IGSTPer & ","
                     StrSQL = StrSQL & " " & Tran_HeadDetails.AccGSTSummary(i).CGSTPer & "," & Tran_HeadDetails.AccGSTSummary(i).SGSTPer & "," & Tran_HeadDetails.AccGSTSummary(i).IGSTAmt & " ," & Tran_HeadDetails.AccGSTSummary(i).CGSTAmt & ","
                     StrSQL = StrSQL & " " & Tran_HeadDetails.AccGSTSummary(i).SGSTAmt & "," & Tran_HeadDetails.AccGSTSummary(i).Surcharge & " ," & Tran_HeadDetails.AccGSTSummary(i).SurchargeAmt & "," & Tran_HeadDetails.AccGSTSummary(i).ACessRate & ","
-                    StrSQL = StrSQL & " " & Tran_HeadDetails.AccGSTSummary(i).ActualAmt & "," & Tran_HeadDetails.AccGSTSummary(i).RCMNature & "," & Tran_HeadDetails.AccGSTSummary(i).ITCIlligibility & "," & Tran_HeadDetails.AccGSTSummary(i).UnitCode & ","
+                    StrSQL = StrSQL & " " & Tran_HeadDetails.AccGSTSummary(i).ACessAmt & "," & Tran_HeadDetails.AccGSTSummary(i).RCMNature & "," & Tran_HeadDetails.AccGSTSummary(i).ITCIlligibility & "," & Tran_HeadDetails.AccGSTSummary(i).UnitCode & ","
                     StrSQL = StrSQL & " '" & Replace(Tran_HeadDetails.AccGSTSummary(i).OrgVchNo, "'", "''") & "'," & KP_DateQry(Tran_HeadDetails.AccGSTSummary(i).OrgVchDate, 0) & " "
                     StrSQL = StrSQL & " )"
                     C_EQ.RunSqlQueryExecute(StrSQL, 1, 0, "")
