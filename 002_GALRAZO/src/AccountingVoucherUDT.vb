@@ -25,8 +25,9 @@ Partial Public Class AccountingVoucherUDT
             IO.File.Delete(FileName)
         Next
 L0:
-        ' Any failure from here on jumps to L1, so the caller still gets the success string.
-        On Error GoTo L1
+        ' Any failure from here on jumps to L2, so the caller gets the error text.
+        On Error GoTo -1
+        On Error GoTo L2
         ' The name carries the process id, so each running instance gets its own temporary
         ' database name.
         C_DB.TmpDatabase("Tmp" & Process.GetCurrentProcess.Id)
