@@ -48,6 +48,9 @@ Partial Public Class CreateCompDB
             dbsdbfy.ActiveConnection.Close()
             dbsdbfy = Nothing
 
+            If KP_DBFY_Conn IsNot Nothing AndAlso KP_DBFY_Conn.State = ADODB.ObjectStateEnum.adStateOpen Then
+                KP_DBFY_Conn.Close()
+            End If
             KP_DBFY_Conn = New ADODB.Connection
 
             ' ADODB rejects a new ConnectionString while the connection is open, so an open one is
