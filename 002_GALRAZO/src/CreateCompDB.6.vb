@@ -739,18 +739,18 @@ Partial Public Class CreateCompDB
         strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_Out_MRP',5)"
         Save_Sql_Access_Table(strSql, 1)
 
-        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_In_ListPrice',6)"
+        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_Out_ListPrice',6)"
         Save_Sql_Access_Table(strSql, 1)
 
-        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_In_Discount',7)"
+        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_Out_Discount',7)"
         Save_Sql_Access_Table(strSql, 1)
 
-        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_In_Markup',8)"
+        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_Out_Markup',8)"
         Save_Sql_Access_Table(strSql, 1)
 
-        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_In_Price',9)"
+        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_Out_Price',9)"
         Save_Sql_Access_Table(strSql, 1)
-        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_In_Amount',10)"
+        strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',100,'GrdTag_S_Out_Amount',10)"
         Save_Sql_Access_Table(strSql, 1)
         strSql = " INSERT INTO ColumnConfig  ([Type],[Width],[TagName],[SrNo]) VALUES ('SerialNo_Out',200,'GrdTag_S_Out_Supplier',11)"
         Save_Sql_Access_Table(strSql, 1)
