@@ -294,7 +294,7 @@ Partial Public Class CreateCompDB
         Save_Sql_Access_Table(Qrstr, 1)
         Qrstr = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 117,'Optional_Field_12','GrdTag_Acc_OptFld12',1,2 )"
         Save_Sql_Access_Table(Qrstr, 1)
-        Qrstr = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 118,'Optional_Field_3','GrdTag_Acc_OptFld13',1,2 )"
+        Qrstr = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 118,'Optional_Field_13','GrdTag_Acc_OptFld13',1,2 )"
         Save_Sql_Access_Table(Qrstr, 1)
         Qrstr = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 119,'Optional_Field_14','GrdTag_Acc_OptFld14',1,2 )"
         Save_Sql_Access_Table(Qrstr, 1)
