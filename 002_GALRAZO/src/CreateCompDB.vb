@@ -50,17 +50,25 @@ Partial Public Class CreateCompDB
         ' From here on, errors do not raise; execution moves on to the next statement.
         On Error Resume Next
 
+        If KP_DBFY_Conn IsNot Nothing AndAlso KP_DBFY_Conn.State = ADODB.ObjectStateEnum.adStateOpen Then
+            KP_DBFY_Conn.Close()
+        End If
         KP_DBFY_Conn = New ADODB.Connection()
         KP_DBFY_Conn.ConnectionString = "driver={SQL Server};server=" & SetSQLServer & ";uid=" & SetSQLUser & ";pwd=" & SetSqlPassword & ";database=" & "master"
         KP_DBFY_Conn.Open()
 
         ' In LIKE, "_" matches any single character, so the filter is looser than the exact name
         ' compare in the loop.
-        sSQL = "select Name from   master.sys.databases where name like '%DollarCOMP%_db'"
+        sSQL = "select Name from   master.sys.databases where name like '%DollarCOMP%_db' order by Name"
         rs = KP_DBFY_Conn.Execute(sSQL)
+        If Err.Number <> 0 Then
+            Dim queryError As Exception = Err.GetException()
+            On Error GoTo 0
+            Throw queryError
+        End If
 
-        ' The walk stops at the first row whose name is not the expected next number, so the
-        ' result is the lowest free number only when rows arrive in ascending name order. Example:
+        ' The walk stops at the first row whose name is not the expected next number; the rows
+        ' arrive in ascending name order, so the result is the lowest free number. Example:
         ' rows DollarCOMP0001_db, DollarCOMP0002_db give DollarCOMP0003_db; no rows leaves
         ' DollarCOMP0001_db.
         Do While rs.EOF = False
