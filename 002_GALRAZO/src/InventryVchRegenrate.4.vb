@@ -80,7 +80,7 @@ Partial Public Class InventryVchRegenrate
             End If
             ' Type 8 lines numbered above 1000 that carry a mastercode2 take their net amount v11
             ' as their cost, unchanged.
-            C_EQ.RunSqlQueryExecute("update tran2 set v151 = v11 where vchtype = 8 and mastercode2 > 0 and srno > 1000", 1, 0, "")
+            C_EQ.RunSqlQueryExecute("update tran2 set v151 = v11 where vchtype = 8 and mastercode2 > 0 and srno > 1000 and vchcode = " & Vchcode & "", 1, 0, "")
         Else
             If KP_Model = "Acc_Model" Then
                 Rs = C_EQ.RunSqlQueryExecute("select  Round(netamt - (netamt * " & tmpCostingBinNetDisValue - ItemCostValue & ")/n2,2) as itemCosting,* from ( SELECT v11 as NetAmt,v82 as ItemDisStrature,v83 as ItemMarkStrature ,v43 as NetPriceAllUnit,v33 as DisAmt1,v34 as DisAmt2 ,v35 as DisAmt3 ,v36 as" & _
@@ -97,11 +97,14 @@ Partial Public Class InventryVchRegenrate
         Do While Rs.EOF = False
             If Not IsDBNull(Rs.Fields("itemCosting").Value) Then
                 ItemCostValue = CDbl(Rs.Fields("itemCosting").Value)
+            Else
+                ItemCostValue = 0
             End If
             ' Discount slabs marked AffectCostGoods = 0 are added back, because they were taken
             ' off NetAmt but must not lower cost. Only slab SrNo 1 to 5 map to DisAmt1..5, and
             ' other numbers are ignored. Example: a cost of 265 with DisAmt2 of 10 on such a slab
             ' gives 275.
+            If Rs1.State = 1 Then Rs1.Close()
             Rs1 = C_EQ.RunSqlQueryExecute("select  Srno  FROM  DisStructure where  MasterCode = " & Rs.Fields("ItemDisStrature").Value & " and AffectCostGoods = 0  order by SrNo", 1, 0, "")
             Do While Rs1.EOF = False
                 If Rs1.Fields("Srno").Value = 1 Then ItemCostValue = ItemCostValue + CDbl(Rs.Fields("DisAmt1").Value)
@@ -113,6 +116,7 @@ Partial Public Class InventryVchRegenrate
             Loop
             ' Markup slabs with AffectCostGoods = 0 are taken back out, mirroring the discount
             ' step.
+            If Rs1.State = 1 Then Rs1.Close()
             Rs1 = C_EQ.RunSqlQueryExecute("select  Srno  FROM  DisStructure where  MasterCode = " & Rs.Fields("ItemMarkStrature").Value & "  and AffectCostGoods = 0 order by SrNo", 1, 0, "")
             Do While Rs1.EOF = False
                 If Rs1.Fields("Srno").Value = 1 Then ItemCostValue = ItemCostValue - CDbl(Rs.Fields("Markamt1").Value)
@@ -152,10 +156,10 @@ Partial Public Class InventryVchRegenrate
             If Rs3.State = 1 Then Rs3.Close()
             Rs3 = C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
             ' The spread runs only when the voucher has rows in this table with a non-null v1
-            ' total, and only for lines whose NetAmt is not 0.
+            ' total, and only for lines whose NetAmt is not 0 and whose own totals are not both 0.
             If Not IsDBNull(Rs3.Fields(0).Value) Then
                 tmpVchAddChargesAdjAmtAdjustTotalCH = CDbl(Rs3.Fields(0).Value)
-                If Rs.Fields("NetAmt").Value <> 0 Then
+                If Rs.Fields("NetAmt").Value <> 0 And (tmpItemwiseTotalQty <> 0 Or tmpItemwiseBinetWeightTotalQty <> 0) Then
                     If tmpItemwiseTotalQty > 0 Then
                         ' Example: a cost of 300, a v3 total of 60, and a row with MainQty 2 and
                         ' v4 5 give 300/60*10 = 50.
@@ -166,8 +170,8 @@ Partial Public Class InventryVchRegenrate
                         Saved = "update ItemParameterDetails set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseTotalQty, 0) & " * (MainQty * v4) *-1 where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     Else
                         ' With a v3 total of 0, the split falls back to MainQty alone, divided by
-                        ' the MainQty total of the whole voucher rather than of this line.
-                        Saved = "update ItemParameterDetails set v5  = " & KP_DoubleValue(ItemCostValue / Rs3.Fields("sMainQty").Value, 0) & " * (MainQty )  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
+                        ' the MainQty total of this line.
+                        Saved = "update ItemParameterDetails set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseBinetWeightTotalQty, 0) & " * (MainQty )  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     End If
                     C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
                 End If
@@ -191,7 +195,7 @@ Partial Public Class InventryVchRegenrate
             tmpItemwiseTotalQty = 0
             tmpItemwiseBinetWeightTotalQty = 0
             ' The batch split follows the same rules as the parameter split, including the
-            ' voucher-wide fallback when the v3 total is 0.
+            ' line-wise fallback when the v3 total is 0.
             Saved = "select sum(v3), sum(MainQty) from BatchDetails where   vchcode = " & Vchcode & "  and ItemSrno = " & Rs.Fields("SrNo").Value
             If Rs3.State = 1 Then Rs3.Close()
             Rs3 = C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
@@ -202,13 +206,13 @@ Partial Public Class InventryVchRegenrate
             Rs3 = C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
             If Not IsDBNull(Rs3.Fields(0).Value) Then
                 tmpVchAddChargesAdjAmtAdjustTotalCH = CDbl(Rs3.Fields(0).Value)
-                If Rs.Fields("NetAmt").Value <> 0 Then
+                If Rs.Fields("NetAmt").Value <> 0 And (tmpItemwiseTotalQty <> 0 Or tmpItemwiseBinetWeightTotalQty <> 0) Then
                     If tmpItemwiseTotalQty > 0 Then
                         Saved = "update BatchDetails set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseTotalQty, 0) & " * (MainQty * v4)  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     ElseIf tmpItemwiseTotalQty < 0 Then
                         Saved = "update BatchDetails set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseTotalQty, 0) & " * (MainQty * v4) *-1  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     Else
-                        Saved = "update BatchDetails set v5  = " & KP_DoubleValue(ItemCostValue / Rs3.Fields("sMainQty").Value, 0) & " * (MainQty )  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
+                        Saved = "update BatchDetails set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseBinetWeightTotalQty, 0) & " * (MainQty )  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     End If
                     C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
                 End If
@@ -229,13 +233,13 @@ Partial Public Class InventryVchRegenrate
             Rs3 = C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
             If Not IsDBNull(Rs3.Fields(0).Value) Then
                 tmpVchAddChargesAdjAmtAdjustTotalCH = CDbl(Rs3.Fields(0).Value)
-                If Rs.Fields("NetAmt").Value <> 0 Then
+                If Rs.Fields("NetAmt").Value <> 0 And (tmpItemwiseTotalQty <> 0 Or tmpItemwiseBinetWeightTotalQty <> 0) Then
                     If tmpItemwiseTotalQty > 0 Then
                         Saved = "update ItemSerialNumer set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseTotalQty, 0) & " * (MainQty * v4)  where VchItemSN = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     ElseIf tmpItemwiseTotalQty < 0 Then
                         Saved = "update ItemSerialNumer set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseTotalQty, 0) & " * (MainQty * v4) *-1  where VchItemSN = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     Else
-                        ' Unlike the parameter and batch splits, a zero v3 total here divides by
+                        ' As in the parameter and batch splits, a zero v3 total here divides by
                         ' this line's own MainQty total. The price-wise split below does the same.
                         Saved = "update ItemSerialNumer set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseBinetWeightTotalQty, 0) & " * (MainQty )  where VchItemSN = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     End If
@@ -257,7 +261,7 @@ Partial Public Class InventryVchRegenrate
             Rs3 = C_EQ.RunSqlQueryExecute(Saved, 1, 0, "")
             If Not IsDBNull(Rs3.Fields(0).Value) Then
                 tmpVchAddChargesAdjAmtAdjustTotalCH = CDbl(Rs3.Fields(0).Value)
-                If Rs.Fields("NetAmt").Value <> 0 Then
+                If Rs.Fields("NetAmt").Value <> 0 And (tmpItemwiseTotalQty <> 0 Or tmpItemwiseBinetWeightTotalQty <> 0) Then
                     If tmpItemwiseTotalQty > 0 Then
                         Saved = "update ItemMRPWiseDetails set v5  = " & KP_DoubleValue(ItemCostValue / tmpItemwiseTotalQty, 0) & " * (MainQty * v4)  where ItemSrno = " & Rs.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     ElseIf tmpItemwiseTotalQty < 0 Then
@@ -271,5 +275,8 @@ Partial Public Class InventryVchRegenrate
             End If
             Rs.MoveNext()
         Loop
+        If Rs1.State = 1 Then Rs1.Close()
+        If Rs3.State = 1 Then Rs3.Close()
+        If Rs.State = 1 Then Rs.Close()
     End Sub
 End Class
