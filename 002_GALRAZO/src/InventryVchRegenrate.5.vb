@@ -114,7 +114,7 @@ Partial Public Class InventryVchRegenrate
             End If
             ' The lines above 1000 that the spread skips are costed here: type 8 rows with a
             ' mastercode2 take their own net amount v11 as their cost.
-            C_EQ.RunSqlQueryExecute("update tran2 set v151 = v11 where vchtype = 8 and mastercode2 > 0 and srno > 1000", 1, 0, "")
+            C_EQ.RunSqlQueryExecute("update tran2 set v151 = v11 where vchcode = " & Vchcode & " and vchtype = 8 and mastercode2 > 0 and srno > 1000", 1, 0, "")
         Else
             If KP_Model = "Acc_Model" Then
                 rst = C_EQ.RunSqlQueryExecute("select  Round(netamt - (netamt * " & tmpCostingBinNetDisValue - tmpAddExp & ")/n2,2) as itemCosting,* from ( SELECT v11 as NetAmt,v82 as ItemDisStrature,v83 as ItemMarkStrature ,v43 as NetPriceAllUnit,v33 as DisAmt1,v34 as DisAmt2 ,v35 as DisAmt3 ,v36 as DisAmt4,v37 as DisAmt5 ,v38 as Markamt1 ,v39 as Markamt2,v40 as Markamt3,v41 as Markamt4,v42 as Markamt5  , v144 as NotionalAmt  ,(SELECT iif(sum(v11)<>0,sum(v11),1)  from tran2 as t2  where  TranType = 1 and vchcode = " & Vchcode & ") as n2,SrNo from tran2 where TranType = 1 and vchcode = " & Vchcode & " ) as v", 1, 0, "")
@@ -125,6 +125,7 @@ Partial Public Class InventryVchRegenrate
 
         While Not rst.EOF
 
+            ItemAmtCosting = 0
             If Not IsDBNull(rst.Fields("itemCosting").Value) Then
                 ItemAmtCosting = rst.Fields("itemCosting").Value
             End If
@@ -155,6 +156,7 @@ Partial Public Class InventryVchRegenrate
                 End If
                 rstFld.MoveNext()
             End While
+            If rstFld.State = 1 Then rstFld.Close()
             ' Markups in slots with AffectCostGoods = 0 are taken out of the cost in the same way.
             rstFld1 = C_EQ.RunSqlQueryExecute("select  Srno  FROM  DisStructure where  MasterCode = " & rst.Fields("ItemMarkStrature").Value & "  and AffectCostGoods = 0 order by SrNo", 1, 0, "")
             While Not rstFld1.EOF
@@ -176,6 +178,7 @@ Partial Public Class InventryVchRegenrate
                 End If
                 rstFld1.MoveNext()
             End While
+            If rstFld1.State = 1 Then rstFld1.Close()
 
             ' Notional amount raises the cost only when the voucher series is set to let it affect
             ' cost, and a NULL amount is skipped.
@@ -215,7 +218,7 @@ Partial Public Class InventryVchRegenrate
             If Not IsDBNull(rstFld2.Fields(0).Value) Then
                 Costing = rstFld2.Fields(0).Value
                 ' Lines with a zero net amount leave their detail rows unchanged.
-                If rst.Fields("NetAmt").Value <> 0 Then
+                If rst.Fields("NetAmt").Value <> 0 And (TotNetAmount > 0 Or ISRN <> 0) Then
                     If TotNetAmount > 0 Then
                         ' The ratio is worked out in VB and each row's weight in SQL. Example:
                         ' cost 240 and v3 total 120, with a row of MainQty 2 and v4 15, gives 240
@@ -250,7 +253,7 @@ Partial Public Class InventryVchRegenrate
 
             If Not IsDBNull(rstFld2.Fields(0).Value) Then
                 Costing = rstFld2.Fields(0).Value
-                If rst.Fields("NetAmt").Value <> 0 Then
+                If rst.Fields("NetAmt").Value <> 0 And (TotNetAmount > 0 Or ISRN <> 0) Then
                     If TotNetAmount > 0 Then
                         mSql = "update BatchDetails set v5  = " & KP_DoubleValue((ItemAmtCosting / TotNetAmount), 0) & " * (MainQty * v4)  where ItemSrno = " & rst.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     Else
@@ -280,7 +283,7 @@ Partial Public Class InventryVchRegenrate
 
             If Not IsDBNull(rstFld2.Fields(0).Value) Then
                 Costing = rstFld2.Fields(0).Value
-                If rst.Fields("NetAmt").Value <> 0 Then
+                If rst.Fields("NetAmt").Value <> 0 And (TotNetAmount > 0 Or ISRN <> 0) Then
                     If TotNetAmount > 0 Then
                         mSql = "update ItemSerialNumer set v5  = " & KP_DoubleValue((ItemAmtCosting / TotNetAmount), 0) & " * (MainQty * v4)  where VchItemSN = " & rst.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     Else
@@ -309,7 +312,7 @@ Partial Public Class InventryVchRegenrate
 
             If Not IsDBNull(rstFld2.Fields(0).Value) Then
                 Costing = rstFld2.Fields(0).Value
-                If rst.Fields("NetAmt").Value <> 0 Then
+                If rst.Fields("NetAmt").Value <> 0 And (TotNetAmount > 0 Or ISRN <> 0) Then
                     If TotNetAmount > 0 Then
                         mSql = "update ItemMRPWiseDetails set v5  = " & KP_DoubleValue((ItemAmtCosting / TotNetAmount), 0) & " * (MainQty * v4)  where ItemSrno = " & rst.Fields("SrNo").Value & " and  vchcode = " & Vchcode & ""
                     Else
@@ -323,6 +326,9 @@ Partial Public Class InventryVchRegenrate
             rst.MoveNext()
 
         End While
+        If rst.State = 1 Then rst.Close()
+        If RstExp.State = 1 Then RstExp.Close()
+        If rstFld2.State = 1 Then rstFld2.Close()
 
     End Sub
 
