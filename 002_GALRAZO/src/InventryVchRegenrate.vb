@@ -85,6 +85,7 @@ Partial Public Class InventryVchRegenrate
             udtVchSalemanDetail.Mode2 = ConfAcctVij.udtAccountSalesManConfigDet.SMComMode
             udtVchSalemanDetail.Mode3 = ConfAcctVij.udtAccountSalesManConfigDet.SMComMode
         End If
+        If dataSet1.State = 1 Then dataSet1.Close()
         On Error GoTo 0
     End Function
 
@@ -111,6 +112,7 @@ Partial Public Class InventryVchRegenrate
 
             dataSet1.MoveNext()
         Loop
+        If dataSet1.State = 1 Then dataSet1.Close()
 
     End Sub
 
