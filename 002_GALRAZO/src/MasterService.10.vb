@@ -29,6 +29,7 @@ Partial Public Class MasterService
         Dim Other_Track_vchtype As String, Other_Track_vchtype1 As String
         Dim W_TDQTY As Double, TDQTY As Double, TOTPQTY As Double
         Dim TPQTY As Double, W_TDVALUE As Double
+        Try
 
         ' With no setting row, CostMethod stays 0. The item overrides it only when its b23 is -1.
         ' A method other than 0, 1, 2, 3 or 5 leaves Rate_Val at 0, so 0 is returned.
@@ -271,11 +272,10 @@ Partial Public Class MasterService
                     ' Only lines with ItemSrno below 1000 take part in the FIFO walk.
                     If rsDB1.Fields("ItemSrno").Value < 1000 Then
 
-                        ' A row that alone covers FIFO_qty ends the walk and returns that row's
-                        ' unit rate, e.g. v5 2400 over MainQty 20 gives 120. After the first
-                        ' partial row, FIFO_qty holds that row's own quantity, so later rows are
-                        ' tested against it.
-                        If CDbl(rsDB1.Fields("MainQty").Value) - FIFO_qty >= 0 Then
+                        ' Before any partial row, a row that alone covers FIFO_qty ends the walk
+                        ' and returns that row's unit rate, e.g. v5 2400 over MainQty 20 gives
+                        ' 120. After the first partial row, later rows go to the branches below.
+                        If FIFO_LOOP = 0 And CDbl(rsDB1.Fields("MainQty").Value) - FIFO_qty >= 0 Then
 
 
                             FIFO_Value = CDbl(rsDB1.Fields("v5").Value) / CDbl(rsDB1.Fields("MainQty").Value)
@@ -438,7 +438,11 @@ Partial Public Class MasterService
 
                         If rsDB1.Fields("vchtype").Value = 9 Or rsDB1.Fields("vchtype").Value = 3 Then
                             WAC_Value = WAC_Value
-                            WAC_Value = WAC_Value / WAC_Qty * W_TDQTY
+                            If WAC_Qty <> 0 Then
+                                WAC_Value = WAC_Value / WAC_Qty * W_TDQTY
+                            Else
+                                WAC_Value = Weighted_AVGCost * W_TDQTY
+                            End If
                         Else
                             WAC_Value = WAC_Value + TPQTY
                         End If
@@ -491,6 +495,10 @@ Partial Public Class MasterService
         Else
             ItemParamCosting = NumToWords.KPCurrencyFormat(0, 2)
         End If
+        Finally
+            If RsDB IsNot Nothing AndAlso RsDB.State = ObjectStateEnum.adStateOpen Then RsDB.Close()
+            If rsDB1 IsNot Nothing AndAlso rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
+        End Try
 
 
 
