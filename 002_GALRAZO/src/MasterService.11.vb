@@ -14,6 +14,7 @@ Partial Public Class MasterService
 
         tmpQry = "Select v1 FROM Configuration2 where masterCode = 6 and MasterType = 6"
         rsOpBal = New ADODB.Recordset
+        Try
         rsOpBal.CursorLocation = CursorLocationEnum.adUseClient
         If rsOpBal.State = ADODB.ObjectStateEnum.adStateOpen = True Then rsOpBal.Close()
         ' If Configuration2 has no row, CostFiFo stays 0, which selects the FIFO branch.
@@ -99,7 +100,7 @@ Partial Public Class MasterService
             rsOpBal.Open(tmpQry, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
             If rsOpBal.RecordCount > 0 Then
                 Do While rsOpBal.EOF = False
-                    If IsDBNull(rsOpBal.Fields("MQty").Value) = False Then
+                    If IsDBNull(rsOpBal.Fields("MQty").Value) = False AndAlso CDbl(rsOpBal.Fields("MQty").Value) <> 0 Then
                         MainCnvFact = CDbl(rsOpBal.Fields("MAmt").Value) / CDbl(rsOpBal.Fields("MQty").Value)
                     End If
                     rsOpBal.MoveNext()
@@ -286,6 +287,11 @@ Partial Public Class MasterService
                         ' shortfall moves on to the next lot.
                         If CurrQty > 0 Then
                             BalQty = 0
+                            If k >= ARQty.GetUpperBound(0) Then
+                                ReDim Preserve ARQty(k + 1000)
+                                ReDim Preserve ARPrice(k + 1000)
+                                ReDim Preserve ARAmt(k + 1000)
+                            End If
                             ARQty(k) = CurrQty
                             ARPrice(k) = curPrice
                             ARAmt(k) = CurrAmt
@@ -306,13 +312,13 @@ Partial Public Class MasterService
                 ExAmt1 = 0
                 CurrAmt = 0
                 PrevAmt = 0
-                For k = 0 To 999
+                For k = 0 To ARQty.GetUpperBound(0) - 1
                     ' The closing quantity is priced against the remaining lots in stored
                     ' order. After a whole lot is taken, exQty holds a negative remainder, so
                     ' it is negated before pricing. For example, closing 3 against a lot of 3
                     ' at 25 gives 75.
-                    If ARQty(k) - exQty < 0 Then
-                        exQty = ARQty(k) - exQty
+                    If ARQty(k) <> 0 AndAlso ARQty(k) - Math.Abs(exQty) < 0 Then
+                        exQty = ARQty(k) - Math.Abs(exQty)
                         ExAmt = ExAmt + ARAmt(k)
                         PrevAmt = ARPrice(k)
                     Else
@@ -401,7 +407,11 @@ Partial Public Class MasterService
                         ' is rescaled to the new quantity at the current average.
                         If rsOpBal.Fields("vchtype").Value = 9 Or rsOpBal.Fields("vchtype").Value = 3 Then
                             CurrAmt = CurrAmt
-                            CurrAmt = CurrAmt / CumTotAmt * CumTotQty
+                            If CumTotAmt <> 0 Then
+                                CurrAmt = CurrAmt / CumTotAmt * CumTotQty
+                            Else
+                                CurrAmt = CurrRate * CumTotQty
+                            End If
                         Else
                             ' For other receipts the line value is added. For example, opening
                             ' 10 valued at 200 plus 5 received for 150 gives 15 valued at 350.
@@ -441,6 +451,9 @@ Partial Public Class MasterService
             ItemCostingValueWithoutMC = NumToWords.KPCurrencyFormat(0, 2)
         End If
         Exit Function
+        Finally
+            If rsOpBal.State = ADODB.ObjectStateEnum.adStateOpen = True Then rsOpBal.Close()
+        End Try
     End Function
 
 End Class
