@@ -90,7 +90,7 @@ Partial Public Class MasterService
             KPRs.Open(sQry, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If KPRs.RecordCount > 0 Then
                 While KPRs.EOF = False
-                    If Not IsDBNull(KPRs.Fields("MQty").Value) Then vItmPrate = KPCurrencyFormat(CDbl(KPRs.Fields("MAmt").Value) / CDbl(KPRs.Fields("MQty").Value), StockValPrec)
+                    If Not IsDBNull(KPRs.Fields("MQty").Value) AndAlso Not KPRs.Fields("MQty").Value = 0 Then vItmPrate = KPCurrencyFormat(CDbl(KPRs.Fields("MAmt").Value) / CDbl(KPRs.Fields("MQty").Value), StockValPrec)
                     KPRs.MoveNext()
                 End While
             End If
@@ -229,7 +229,7 @@ Partial Public Class MasterService
             KPRs.Open(sQry, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Dim b As Integer
             b = 0
-            ' Clears the layer arrays before building. Only slots 0 to 999 are used.
+            ' Clears the layer arrays before building. More slots are added when needed.
             For b = 0 To 999
                 StkIn(b) = 0
                 StkRate(b) = 0
@@ -258,6 +258,11 @@ Partial Public Class MasterService
                         End If
                         If StkOut > 0 Then
                             ItmStkNegbal = 0
+                            If b >= UBound(StkIn) Then
+                                ReDim Preserve StkIn(b + 1)
+                                ReDim Preserve StkRate(b + 1)
+                                ReDim Preserve StkVal(b + 1)
+                            End If
                             StkIn(b) = StkOut
                             StkRate(b) = OutPRate
                             StkVal(b) = BalVal
@@ -277,14 +282,14 @@ Partial Public Class MasterService
                 OutVal = 0
                 StkOut = 0
                 b = 0
-                ' Layers are taken oldest first. When the first layer is smaller than the closing
-                ' quantity it is taken whole, and the rest is valued at the next layer's rate, or
+                ' Layers are taken oldest first. Each layer smaller than the remaining quantity is
+                ' taken whole, and the rest is valued at the next layer's rate, or
                 ' at the last taken rate when the next slot is empty. For example, closing 30 with
                 ' layers 10@5 and 20@6 gives 50 + 20*6 = 170. With no layers at all the value is
                 ' 0.
-                For b = 0 To 999
-                    If StkIn(b) - BalStk < 0 Then
-                        BalStk = StkIn(b) - BalStk
+                For b = 0 To UBound(StkIn)
+                    If StkIn(b) <> 0 And StkIn(b) - BalStk < 0 Then
+                        BalStk = BalStk - StkIn(b)
                         BalVal = BalVal + StkVal(b)
                         StkOut = StkRate(b)
                     Else
