@@ -30,11 +30,12 @@ Partial Public Class MasterService
                     I = 2
                     getDutiesAndTaxesAccountGrp = True
                 Else
-                    I = 2
-                    tempAccGrpCode = LocalRset.Fields("Code").Value
+                    I = 0
+                    tempAccGrpCode = LocalRset.Fields("ParentGrp").Value
                 End If
             End If
         Next
+        If LocalRset.State = 1 Then LocalRset.Close()
         Return getDutiesAndTaxesAccountGrp
     End Function
     Public Function CheckMRPRowCount(ItemMasterCode As Long, MCMasterCode As Long, BINMasterCode As Long,
@@ -73,12 +74,15 @@ Partial Public Class MasterService
         'Added on 11/22/2017 To Fetch MRP SP Details
         MySql2 = ""
         If vv Then
-            MySql2 = "select mrp,(select top 1 saleprice1 from itemmrpwisedetails as M where  MainQty > 0 and " & _
+            MySql2 = "select mrp,sum(mainqty) as mq,(select top 1 saleprice1 from itemmrpwisedetails as M where  MainQty > 0 and " & _
+                " M.itemcode=" & ItemMasterCode & " and M.mastercode1=" & MCMasterCode & " and M.bincode=" & BINMasterCode & " and " & _
                 " m.mrp = itemmrpwisedetails.mrp " & _
                 " order by M.vchcode desc ,M.Srno desc) as sp1 ,(select top 1 saleprice2 from itemmrpwisedetails as M where MainQty > 0 and " & _
+                " M.itemcode=" & ItemMasterCode & " and M.mastercode1=" & MCMasterCode & " and M.bincode=" & BINMasterCode & " and " & _
                 " m.mrp = itemmrpwisedetails.mrp " & _
                 " order by M.vchcode desc ,M.Srno desc) as sp2 ,(select top 1 saleprice3 from itemmrpwisedetails as M where " & _
                 " MainQty > 0 and " & _
+                " M.itemcode=" & ItemMasterCode & " and M.mastercode1=" & MCMasterCode & " and M.bincode=" & BINMasterCode & " and " & _
                 " m.mrp = itemmrpwisedetails.mrp " & _
                 " order by M.vchcode desc ,M.Srno desc) as sp3 " & _
                 " from itemmrpwisedetails where itemcode=" & ItemMasterCode & " and mastercode1= " & MCMasterCode & " and " & _
@@ -137,6 +141,7 @@ L0:
                 End If
             End If
         Next
+        If LocalRset.State = 1 Then LocalRset.Close()
         Return CheckSalePurGrp
     End Function
     Public Function getExpenseAccountGrp(ByVal tempAccGrpCode As Long) As Boolean
@@ -164,11 +169,12 @@ L0:
                     I = 2
                     getExpenseAccountGrp = True
                 Else
-                    I = 2
-                    tempAccGrpCode = LocalRset.Fields("Code").Value
+                    I = 0
+                    tempAccGrpCode = LocalRset.Fields("ParentGrp").Value
                 End If
             End If
         Next
+        If LocalRset.State = 1 Then LocalRset.Close()
         Return getExpenseAccountGrp
     End Function
 
@@ -197,11 +203,13 @@ L0:
                     I = 2
                     getPurExpAccGrp = True
                 Else
-                    I = 2
-                    tempAccGrpCode = LocalRset.Fields("Code").Value
+                    I = 0
+                    tempAccGrpCode = LocalRset.Fields("ParentGrp").Value
                 End If
             End If
+            LocalRset.Close()
         Next
+        If LocalRset.State = 1 Then LocalRset.Close()
         Return getPurExpAccGrp
     End Function
 
@@ -230,11 +238,13 @@ L0:
                     I = 2
                     getSaleIncomeAccGrp = True
                 Else
-                    I = 2
-                    tempAccGrpCode = LocalRset.Fields("Code").Value
+                    I = 0
+                    tempAccGrpCode = LocalRset.Fields("ParentGrp").Value
                 End If
             End If
+            LocalRset.Close()
         Next
+        If LocalRset.State = 1 Then LocalRset.Close()
         Return getSaleIncomeAccGrp
     End Function
 
@@ -302,7 +312,7 @@ L0:
         RSet.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
         MySql = "select serialno,(select sum(mainqty) from itemserialnumer as i where i.serialno=itemserialnumer.serialno) as m  from itemserialnumer where itemcode=" & ItemMasterCode & _
-            " and serialno='" & Replace(SerialNo, "'", "''") & "' and dated<=" & KP_DateQry(RepDate, 0) & " and SerialNo not in (" & RefCodeList & ") and  mainqty>0"
+            " and serialno='" & Replace(SerialNo, "'", "''") & "' and dated<=" & KP_DateQry(RepDate, 0) & IIf(RefCodeList = "", "", " and SerialNo not in (" & RefCodeList & ")") & " and  mainqty>0"
 
         If RSet.State = 1 Then RSet.Close()
         RSet.Open(MySql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -345,6 +355,7 @@ L0:
         Else
             IsInstrumentExist = False
         End If
+        RecAdo.Close()
 
     End Function
 
