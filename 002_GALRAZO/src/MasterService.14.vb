@@ -127,13 +127,16 @@ Partial Public Class MasterService
 
         If rsStkBal.RecordCount > 0 Then
             ' Only units whose names differ are shown. Equal alternate and sub names give a string
-            ' like "( Cur .Stock 10.00 U1 2.00 U2)". If main equals sub but not alternate, no
-            ' branch matches and the string is left unset.
+            ' like "( Cur .Stock 10.00 U1 2.00 U2)". If main equals sub but not alternate, the
+            ' main and alternate units are shown.
             If rsStkBal.Fields("Mainqty").Value = rsStkBal.Fields("Altqty").Value And rsStkBal.Fields("Mainqty").Value = rsStkBal.Fields("SubQty").Value Then
                 GetParameterStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_Balance.MainStkBalance, 2) & " " & rsStkBal.Fields("Mainqty").Value & ")"
 
-            ElseIf rsStkBal.Fields("Mainqty").Value <> rsStkBal.Fields("Altqty").Value And rsStkBal.Fields("Altqty").Value = rsStkBal.Fields("SubQty").Value Then
+            ElseIf rsStkBal.Fields("Altqty").Value = rsStkBal.Fields("SubQty").Value Or rsStkBal.Fields("Mainqty").Value = rsStkBal.Fields("SubQty").Value Then
                 GetParameterStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_Balance.MainStkBalance, 2) & " " & rsStkBal.Fields("Mainqty").Value & " " & FormatNumber(GetParameterStk_Balance.AltStkBalance, 2) & " " & rsStkBal.Fields("Altqty").Value & ")"
+
+            ElseIf rsStkBal.Fields("Mainqty").Value = rsStkBal.Fields("Altqty").Value Then
+                GetParameterStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_Balance.MainStkBalance, 2) & " " & rsStkBal.Fields("Mainqty").Value & " " & FormatNumber(GetParameterStk_Balance.SubStkBalance, 2) & " " & rsStkBal.Fields("SubQty").Value & ")"
 
             ElseIf rsStkBal.Fields("Mainqty").Value <> rsStkBal.Fields("Altqty").Value And rsStkBal.Fields("Mainqty").Value <> rsStkBal.Fields("SubQty").Value Then
                 GetParameterStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_Balance.MainStkBalance, 2) & " " & rsStkBal.Fields("Mainqty").Value & " " & FormatNumber(GetParameterStk_Balance.AltStkBalance, 2) & " " & rsStkBal.Fields("Altqty").Value & " " & FormatNumber(GetParameterStk_Balance.SubStkBalance, 2) & " " & rsStkBal.Fields("SubQty").Value & ")"
@@ -146,5 +149,6 @@ Partial Public Class MasterService
 
         Exit Function
 ErrPart:
+        If rsStkBal IsNot Nothing AndAlso rsStkBal.State = ADODB.ObjectStateEnum.adStateOpen Then rsStkBal.Close()
     End Function
 End Class
