@@ -71,13 +71,15 @@ Partial Public Class MasterService
         If rsParaStk.RecordCount > 0 Then
 
             ' Only distinct unit names are shown. If the main name equals the sub name but not the
-            ' alternate name, no branch matches and StkBalanceString is left unset.
+            ' alternate name, the main and alternate units are shown.
             If rsParaStk.Fields("Mainqty").Value = rsParaStk.Fields("Altqty").Value And rsParaStk.Fields("Mainqty").Value = rsParaStk.Fields("SubQty").Value Then
                 GetParameterStk_BalanceWoMCBin.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_BalanceWoMCBin.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("Mainqty").Value & ")"
-            ElseIf rsParaStk.Fields("Mainqty").Value <> rsParaStk.Fields("Altqty").Value And rsParaStk.Fields("Altqty").Value = rsParaStk.Fields("SubQty").Value Then
+            ElseIf rsParaStk.Fields("Altqty").Value = rsParaStk.Fields("SubQty").Value Or rsParaStk.Fields("Mainqty").Value = rsParaStk.Fields("SubQty").Value Then
                 ' For example, 12.5 in main unit Box and 150 in alternate unit Pcs gives "( Cur
                 ' .Stock 12.50 Box 150.00 Pcs)".
                 GetParameterStk_BalanceWoMCBin.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_BalanceWoMCBin.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("Mainqty").Value & " " & FormatNumber(GetParameterStk_BalanceWoMCBin.AltStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("Altqty").Value & ")"
+            ElseIf rsParaStk.Fields("Mainqty").Value = rsParaStk.Fields("Altqty").Value Then
+                GetParameterStk_BalanceWoMCBin.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_BalanceWoMCBin.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("Mainqty").Value & " " & FormatNumber(GetParameterStk_BalanceWoMCBin.SubStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("SubQty").Value & ")"
             ElseIf rsParaStk.Fields("Mainqty").Value <> rsParaStk.Fields("Altqty").Value And rsParaStk.Fields("Mainqty").Value <> rsParaStk.Fields("SubQty").Value Then
                 GetParameterStk_BalanceWoMCBin.StkBalanceString = "( Cur .Stock " & FormatNumber(GetParameterStk_BalanceWoMCBin.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("Mainqty").Value & " " & FormatNumber(GetParameterStk_BalanceWoMCBin.AltStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("Altqty").Value & " " & FormatNumber(GetParameterStk_BalanceWoMCBin.SubStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsParaStk.Fields("SubQty").Value & ")"
             End If
@@ -87,6 +89,7 @@ Partial Public Class MasterService
 
         rsParaStk.Close()
 ERR1:
+        If Not rsParaStk Is Nothing AndAlso rsParaStk.State = 1 Then rsParaStk.Close()
         Exit Function
     End Function
     ''' <summary>
@@ -141,12 +144,13 @@ ERR1:
 
         If rsBinStk.RecordCount > 0 Then
 
-            ' The display string follows the same unit-name rules as the parameter version,
-            ' including the case where no branch matches.
+            ' The display string follows the same unit-name rules as the parameter version.
             If rsBinStk.Fields("Mainqty").Value = rsBinStk.Fields("Altqty").Value And rsBinStk.Fields("Mainqty").Value = rsBinStk.Fields("SubQty").Value Then
                 GetBinStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetBinStk_Balance.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("Mainqty").Value & ")"
-            ElseIf rsBinStk.Fields("Mainqty").Value <> rsBinStk.Fields("Altqty").Value And rsBinStk.Fields("Altqty").Value = rsBinStk.Fields("SubQty").Value Then
+            ElseIf rsBinStk.Fields("Altqty").Value = rsBinStk.Fields("SubQty").Value Or rsBinStk.Fields("Mainqty").Value = rsBinStk.Fields("SubQty").Value Then
                 GetBinStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetBinStk_Balance.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("Mainqty").Value & " " & FormatNumber(GetBinStk_Balance.AltStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("Altqty").Value & ")"
+            ElseIf rsBinStk.Fields("Mainqty").Value = rsBinStk.Fields("Altqty").Value Then
+                GetBinStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetBinStk_Balance.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("Mainqty").Value & " " & FormatNumber(GetBinStk_Balance.SubStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("SubQty").Value & ")"
             ElseIf rsBinStk.Fields("Mainqty").Value <> rsBinStk.Fields("Altqty").Value And rsBinStk.Fields("Mainqty").Value <> rsBinStk.Fields("SubQty").Value Then
                 GetBinStk_Balance.StkBalanceString = "( Cur .Stock " & FormatNumber(GetBinStk_Balance.MainStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("Mainqty").Value & " " & FormatNumber(GetBinStk_Balance.AltStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("Altqty").Value & " " & FormatNumber(GetBinStk_Balance.SubStkBalance, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault) & " " & rsBinStk.Fields("SubQty").Value & ")"
             End If
@@ -155,6 +159,7 @@ ERR1:
 
         rsBinStk.Close()
 ERR1:
+        If Not rsBinStk Is Nothing AndAlso rsBinStk.State = 1 Then rsBinStk.Close()
         Exit Function
     End Function
 
