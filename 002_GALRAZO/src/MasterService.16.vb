@@ -19,14 +19,13 @@ Partial Public Class MasterService
         If Rec.State = 1 Then Rec.Close()
         Rec.Open(tmpsql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If Rec.RecordCount > 0 Then
-            ' Only ThreasHoldLimit is null-checked. The other three columns go through CDbl
-            ' directly, so a null in one of them raises an error and the fields not yet assigned
-            ' stay zero.
+            ' ThreasHoldLimit and each of the other three columns are null-checked. A null rate
+            ' column leaves only that rate at zero.
             If Not IsDBNull(Rec.Fields("ThreasHoldLimit").Value) Then
                 GetTDSTCSDetails.ThreasholdLimit = CDbl(Rec.Fields("ThreasHoldLimit").Value)
-                GetTDSTCSDetails.TDSWithPANPer = CDbl(Rec.Fields("TDSWithPAN").Value)
-                GetTDSTCSDetails.TDSWithoutPANPer = CDbl(Rec.Fields("TDSWithoutPAN").Value)
-                GetTDSTCSDetails.SurChargePer = CDbl(Rec.Fields("Surcharge").Value)
+                If Not IsDBNull(Rec.Fields("TDSWithPAN").Value) Then GetTDSTCSDetails.TDSWithPANPer = CDbl(Rec.Fields("TDSWithPAN").Value)
+                If Not IsDBNull(Rec.Fields("TDSWithoutPAN").Value) Then GetTDSTCSDetails.TDSWithoutPANPer = CDbl(Rec.Fields("TDSWithoutPAN").Value)
+                If Not IsDBNull(Rec.Fields("Surcharge").Value) Then GetTDSTCSDetails.SurChargePer = CDbl(Rec.Fields("Surcharge").Value)
             End If
         End If
         Rec.Close()
@@ -55,8 +54,8 @@ err_Renamed:
         ' by ", ".
         CashCodes = "111"
         CashCodes2 = "111" & " ,"
-        ' Walks at most 20 levels down the group tree. CashCodes is overwritten with each row's
-        ' code, so the next pass descends only from the last code read in this pass.
+        ' Walks at most 20 levels down the group tree. CashCodes collects every code read in
+        ' this pass, so the next pass descends from all of them.
         For I = 1 To 20
             rsMG = New ADODB.Recordset
             rsMG.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -64,8 +63,9 @@ err_Renamed:
             tmpSql = "select code from master1 where  mastertype=1 and parentgrp in(" & CashCodes & " )"
             rsMG.Open(tmpSql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If rsMG.RecordCount Then
+                CashCodes = "-1"
                 While rsMG.EOF = False
-                    CashCodes = rsMG.Fields("Code").Value
+                    CashCodes = CashCodes & ", " & rsMG.Fields("Code").Value
                     rsCcheck = New ADODB.Recordset
                     rsCcheck.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     If rsCcheck.State = 1 Then rsCcheck.Close()
@@ -76,10 +76,12 @@ err_Renamed:
                         CashCodes2 = CashCodes2 & rsCcheck.Fields("Code").Value & ", "
                         rsCcheck.MoveNext()
                     End While
+                    rsCcheck.Close()
                     CashCodes2 = CashCodes2 & rsMG.Fields("Code").Value & ", "
                     rsMG.MoveNext()
                 End While
             End If
+            rsMG.Close()
         Next I
         ' Closes the list after the trailing ", ", so the IN clause never ends in a comma.
         CashCodes2 = CashCodes2 & -1
@@ -91,7 +93,7 @@ err_Renamed:
         rsMG2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         If rsMG2.State = 1 Then rsMG2.Close()
         rsMG2.Open(TmpSql3, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-        If rsMG2.RecordCount > 0 Then CashBlance = rsMG2.Fields("v").Value
+        If rsMG2.RecordCount > 0 AndAlso Not IsDBNull(rsMG2.Fields("v").Value) Then CashBlance = rsMG2.Fields("v").Value
         ' One row per distinct transaction date on those accounts. Each date is tested against the
         ' running total up to and including it.
         TmpSql2 = "select dated from tran2 where mastercode1 in (select code from master1 where parentgrp in (" & CashCodes2 & ")) group by dated "
@@ -352,9 +354,9 @@ err_Renamed:
         Dim rsCheck As ADODB.Recordset
         Dim tmpSQL As String
 
-        ' The date inside the # delimiters comes from the Date-to-String conversion under the
-        ' current culture. The database must accept that form for the comparison to match.
-        tmpSQL = "Select [Date]  from CurrencyConver   where [date] = #" & tmpDate & "# "
+        ' The date inside the # delimiters is written month-first with the invariant culture,
+        ' the form the database reads for such literals.
+        tmpSQL = "Select [Date]  from CurrencyConver   where [date] = #" & tmpDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# "
         rsCheck = New ADODB.Recordset
         rsCheck.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         If rsCheck.State = 1 Then rsCheck.Close()
