@@ -23,7 +23,8 @@ Partial Public Class MasterService
         If rssxs.State = adStateOpen Then rssxs.Close()
         rssxs.Open(sql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
         ' When no row is found, 0 is returned and becomes the string "0".
-        If rssxs.RecordCount > 0 Then Return rssxs.Fields("T1").Value Else Return 0
+        If rssxs.RecordCount > 0 Then GetLongNarration3 = rssxs.Fields("T1").Value Else GetLongNarration3 = 0
+        rssxs.Close()
     End Function
 
     ''' <summary>
@@ -41,7 +42,8 @@ Partial Public Class MasterService
         End If
         If rssxs.State = adStateOpen Then rssxs.Close()
         rssxs.Open(sql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
-        If rssxs.RecordCount > 0 Then Return rssxs.Fields(0).Value Else Return 0
+        If rssxs.RecordCount > 0 Then GetLastSavedAct = rssxs.Fields(0).Value Else GetLastSavedAct = 0
+        rssxs.Close()
     End Function
 
     ''' <summary>
@@ -65,6 +67,7 @@ Partial Public Class MasterService
         For i = 1 To UBound(tmpSplitData)
             tmpName = tmpName & tmpSplitData(i) & "-"
         Next
+        If tmpName = "" Then Return MasterCode
         rss1.CursorLocation = adUseClient
         ' The text before the first "-" is matched as Alias and the rest, trailing "-" dropped, as
         ' Name. For example, "A1-Cash-Main" looks up alias "A1" with name "Cash-Main". Quotes are
@@ -73,6 +76,7 @@ Partial Public Class MasterService
         If rss1.State = adStateOpen Then rss1.Close()
         rss1.Open(tmpSelectQry, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
         If rss1.RecordCount > 0 Then MasterCode = rss1.Fields(0).Value
+        rss1.Close()
         Return MasterCode
     End Function
 
@@ -170,6 +174,7 @@ Partial Public Class MasterService
                     End If
                 End If
             End If
+            rsstr1.Close()
         Else
 
             ' Sets the shared financial-year label as a side effect. + binds before &, so the two
@@ -247,6 +252,7 @@ Partial Public Class MasterService
                     End If
                 End If
             End If
+            rssys.Close()
         End If
 
         Return NOVchFound
@@ -273,6 +279,7 @@ Partial Public Class MasterService
         If rsstr1.RecordCount > 0 Then
             NOVchFound = rsstr1.Fields(0).Value
         End If
+        rsstr1.Close()
 
         Return NOVchFound
     End Function
