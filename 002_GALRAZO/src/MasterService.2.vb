@@ -76,7 +76,7 @@ Partial Public Class MasterService
             KP_DBFY_Rs.Open(SQlText, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If KP_DBFY_Rs.RecordCount > 0 Then
                 While Not KP_DBFY_Rs.EOF
-                    If Not IsDBNull(KP_DBFY_Rs.Fields("MQty").Value) Then Rate = KP_DBFY_Rs.Fields("MAmt").Value / KP_DBFY_Rs.Fields("MQty").Value
+                    If Not IsDBNull(KP_DBFY_Rs.Fields("MQty").Value) AndAlso Not KP_DBFY_Rs.Fields("MQty").Value = 0 Then Rate = KP_DBFY_Rs.Fields("MAmt").Value / KP_DBFY_Rs.Fields("MQty").Value
                     KP_DBFY_Rs.MoveNext()
                 End While
             End If
@@ -152,7 +152,7 @@ Partial Public Class MasterService
                 While Not KP_DBFY_Rs.EOF
                     ' Col2 starts at 0, so the first row with a non-negative quantity sets the
                     ' rate as v4/v1 and ends the walk.
-                    If (KP_DBFY_Rs.Fields("v1").Value - Col2) >= 0 Then
+                    If (KP_DBFY_Rs.Fields("v1").Value - Col2) >= 0 AndAlso Not KP_DBFY_Rs.Fields("v1").Value = 0 Then
                         Col1 = (KP_DBFY_Rs.Fields("v4").Value / KP_DBFY_Rs.Fields("v1").Value)
                         Col8 = 0
                         GoTo JUMPOUT
@@ -240,7 +240,7 @@ JUMPOUT:
                     Else
                         If KP_DBFY_Rs.Fields("vchtype").Value = 9 Or KP_DBFY_Rs.Fields("vchtype").Value = 3 Then
                             CValue = CValue
-                            CValue = CValue / LastQty * CQty
+                            If Not LastQty = 0 Then CValue = CValue / LastQty * CQty Else CValue = AvgRate * CQty
                         Else
                             CValue = CValue + Value
                         End If
