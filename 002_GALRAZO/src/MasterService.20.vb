@@ -29,7 +29,7 @@ Partial Public Class MasterService
         ' When v3 is above zero, no number is generated and the caller's tmpVchNo is returned
         ' unchanged.
         If rst.Fields("v3").Value > 0 Then
-            Exit Function
+            GoTo L0
         End If
 
         ' v6 sets the span numbering restarts over: 0 is the voucher date only, 1 is that month
@@ -158,7 +158,7 @@ Partial Public Class MasterService
 
             If rst.Fields("VchYr").Value = 1 And rst.Fields("embyear").Value = 2 Then
                 GetVchNumber.AutoVchNo = rst.Fields("LastAutoVchNo").Value
-                GetVchNumber.VchNo = rst.Fields("Preffix").Value & tmpStartingNo & rst.Fields("Separtor").Value & UCase(Mid(Mid(Vchdate, 4, 2), 1, 3))
+                GetVchNumber.VchNo = rst.Fields("Preffix").Value & tmpStartingNo & rst.Fields("Separtor").Value & UCase(Mid(MonthName(Mid(Vchdate, 4, 2)), 1, 3))
             ElseIf rst.Fields("VchYr").Value = 1 And rst.Fields("embyear").Value = 1 Then
                 GetVchNumber.AutoVchNo = rst.Fields("LastAutoVchNo").Value
                 ' The month is taken from characters 4-5 of Vchdate, so "07" gives "JUL" and a
@@ -178,6 +178,7 @@ Partial Public Class MasterService
         End If
 
 L0:
+        If rst IsNot Nothing AndAlso rst.State = 1 Then rst.Close()
         Return GetVchNumber
     End Function
 
