@@ -155,6 +155,7 @@ Partial Public Class MasterService
             KP_DBFY_Conn.Execute("  UPDATE [Tran2] SET VchNo = '" & Replace(ReVchNumbering.VchNo, "'", "''") & "'  WHERE Vchcode =  " & VchCode)
             KP_DBFY_Conn.Execute("  UPDATE [GSTSummary] SET VchNo = '" & Replace(ReVchNumbering.VchNo, "'", "''") & "'  WHERE Vchcode =  " & VchCode)
         End If
+        If RSVchSet.State = 1 Then RSVchSet.Close()
 
     End Function
 
@@ -170,6 +171,7 @@ Partial Public Class MasterService
         If RSVchChk.RecordCount > 0 Then
             CheckVchExist = True
         End If
+        RSVchChk.Close()
     End Function
 
     Public Function GetCopiedVchInfo(ByVal VchCode As Long) As String
@@ -189,6 +191,7 @@ Partial Public Class MasterService
                 GetCopiedVchInfo = "Copy data from Voucher No.  - " & Trim(RSVchInfo.Fields("VchNo").Value) & ", Dated - " & Format(RSVchInfo.Fields("Dated").Value, "dd-MM-yyyy") & " ?"
             End If
         End If
+        RSVchInfo.Close()
     End Function
 
     Public Function GetCheckDuplicateGatePassDocNo(ByVal VchNo As String, Optional ByVal Vchcode As Long = 0) As String
@@ -208,6 +211,7 @@ Partial Public Class MasterService
             GetCheckDuplicateGatePassDocNo = "This Party Doc. No. : " & Trim(RSVchInfo.Fields("vchno").Value) & " , Dated : " & Format(RSVchInfo.Fields("dated").Value, "dd-MM-yyyy") & "  already exist. Do you want to Continue ?"
 
         End If
+        RSVchInfo.Close()
     End Function
 
     Public Function GetDuplicateVch(ByVal SelectVchSeriesCode As Long, ByRef VchNo As String, Optional ByRef DuplicateWarning As Integer = 0) As Boolean
@@ -228,6 +232,7 @@ Partial Public Class MasterService
             ' is left unchanged.
             DuplicateWarning = RSVchNo.Fields("WarnMsg").Value
         End If
+        If RSVchNo.State = 1 Then RSVchNo.Close()
     End Function
 
 End Class
