@@ -93,9 +93,9 @@ Partial Public Class MasterService
         rs.Open(Str1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, _
         ADODB.LockTypeEnum.adLockOptimistic, -1)
 
-        ' This replaces the value formatted above. So with no voucher in the series, the result is
-        ' today's date as dd-MM-yyyy, whatever the format options.
-        str = Now.ToString("dd'-'MM'-'yyyy")
+        ' This is used only when the format options matched none of the cases above. Then, with no
+        ' voucher in the series, the result is today's date as dd-MM-yyyy.
+        If str Is Nothing Then str = Now.ToString("dd'-'MM'-'yyyy")
         If rs.RecordCount > 0 Then
             If Not IsDBNull(rs(0).Value) Then
                 ' BooksFromDate is ByVal, so this assignment does not reach the caller. Unlike
