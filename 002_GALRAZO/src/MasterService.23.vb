@@ -13,6 +13,7 @@ Partial Public Class MasterService
                 GetSaleman2ExistInVch = True
             End If
         End If
+        rsTaxDB.Close()
     End Function
     Public Function GetSaleman3ExistInVch() As Boolean
         GetSaleman3ExistInVch = False
@@ -28,6 +29,7 @@ Partial Public Class MasterService
                 GetSaleman3ExistInVch = True
             End If
         End If
+        rsTaxDB.Close()
     End Function
     Public Function GetLastTransReportDate(ByVal BooksFromDate As Date) As String
         ' Default when tran1 has no rows or a null date. The string is dd-MM-yyyy, not a Date.
@@ -51,6 +53,7 @@ Partial Public Class MasterService
                 GetLastTransReportDate = Format(BooksFromDate, "dd-MM-yyyy")
             End If
         End If
+        rsTaxDB.Close()
     End Function
     Public Function GetGSTRefCode_Amount(ByVal Master_Code As Long, ByVal RefNo As String, Optional ByVal vchcode As Long = 0) As Double
         GetGSTRefCode_Amount = 0
@@ -70,6 +73,7 @@ Partial Public Class MasterService
                 GetGSTRefCode_Amount = CDbl(rsTaxDB.Fields("refAmount").Value)
             End If
         End If
+        rsTaxDB.Close()
     End Function
     Public Function GetAdjustment_RefCode(ByVal Master_Code As Long, ByVal RefNo As String) As Long
         GetAdjustment_RefCode = 0
@@ -85,5 +89,6 @@ Partial Public Class MasterService
             ' match the result is 0.
             GetAdjustment_RefCode = CLng(rsTaxDB.Fields("RefCode").Value)
         End If
+        rsTaxDB.Close()
     End Function
 End Class
