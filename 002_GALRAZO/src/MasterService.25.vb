@@ -60,13 +60,15 @@ Partial Public Class MasterService
             .Open("SELECT  (select name from master1 as m1 where m1.code = master1.v1) as Mainqty, (select name from master1 as m1 where m1.code = master1.v4) as Altqty, (select name from master1 as m1 where m1.code = master1.v8) as SubQty from master1 where code = " & ItemMasterCode, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If .RecordCount > 0 Then
                 ' The string names only the distinct units, in one, two or three parts. When main
-                ' equals sub but differs from alt, no branch matches and StkBalanceString is not
-                ' set. A main balance of 12.5 prints as 12.50.
+                ' equals sub but not alt, main and alt are shown; when main equals alt but not sub,
+                ' main and sub. A main balance of 12.5 prints as 12.50.
                 If .Fields("Mainqty").Value = .Fields("Altqty").Value And .Fields("Mainqty").Value = .Fields("SubQty").Value Then
                     u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & ")"
                 Else
-                    If .Fields("Mainqty").Value <> .Fields("Altqty").Value And .Fields("Altqty").Value = .Fields("SubQty").Value Then
+                    If .Fields("Altqty").Value = .Fields("SubQty").Value Or .Fields("Mainqty").Value = .Fields("SubQty").Value Then
                         u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(u.AltStkBalance, 2) & " " & .Fields("Altqty").Value & ")"
+                    ElseIf .Fields("Mainqty").Value = .Fields("Altqty").Value Then
+                        u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(u.SubStkBalance, 2) & " " & .Fields("SubQty").Value & ")"
                     Else
                         If .Fields("Mainqty").Value <> .Fields("Altqty").Value And .Fields("Mainqty").Value <> .Fields("SubQty").Value Then
                             u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(u.AltStkBalance, 2) & " " & .Fields("Altqty").Value & " " & FormatNumber(u.SubStkBalance, 2) & " " & .Fields("SubQty").Value & ")"
@@ -113,6 +115,7 @@ erl1:
                 GetStkBalance = StkRS.Fields("opnstockTotal").Value
             End If
         End If
+        StkRS.Close()
     End Function
 
     Public Function getBillByBillAccountGrp(ByVal tempAccGrpCode As Int64) As Boolean
@@ -156,6 +159,7 @@ erl1:
                 End If
             End If
         Next
+        If rs_tGrp.State = 1 Then rs_tGrp.Close()
 
         StrQchk = "SELECT * FROM Configuration2 where masterCode = 1 and MasterType = 1 "
         If rs_chkSet.State = 1 Then rs_chkSet.Close()
@@ -167,6 +171,7 @@ erl1:
                 getBillByBillAccountGrp = True
             End If
         End If
+        rs_chkSet.Close()
     End Function
 
     Public Function getCashBankAccountGrp(ByVal tempAccGrpCode As Int64) As Boolean
@@ -201,6 +206,7 @@ erl1:
                 End If
             End If
         Next
+        If rs_tGrp.State = 1 Then rs_tGrp.Close()
     End Function
 
     Public Function getCheckUnderBankGrp(ByVal tempAccCode As Int64) As Boolean
@@ -240,6 +246,7 @@ erl1:
                 End If
             End If
         Next
+        If rs_tGrp.State = 1 Then rs_tGrp.Close()
     End Function
 
     Public Function getCashInGrp(ByVal tempAccGrpCode As Int64) As Boolean
@@ -275,6 +282,7 @@ erl1:
                 End If
             End If
         Next
+        If rs_tGrp.State = 1 Then rs_tGrp.Close()
     End Function
 
     ''' <summary>
@@ -332,6 +340,7 @@ erl1:
                         strPreviousCode = strPreviousCode & ", " & rs_tGrp1.Fields("Code").Value
                         rs_tGrp1.MoveNext()
                     Loop
+                    rs_tGrp1.Close()
 
                     If Not strPreviousCode = "" Then
                         tempGrpName = tempGrpName & "," & strPreviousCode & "," & rs_tGrp.Fields("Code").Value
