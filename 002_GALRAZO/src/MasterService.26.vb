@@ -44,6 +44,8 @@ Partial Public Class MasterService
             End If
         End If
 
+        Rs.Close()
+
         GetAccountBalance = dTotAcctBal
 
     End Function
@@ -75,6 +77,7 @@ Partial Public Class MasterService
                 RS.MoveNext()
             Loop
         End If
+        RS.Close()
 
 
     End Function
