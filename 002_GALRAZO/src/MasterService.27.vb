@@ -33,6 +33,7 @@ Partial Public Class MasterService
         Dim IsTranWC As Boolean = False
         Dim isMixBSPL As Boolean
         Rs = New Recordset
+        Try
         ' A client-side cursor is needed so that RecordCount holds the real row count. Every
         ' "RecordCount > 0" check below depends on this.
         Rs.CursorLocation = CursorLocationEnum.adUseClient
@@ -53,7 +54,7 @@ Partial Public Class MasterService
             IsWnterCurf = Rs.Fields("v2").Value
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 2 " & sw.Elapsed.Milliseconds)
 
         Dim IsWCConfig As Boolean
@@ -65,7 +66,7 @@ Partial Public Class MasterService
             IsWCConfig = Rs.Fields("B2").Value
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 3 " & sw.Elapsed.Milliseconds)
 
 
@@ -77,7 +78,7 @@ Partial Public Class MasterService
             CountryName = Rs.Fields("CName").Value
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 4 " & sw.Elapsed.Milliseconds)
 
 
@@ -93,8 +94,8 @@ Partial Public Class MasterService
             Else
                 IsMultiCurAcc = 1
             End If
-            vGSTN = Rs.Fields("t10").Value
-            vITPAN = Rs.Fields("t12").Value
+            vGSTN = If(IsDBNull(Rs.Fields("t10").Value), "", CStr(Rs.Fields("t10").Value))
+            vITPAN = If(IsDBNull(Rs.Fields("t12").Value), "", CStr(Rs.Fields("t12").Value))
             ' IsAccGstBAS is set only for a non-null t12 that has non-blank content after
             ' trimming.
             If Not IsDBNull(Rs.Fields("t12").Value) Then
@@ -111,7 +112,7 @@ Partial Public Class MasterService
             End If
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 5 " & sw.Elapsed.Milliseconds)
 
         Dim AccBalText As String = ""
@@ -124,7 +125,7 @@ Partial Public Class MasterService
             AccBalText = "(GSTIN /UIN : " & vGSTN & " )"
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 6 " & sw.Elapsed.Milliseconds)
 
         ' For a defgrp 109 account, FYNo decides whether the opening v12 is included. "FY1"
@@ -196,7 +197,7 @@ Partial Public Class MasterService
 
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 7 " & sw.Elapsed.Milliseconds)
 
         If Rs.State = 1 Then Rs.Close()
@@ -209,7 +210,7 @@ Partial Public Class MasterService
             If Not IsDBNull(Rs.Fields("AccBalance").Value) Then GetAccountBal.AccountBalance = Rs.Fields("AccBalance").Value + GetAccountBal.AccountBalance
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 8 " & sw.Elapsed.Milliseconds)
 
 
@@ -277,7 +278,7 @@ Partial Public Class MasterService
             GetAccountBal.AccountCurrencyBalance = KPCurrencyFormat(GetAccountBal.AccountBalance, 2)
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 9 " & sw.Elapsed.Milliseconds)
 
         If IsWCConfig = True Then
@@ -363,7 +364,7 @@ Partial Public Class MasterService
                 End If
             End If
 
-            elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+            elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
             Debug.Print(elapsedTime & " GetAccountBal 10 " & sw.Elapsed.Milliseconds)
 
             If Rs.State = 1 Then Rs.Close()
@@ -374,7 +375,7 @@ Partial Public Class MasterService
                 If Not IsDBNull(Rs.Fields("PValue").Value) Then GetAccountBal.NetSaleBalance = KPCurrencyFormat(Rs.Fields("PValue").Value, 2)
             End If
 
-            elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+            elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
             Debug.Print(elapsedTime & " GetAccountBal 11 " & sw.Elapsed.Milliseconds)
 
 
@@ -448,7 +449,7 @@ Partial Public Class MasterService
             End If
 
 
-            elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+            elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
             Debug.Print(elapsedTime & " GetAccountBal 12 " & sw.Elapsed.Milliseconds)
 
 
@@ -461,7 +462,7 @@ Partial Public Class MasterService
             End If
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 13 " & sw.Elapsed.Milliseconds)
 
         Dim strCurName As String = ""
@@ -472,7 +473,7 @@ Partial Public Class MasterService
             strCurName = Rs.Fields("Name").Value
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 14 " & sw.Elapsed.Milliseconds)
 
         ' Sign rule for every figure shown: a negative value is printed negated with "Dr", and
@@ -534,9 +535,12 @@ Partial Public Class MasterService
             GetAccountBal.AccountBalanceString = GetAccountBal.AccountBalanceString & ")" & AccBalText & ""
         End If
 
-        elapsedTime = String.Format("{0}: {1} : {2}", ts.Hours, ts.Minutes, ts.Seconds)
+        elapsedTime = String.Format("{0}: {1} : {2}", sw.Elapsed.Hours, sw.Elapsed.Minutes, sw.Elapsed.Seconds)
         Debug.Print(elapsedTime & " GetAccountBal 15 " & sw.Elapsed.Milliseconds)
 
+        Finally
+            If Rs.State = 1 Then Rs.Close()
+        End Try
     End Function
    
 End Class
