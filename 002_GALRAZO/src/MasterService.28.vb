@@ -32,10 +32,12 @@ Partial Public Class MasterService
         End If
 
 
+        If ModTable1.State = 1 Then ModTable1.Close()
         Return val1
 
 PropErr:
         MsgBox(Err.Description)
+        If ModTable1 IsNot Nothing AndAlso ModTable1.State = 1 Then ModTable1.Close()
         Return val1
 
 
@@ -54,6 +56,7 @@ PropErr:
         If Rs.RecordCount > 0 Then
             val1 = CDbl(Rs.Fields("v2").Value)
         End If
+        If Rs.State = 1 Then Rs.Close()
         Return val1
     End Function
     Function getDateDDMM(ByRef KPDate As Date) As String
@@ -208,6 +211,7 @@ PropErr:
             Struct.AccountBalanceString = Struct.AccountBalanceString + ")"
         End If
 
+        If Brs.State = 1 Then Brs.Close()
         GetAccountGrpBal = Struct
     End Function
 
@@ -229,6 +233,7 @@ PropErr:
             Loop
         End If
 
+        If Rs2.State = 1 Then Rs2.Close()
         GetAccCode = GetAccCode + "-1"
 
     End Function
@@ -268,6 +273,7 @@ PropErr:
         End If
 
 
+        If rsReps.State = 1 Then rsReps.Close()
         GetVchItemMcCurrStk = TmpTotalBal
     End Function
     Public Function GetVchEmptyBin(ByVal BinCode As Long) As Double
@@ -286,6 +292,7 @@ PropErr:
                 TmpTotalBal = CDbl(ModTable.Fields("tmpTotal").Value)
             End If
         End If
+        If ModTable.State = 1 Then ModTable.Close()
         GetVchEmptyBin = TmpTotalBal
     End Function
     Public Function GetVchBinMcCurrStk(ByVal ItemMasterCode As Long, ByVal BinCode As Long, ByVal RepDate As Date, Optional ByVal TempVchcode As Long = 0) As udtBinMcCurrStock
@@ -343,6 +350,7 @@ PropErr:
                 StTmp.BinSubQty = CStr(ModTable.Fields("subQty").Value)
             End If
         End If
+        If ModTable.State = 1 Then ModTable.Close()
         GetVchBinMcCurrStk = StTmp
 
     End Function
@@ -391,6 +399,7 @@ PropErr:
                 Rs.MoveNext()
             Loop
         End If
+        If Rs.State = 1 Then Rs.Close()
         GetAccountGrpBalance = tmpTotalBal
 
     End Function
