@@ -22,6 +22,7 @@ Partial Public Class MasterService
             End If
 
         End If
+        rs.Close()
     End Function
     Public Function GetLongNarration1(ByVal MasterVchType As Integer) As String
         GetLongNarration1 = ""
@@ -40,6 +41,7 @@ Partial Public Class MasterService
             End If
 
         End If
+        rs.Close()
     End Function
     Public Function GetLongNarration2(ByVal MasterVchType As Integer) As String
         GetLongNarration2 = ""
@@ -58,6 +60,7 @@ Partial Public Class MasterService
             End If
 
         End If
+        rs.Close()
     End Function
     Public Function GetGatePassItemDescription(ByVal MasterVchType As Integer) As String
         GetGatePassItemDescription = ""
@@ -78,6 +81,7 @@ Partial Public Class MasterService
             End If
 
         End If
+        rs.Close()
     End Function
     Public Function GetVchNo_Type(ByVal Master_Code As Long) As Integer
         GetVchNo_Type = 0
@@ -88,9 +92,10 @@ Partial Public Class MasterService
         If rs.State = 1 Then rs.Close()
         rs.Open(temp, GlobalConntion.KP_DBFY_Conn, 1, 3)
         If rs.RecordCount > 0 Then
-            GetVchNo_Type = rs.Fields(0).Value
+            If Not IsDBNull(rs.Fields(0).Value) Then GetVchNo_Type = rs.Fields(0).Value
 
         End If
+        rs.Close()
     End Function
     Public Function Vchtype2ShortName(ByVal Vchtype_Code As Long) As String
         Dim rs As New ADODB.Recordset
@@ -107,8 +112,9 @@ Partial Public Class MasterService
             If rs.State = 1 Then rs.Close()
             rs.Open(temp, GlobalConntion.KP_DBFY_Conn, 1, 3)
             If rs.RecordCount > 0 Then
-                Vchtype2ShortName = rs.Fields(0).Value
+                If Not IsDBNull(rs.Fields(0).Value) Then Vchtype2ShortName = rs.Fields(0).Value
             End If
+            rs.Close()
         End If
     End Function
     Public Function Vchtype2LongName(ByVal Vchtype_Code As Long) As String
@@ -125,6 +131,7 @@ Partial Public Class MasterService
             If rs.RecordCount > 0 Then
                 Vchtype2LongName = rs.Fields(0).Value
             End If
+            rs.Close()
         End If
     End Function
     Public Function MasterPrintFld2DefaultValue(ByVal MasterName As String) As String
@@ -140,8 +147,9 @@ Partial Public Class MasterService
         rs.Open(temp, GlobalConntion.KP_DBFY_Conn, 2, 3)
         If rs.RecordCount > 0 Then
             ' A stored DefaultValue replaces the fallback.
-            tmpStr = rs.Fields(0).Value
+            If Not IsDBNull(rs.Fields(0).Value) Then tmpStr = rs.Fields(0).Value
         End If
+        rs.Close()
         MasterPrintFld2DefaultValue = tmpStr
     End Function
     Public Function GetAccOpnBal(ByVal MasterCode As Long) As Double
