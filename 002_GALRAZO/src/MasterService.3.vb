@@ -65,6 +65,7 @@ Partial Public Class MasterService
                 rsTable.MoveNext()
             Loop
         End If
+        If rsTable.State = 1 Then rsTable.Close()
 
     End Function
 
