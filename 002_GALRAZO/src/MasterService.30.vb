@@ -104,6 +104,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MultiItemAlias2Code = Res
         Exit Function
     End Function
@@ -293,6 +294,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MasterNameAlias2Name = Res
         Exit Function
     End Function
@@ -322,6 +324,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MasterSRNo2ItemName = Res
         Exit Function
     End Function
@@ -348,6 +351,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MasterBCN2ItemName = Res
         Exit Function
     End Function
@@ -376,6 +380,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MasterBatch2ItemName = Res
         Exit Function
     End Function
@@ -407,6 +412,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MasterAlias2Name = Res
         Exit Function
     End Function
@@ -428,6 +434,7 @@ Partial Public Class MasterService
         If Rs1.RecordCount > 0 Then
             StrCmp = VB.Format(Rs1.Fields(0).Value, "00")
         End If
+        Rs1.Close()
         MasterState2StateCode = StrCmp
         Exit Function
     End Function
@@ -452,6 +459,7 @@ Partial Public Class MasterService
         If Rs.RecordCount > 0 Then
             Res = Rs.Fields(0).Value
         End If
+        Rs.Close()
         MasterSeriesName2Code = Res
         Exit Function
     End Function
@@ -478,6 +486,7 @@ Partial Public Class MasterService
             Res = Rs.Fields(0).Value
         End If
 ErrPart:
+        If Rs IsNot Nothing AndAlso Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
         MasterCode2Name = Res
         Exit Function
     End Function
