@@ -446,7 +446,7 @@ Whid:
 		If nItemRs.State = ADODB.ObjectStateEnum.adStateOpen Then nItemRs.Close()
 		nItemRs.Open(sSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 		If nItemRs.RecordCount > 0 Then
-			MaxCode = nItemRs.Fields(0).Value + 1
+			MaxCode = If(IsDBNull(nItemRs.Fields(0).Value), 0, nItemRs.Fields(0).Value) + 1
 		End If
 
 		nItemRs = Nothing
@@ -539,7 +539,7 @@ Whid:
 		sSQL = "select sum(v12) as opnBal from master1 where mastertype=2"
 		nItemRs.Open(sSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 		If nItemRs.RecordCount > 0 Then
-			OpenBalance = nItemRs.Fields("opnBal").Value
+			If IsDBNull(nItemRs.Fields("opnBal").Value) = False Then OpenBalance = nItemRs.Fields("opnBal").Value
 		End If
 
 		' The recordset is reused for the second query, so it must be closed before it is opened
@@ -551,7 +551,7 @@ Whid:
 		sSQL = "select sum(v8) as DrBal from tran2 where mastercode1 in (select code from master1 where  mastertype=2)"
 		nItemRs.Open(sSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 		If nItemRs.RecordCount > 0 Then
-			LedDr = nItemRs.Fields("DrBal").Value
+			If IsDBNull(nItemRs.Fields("DrBal").Value) = False Then LedDr = nItemRs.Fields("DrBal").Value
 		End If
 		ClosingBalance = LedDr + OpenBalance
 		If ClosingBalance = 0 Then
