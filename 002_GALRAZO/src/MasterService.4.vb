@@ -37,6 +37,7 @@ Partial Public Class MasterService
                 CostingType = rstCosting.Fields("v56").Value
             End If
         End If
+        If rstCosting.State = 1 Then rstCosting.Close()
 
         Dim v1 As Double = 0
         Dim v2 As Double = 0
@@ -140,9 +141,10 @@ Partial Public Class MasterService
             If rst9.RecordCount > 0 Then
                 Do Until rst9.EOF
 
-                    ' If the current row covers the whole span, its own rate is taken and the loop
-                    ' stops. For example, v1 10 and v6 120 against 8 give 12.
-                    If rst9.Fields("v1").Value - qtoB >= 0 Then
+                    ' If no row has been taken yet and the current row covers the whole span, its
+                    ' own rate is taken and the loop stops. For example, v1 10 and v6 120 against
+                    ' 8 give 12.
+                    If v1p = 0 And rst9.Fields("v1").Value - qtoB >= 0 Then
                         v6p = rst9.Fields("v6").Value / rst9.Fields("v1").Value
                         v1p = 0
                         Exit Do
@@ -274,6 +276,8 @@ Partial Public Class MasterService
             End If
         End If
 
+
+        If rst9.State = 1 Then rst9.Close()
 
         If Amt <> 0 Then
             ItemBinCosting = NumToWords.KPCurrencyFormat(Amt, 2)
