@@ -58,9 +58,9 @@ Partial Public Class MasterService
                 If rsTemp.Fields("vchtype").Value = 39 Then
                     ' Single quotes in jobid are doubled so the value stays inside the SQL string
                     ' literal.
-                    strsql = "select * from tran1 where vchcode <> " & VchoCode & " and  vchcode  =(select top 1 vchcode from TrackFinishGoods where jobid='" & Replace(rsTemp.Fields("jobid").Value & "", "'", "''") & "' and method=2 and vchcode=" & VchoCode & " and rectype = 59)"
+                    strsql = "select * from tran1 where vchcode <> " & VchoCode & " and  vchcode  =(select top 1 vchcode from TrackFinishGoods where jobid='" & Replace(rsTemp.Fields("jobid").Value & "", "'", "''") & "' and method=2 and vchcode <> " & VchoCode & " and rectype = 59)"
                 Else
-                    strsql = "select * from tran1 where vchcode  =(select top 1 vchcode from TrackFinishGoods where jobid='" & Replace(rsTemp.Fields("jobid").Value & "", "'", "''") & "' and method=2 and vchcode=" & VchoCode & ")"
+                    strsql = "select * from tran1 where vchcode  =(select top 1 vchcode from TrackFinishGoods where jobid='" & Replace(rsTemp.Fields("jobid").Value & "", "'", "''") & "' and method=2 and vchcode <> " & VchoCode & ")"
                 End If
 
                 rsRef.Open(strsql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -122,6 +122,9 @@ Partial Public Class MasterService
         End If
 
 fromathere:
+
+        If rsTemp.State = 1 Then rsTemp.Close()
+        If rsRef.State = 1 Then rsRef.Close()
 
         RistrictRefModify = strExc
 
