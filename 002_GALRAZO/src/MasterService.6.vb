@@ -37,6 +37,7 @@ Partial Public Class MasterService
                     costingMethod = !v56
                 End If
             End If
+            If .State = adStateOpen Then .Close()
         End With
         Dim fiFoMQtycost As Double = 0
         Dim fiFoAQtyCost As Double = 0
@@ -154,7 +155,7 @@ Partial Public Class MasterService
                     LoopBalance = qty + invokeQty * -1    'qty add
                     If .RecordCount > 0 Then
                         Do While Not .EOF
-                            If !MainQty - qtyTemp >= 0 Then
+                            If I = 0 And !MainQty - qtyTemp >= 0 Then
                                 srnoInvolTmp = !v1 / !MainQty
                                 I = 0
                                 Exit Do
@@ -272,6 +273,7 @@ Partial Public Class MasterService
                     End If
                 End If
             End If
+            If .State = adStateOpen Then .Close()
         End With
         If ItemSerialNoCosting <> 0 Then
             ItemSerialNoCosting = KPCurrencyFormat(ItemSerialNoCosting, 2)
