@@ -19,6 +19,7 @@ Partial Public Class MasterService
         Dim Query As String
         Dim RS As Recordset
         Dim CostMethod As Integer = 0
+        Try
 
         ' The company-wide method comes first. If there is no settings row, CostMethod stays 0,
         ' which selects the receipt walk.
@@ -134,8 +135,8 @@ Partial Public Class MasterService
             RSTemp.Open(Query1, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
             If RSTemp.RecordCount > 0 Then
                 While Not RSTemp.EOF
-                    ' A null MQty leaves the rate unchanged.
-                    If Not IsDBNull(RSTemp.Fields("MQty").Value) Then InQty = RSTemp.Fields("MAmt").Value / RSTemp.Fields("MQty").Value
+                    ' A null or zero MQty leaves the rate unchanged.
+                    If Not IsDBNull(RSTemp.Fields("MQty").Value) AndAlso Not RSTemp.Fields("MQty").Value = 0 Then InQty = RSTemp.Fields("MAmt").Value / RSTemp.Fields("MQty").Value
                     RSTemp.MoveNext()
                 End While
             End If
@@ -224,9 +225,9 @@ Partial Public Class MasterService
             TotQty = qty
             If RS.RecordCount > 0 Then
                 While Not RS.EOF
-                    ' A receipt that alone covers what is still uncovered sets the rate from that
-                    ' receipt and ends the walk.
-                    If RS.Fields("MainQty").Value - BilledQty >= 0 Then
+                    ' If no receipt has been taken yet and this one alone covers the quantity, it
+                    ' sets the rate from that receipt and ends the walk.
+                    If ChkFlag = 0 And RS.Fields("MainQty").Value - BilledQty >= 0 Then
                         RcptRate = RS.Fields("v5").Value / RS.Fields("MainQty").Value
                         ChkFlag = 0
                         Exit While
@@ -253,6 +254,9 @@ Partial Public Class MasterService
                     RS.MoveNext()
                 End While
             End If
+            ' ChkFlag 0 means the walk stopped on one covering receipt, so RcptRate is a rate;
+            ' otherwise RcptRate holds the summed value.
+            If ChkFlag = 0 Then StockVal = RcptRate * qty Else StockVal = RcptRate
 
         ElseIf CostMethod = 3 Then
             Query1 = ""
@@ -330,7 +334,11 @@ Partial Public Class MasterService
                         ' amount. Example: 10 at 500 plus 5 gives 15 at 750.
                         If RSTemp.Fields("vchtype").Value = 9 Or RSTemp.Fields("vchtype").Value = 3 Then
                             PrdOpnVal = PrdOpnVal
-                            PrdOpnVal = (PrdOpnVal / PrevRunStock) * CurrCumOpnStock
+                            If PrevRunStock <> 0 Then
+                                PrdOpnVal = (PrdOpnVal / PrevRunStock) * CurrCumOpnStock
+                            Else
+                                PrdOpnVal = ValPerQty * CurrCumOpnStock
+                            End If
                         Else
                             ' Other inward vouchers add their amount. Example: 10 at 500 plus 5
                             ' for 300 gives 15 at 800, an average of 53.33.
@@ -369,6 +377,10 @@ Partial Public Class MasterService
             ' Zero goes through the same formatting so that both paths return the same form.
             ItemParamCostingValue = NumToWords.KPCurrencyFormat(0, 2)
         End If
+        Finally
+            If RSTemp IsNot Nothing AndAlso RSTemp.State = 1 Then RSTemp.Close()
+            If RS IsNot Nothing AndAlso RS.State = 1 Then RS.Close()
+        End Try
     End Function
 
 #End Region
