@@ -157,7 +157,7 @@ Partial Public Class MasterService
             If rsOpt.RecordCount > 0 Then
                 ' The aggregate query returns a single row, so this loop runs once.
                 Do While Not rsOpt.EOF
-                    If IsDBNull(rsOpt.Fields("MQty").Value) = False Then
+                    If IsDBNull(rsOpt.Fields("MQty").Value) = False AndAlso rsOpt.Fields("MQty").Value <> 0 Then
                         Rate = rsOpt.Fields("MAmt").Value / rsOpt.Fields("MQty").Value
                     End If
                     rsOpt.MoveNext()
@@ -280,9 +280,9 @@ Partial Public Class MasterService
             totqty = qty
             If rsOpStk.RecordCount > 0 Then
                 Do While Not rsOpStk.EOF
-                    ' A row whose MainQty covers the rest of TaxQty2 ends the walk. ChkQty then
-                    ' holds that row's per-unit rate.
-                    If rsOpStk.Fields("MainQty").Value - TaxQty2 >= 0 Then
+                    ' If no row has been taken yet and this row's MainQty covers TaxQty2, it ends
+                    ' the walk. ChkQty then holds that row's per-unit rate.
+                    If ChkIf1 = 0 And rsOpStk.Fields("MainQty").Value - TaxQty2 >= 0 Then
                         ChkQty = rsOpStk.Fields("v5").Value / rsOpStk.Fields("MainQty").Value
                         ChkIf1 = 0
                         Exit Do
@@ -309,6 +309,8 @@ Partial Public Class MasterService
                     rsOpStk.MoveNext()
                 Loop
             End If
+            ' ChkIf1 0 means one covering row gave a rate; otherwise ChkQty holds the summed value.
+            If ChkIf1 = 0 Then opnvalue = ChkQty * qty Else opnvalue = ChkQty
         ElseIf ValuationMethod = 3 Then
             ' Method 3 is a running average. It starts from the vchtype 0 totals and replays each
             ' voucher in order, rescaling the value after every movement.
@@ -417,7 +419,7 @@ Partial Public Class MasterService
                         If rsOpt.Fields("vchtype").Value = 9 Or rsOpt.Fields("vchtype").Value = 3 Then
 
                             open_amt = open_amt
-                            open_amt = open_amt / open_qty * balqty_I
+                            If open_qty <> 0 Then open_amt = open_amt / open_qty * balqty_I Else open_amt = costperqty * balqty_I
                         Else
                             ' Other inward vouchers add their value. For example, 10 units worth
                             ' 100 plus 5 worth 60 gives 160 for 15.
@@ -450,6 +452,9 @@ Partial Public Class MasterService
             opnvalue = open_amt
 
         End If
+
+        If rsOpStk.State = ADODB.ObjectStateEnum.adStateOpen Then rsOpStk.Close()
+        If rsOpt.State = ADODB.ObjectStateEnum.adStateOpen Then rsOpt.Close()
 
         ' Both paths go through KPCurrencyFormat with 2 decimals, so the result is always rounded
         ' the same way.
