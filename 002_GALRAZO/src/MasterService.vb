@@ -40,6 +40,7 @@ Partial Public Class MasterService
       ' Only the first matching row is read; any further rows are ignored.
       getAdjustmentRefGrp = KP_TempAdjustmentRS.Fields("refgrp").Value
     End If
+    KP_TempAdjustmentRS.Close()
   End Function
 
   ''' <summary>
@@ -109,7 +110,7 @@ Partial Public Class MasterService
       KP_DBFY_Rs.Open(ssql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
       If KP_DBFY_Rs.RecordCount > 0 Then
         Do While KP_DBFY_Rs.EOF = False
-          If IsDBNull(KP_DBFY_Rs.Fields("MQty").Value) = False Then
+          If IsDBNull(KP_DBFY_Rs.Fields("MQty").Value) = False AndAlso CDbl(KP_DBFY_Rs.Fields("MQty").Value) <> 0 Then
             dblLastPrice = CDbl(KP_DBFY_Rs.Fields("MAmt").Value) / CDbl(KP_DBFY_Rs.Fields("MQty").Value)
           End If
           KP_DBFY_Rs.MoveNext()
@@ -139,7 +140,9 @@ Partial Public Class MasterService
       KP_DBFY_Rs.Open(ssql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
       If KP_DBFY_Rs.RecordCount > 0 Then
         Do While KP_DBFY_Rs.EOF = False
-          dblAvgPrice = KP_DBFY_Rs.Fields("v31").Value
+          If IsDBNull(KP_DBFY_Rs.Fields("v31").Value) = False Then
+            dblAvgPrice = KP_DBFY_Rs.Fields("v31").Value
+          End If
           KP_DBFY_Rs.MoveNext()
         Loop
       End If
@@ -195,9 +198,9 @@ Partial Public Class MasterService
       KpTempStockQty = 0
       If KP_DBFY_Rs.RecordCount > 0 Then
         Do While KP_DBFY_Rs.EOF = False
-          ' KpTempStockQty is 0 here, so the first row with a non-negative quantity sets the price
-          ' and ends the loop; rows with negative quantity are skipped.
-          If (CDbl(KP_DBFY_Rs.Fields("v1").Value) - KpTempStockQty >= 0) Then
+          ' KpTempStockQty is 0 here, so the first row with a positive quantity sets the price
+          ' and ends the loop; rows with negative or zero quantity are skipped.
+          If (CDbl(KP_DBFY_Rs.Fields("v1").Value) - KpTempStockQty > 0) Then
             KpTempStockValue = CDbl(KP_DBFY_Rs.Fields("v4").Value) / CDbl(KP_DBFY_Rs.Fields("v1").Value)
             kpadOpnVch = 0
             Exit Do
@@ -295,7 +298,7 @@ Partial Public Class MasterService
             ' quantity at the previous unit cost.
             If KP_DBFY_Rs.Fields("vchtype").Value = 9 Or KP_DBFY_Rs.Fields("vchtype").Value = 3 Then
               PrvAVGPrice = PrvAVGPrice
-              PrvAVGPrice = PrvAVGPrice / dblStockValue * dblStockQty
+              If dblStockValue <> 0 Then PrvAVGPrice = PrvAVGPrice / dblStockValue * dblStockQty Else PrvAVGPrice = AVGPrice * dblStockQty
             Else
               ' Example: 10 units worth 100 plus a receipt of 5 for 60 gives a value of 160 for 15
               ' units.
