@@ -94,7 +94,7 @@ Partial Public Class MasterService
                 rs.Open(sqlstr, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
                 If rs.RecordCount > 0 Then
                     Do While Not rs.EOF
-                        If Not IsDBNull(rs.Fields("MQty").Value) Then
+                        If Not IsDBNull(rs.Fields("MQty").Value) AndAlso CDbl(rs.Fields("MQty").Value) <> 0 Then
                             op_WithoutSC = CDbl(rs.Fields("MAmt").Value) / CDbl(rs.Fields("MQty").Value)
                         End If
                         rs.MoveNext()
@@ -196,10 +196,10 @@ Partial Public Class MasterService
             OpnItem = 0
             If rs.RecordCount > 0 Then
                 Do While Not rs.EOF
-                    ' clsd3 starts at 0, so the loop stops at the first row whose v1 is zero or
-                    ' more and takes that row's v4/v1. Example: an opening row of 10 for 500 gives
-                    ' 50. Earlier rows with negative v1 are passed over.
-                    If CDbl(rs.Fields("v1").Value) - clsd3 >= 0 Then
+                    ' clsd3 starts at 0, so the loop stops at the first row whose v1 is more than
+                    ' zero and takes that row's v4/v1. Example: an opening row of 10 for 500 gives
+                    ' 50. Earlier rows with negative or zero v1 are passed over.
+                    If CDbl(rs.Fields("v1").Value) - clsd3 > 0 Then
                         tempitemrate = CDbl(rs.Fields("v4").Value) / CDbl(rs.Fields("v1").Value)
                         assigned = 0
                         Exit Do
@@ -301,7 +301,11 @@ Partial Public Class MasterService
                             ' Example: 10 for 500 plus a purchase of 5 for 300 gives 15 for 800.
                             If rs.Fields("vchtype").Value = 9 Or rs.Fields("vchtype").Value = 3 Then
                                 SalesBalMainAmt = SalesBalMainAmt
-                                SalesBalMainAmt = NumToWords.KPCurrencyFormat(SalesBalMainAmt / SalesBalMainQty, CostDec) * Salesmainqty
+                                If Not SalesBalMainQty = 0 Then
+                                    SalesBalMainAmt = NumToWords.KPCurrencyFormat(SalesBalMainAmt / SalesBalMainQty, CostDec) * Salesmainqty
+                                Else
+                                    SalesBalMainAmt = NumToWords.KPCurrencyFormat(salesmainrate, CostDec) * Salesmainqty
+                                End If
                             Else
                                 SalesBalMainAmt = SalesBalMainAmt + SalesTotal
                             End If
@@ -339,6 +343,7 @@ Partial Public Class MasterService
                 iCost = Price
             End If
         End If
+        If rs.State = 1 Then rs.Close()
         ' Intermediate rates use CostDec decimals, but the returned cost is always rounded to 2.
         If Not iCost = 0 Then
             ItemCosting = NumToWords.KPCurrencyFormat(iCost, 2)
@@ -367,5 +372,6 @@ Partial Public Class MasterService
 
         End If
 
+        If rsItemBin.State = 1 Then rsItemBin.Close()
     End Function
 End Class
