@@ -116,7 +116,7 @@ Partial Public Class NewMasterService
                 Master_rs.Open(selectQry1, KP_DBFY_Conn, adOpenDynamic, adLockOptimistic)
                 If Master_rs.RecordCount > 0 Then
                     While Master_rs.EOF = False
-                        If Not IsDBNull(Master_rs.Fields("MQty").Value) Then
+                        If Not IsDBNull(Master_rs.Fields("MQty").Value) AndAlso CDbl(Master_rs.Fields("MQty").Value) <> 0 Then
                             PurchaseOrder_Cng_Permit = CDbl(Master_rs.Fields("MAmt").Value) / CDbl(Master_rs.Fields("MQty").Value)
                         End If
                         Master_rs.MoveNext()
@@ -150,7 +150,9 @@ Partial Public Class NewMasterService
                 Master_rs.Open(selectQry1, KP_DBFY_Conn, adOpenDynamic, adLockOptimistic)
                 If Master_rs.RecordCount > 0 Then
                     While Master_rs.EOF = False
-                        STk = Master_rs.Fields("v31").Value
+                        If Not IsDBNull(Master_rs.Fields("v31").Value) Then
+                            STk = Master_rs.Fields("v31").Value
+                        End If
                         Master_rs.MoveNext()
                     End While
                 End If
@@ -222,10 +224,10 @@ Partial Public Class NewMasterService
             Qty1 = 0
             If Master_rs.RecordCount > 0 Then
                 ' The loop ends at the first row whose quantity is not below Qty2. Qty2 starts
-                ' at 0, so that is the first row with v2 of zero or more, and its v4/v2
+                ' at 0, so that is the first row with v2 above zero, and its v4/v2
                 ' becomes the cost. Example: an opening row of 10 units valued 250 gives 25.
                 While Master_rs.EOF = False
-                    If CDbl(Master_rs.Fields("v2").Value) - Qty2 >= 0 Then
+                    If CDbl(Master_rs.Fields("v2").Value) - Qty2 > 0 Then
 
                         rate1 = CDbl(Master_rs.Fields("v4").Value) / CDbl(Master_rs.Fields("v2").Value)
                         qty4 = 0
@@ -342,7 +344,7 @@ skip2:
                         Else
                             If Master_rs.Fields("vchtype").Value = 9 Or Master_rs.Fields("vchtype").Value = 3 Then
                                 Amount = Amount
-                                Amount = Amount / opnqty * closingstock
+                                If Not opnqty = 0 Then Amount = Amount / opnqty * closingstock Else Amount = rate * closingstock
 
                             Else
                                 Amount = Amount + TotalValue_Amount
@@ -392,6 +394,7 @@ skip2:
         Else
             ItemCosting_Alt = KPCurrencyFormat(0, 2)
         End If
+        If Master_rs.State = 1 Then Master_rs.Close()
 
     End Function
 
