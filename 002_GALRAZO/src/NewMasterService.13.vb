@@ -90,7 +90,7 @@ Partial Public Class NewMasterService
                 rsMain.Open(sSQL, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 If rsMain.RecordCount > 0 Then
                     While Not rsMain.EOF
-                        If Not IsDBNull(rsMain.Fields("MQty").Value) Then
+                        If Not IsDBNull(rsMain.Fields("MQty").Value) AndAlso CDbl(rsMain.Fields("MQty").Value) <> 0 Then
                             itemRate = CDbl(rsMain.Fields("MAmt").Value) / CDbl(rsMain.Fields("MQty").Value)
                         End If
                         rsMain.MoveNext()
@@ -127,7 +127,9 @@ Partial Public Class NewMasterService
                 rsMain.Open(sSQL, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 If rsMain.RecordCount > 0 Then
                     While Not rsMain.EOF
-                        tempRate = rsMain.Fields("v31").Value
+                        If Not IsDBNull(rsMain.Fields("v31").Value) Then
+                            tempRate = rsMain.Fields("v31").Value
+                        End If
                         rsMain.MoveNext()
                     End While
                 End If
@@ -183,10 +185,10 @@ Partial Public Class NewMasterService
             If rsMain.RecordCount > 0 Then
                 While Not rsMain.EOF
                     ' tmptotalQty and tmpstkqty start at 0. So the first row in vchcode order
-                    ' whose quantity is zero or more sets the rate and ends the loop. For example,
+                    ' whose quantity is above zero sets the rate and ends the loop. For example,
                     ' an opening row of 10 units worth 500 gives 50. If no row qualifies, the rate
                     ' stays 0.
-                    If CDbl(rsMain.Fields("v3").Value) - tmptotalQty >= 0 Then
+                    If CDbl(rsMain.Fields("v3").Value) - tmptotalQty > 0 Then
                         tmpRate = CDbl(rsMain.Fields("v4").Value) / CDbl(rsMain.Fields("v3").Value)
                         tmpFlag = 0
                         GoTo Final
@@ -300,7 +302,7 @@ Final:
                                 ' new total at the previous average.
                                 If rsMain.Fields("vchtype").Value = 9 Or rsMain.Fields("vchtype").Value = 3 Then
                                     Opnvalue = Opnvalue
-                                    Opnvalue = (Opnvalue / amount) * totalqty
+                                    If Not amount = 0 Then Opnvalue = (Opnvalue / amount) * totalqty Else Opnvalue = rate * totalqty
                                 Else
                                     Opnvalue = Opnvalue + trantotalamt
                                 End If
@@ -365,6 +367,7 @@ Final:
         If rsMaster1.RecordCount > 0 Then
             ItemTaxCate_CodeForModifyVch = rsMaster1.Fields("v40").Value
         End If
+        rsMaster1.Close()
     End Function
 
     ' par Int To AccountName that convert here to look alike SQL
@@ -386,10 +389,11 @@ Final:
 
             CRst = C_EQ.RunSqlQueryReturn(sQry, 1)
             If CRst.RecordCount <> 0 Then
+                ChildResultAccountGroupCode = ""
                 While CRst.EOF <> True
-                    ' Each child overwrites this value, so the next pass descends only from the
-                    ' last child read.
-                    ChildResultAccountGroupCode = CRst.Fields("Code").Value
+                    ' Each child is added to this list, so the next pass descends from every
+                    ' child read.
+                    ChildResultAccountGroupCode = ChildResultAccountGroupCode & If(ChildResultAccountGroupCode = "", "", ",") & CRst.Fields("Code").Value
                     Dim CRst1 As New ADODB.Recordset, sQry1 As String
                     sQry1 = "select code from master1 where  mastertype=1 and parentgrp in(" & CRst.Fields("Code").Value & " )"
                     CRst1 = C_EQ.RunSqlQueryReturn(sQry1, 1)
@@ -397,11 +401,13 @@ Final:
                         tempChildResultAccountGroupCode = tempChildResultAccountGroupCode & CRst1.Fields("Code").Value & ", "
                         CRst1.MoveNext()
                     End While
+                    If CRst1.State = 1 Then CRst1.Close()
                     tempChildResultAccountGroupCode = tempChildResultAccountGroupCode & CRst.Fields("Code").Value & ", "
                     CRst.MoveNext()
                 End While
 
             End If
+            If CRst.State = 1 Then CRst.Close()
         Next
         getAccGrpCode = tempChildResultAccountGroupCode
     End Function
