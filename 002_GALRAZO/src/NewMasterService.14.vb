@@ -1118,9 +1118,10 @@ Partial Public Class NewMasterService
         Dim tRstSub As ADODB.Recordset
         Dim tStrQuery As String
         Dim tintSRNo As Integer
+        Dim tstrNextGroup As String
         tstrGroup = tempGrpName
         ' Example: group 12 has sub-groups 20 and 21, 20 has sub-group 30, and 21 has none. The
-        ' result is "12 ,30, 20, 21, ".
+        ' result is "12 ,30, 20, 21, 30, ".
         tstrSaveGroup = tempGrpName & " ,"
         ' The walk runs a fixed 21 passes, so it always ends even if parentgrp links form a loop.
         ' It also issues at least 21 queries, even for a group with no sub-groups.
@@ -1133,10 +1134,11 @@ Partial Public Class NewMasterService
             If tRst.RecordCount <> 0 Then
                 ' The EOF loop ends the row walk, not RecordCount, so an ADODB count of -1 still
                 ' reads every row.
+                tstrNextGroup = ""
                 While tRst.EOF = False
-                    ' Only the last code read in this pass survives here, so that single code
-                    ' becomes the parent queried in the next pass.
-                    tstrGroup = tRst.Fields("Code").Value
+                    ' Every code read in this pass is collected, and together they become the
+                    ' parents queried in the next pass.
+                    tstrNextGroup = tstrNextGroup & "," & tRst.Fields("Code").Value
                     tRstSub = New ADODB.Recordset
                     ' Sub-group codes one level further down are appended before the child's own
                     ' code, so the list is not in tree order.
@@ -1148,6 +1150,7 @@ Partial Public Class NewMasterService
                     tstrSaveGroup = tstrSaveGroup & tRst.Fields("Code").Value & ", "
                     tRst.MoveNext()
                 End While
+                If tstrNextGroup <> "" Then tstrGroup = Mid(tstrNextGroup, 2)
             End If
         Next tintSRNo
         tempOutPut = tstrSaveGroup
