@@ -75,7 +75,7 @@ Partial Public Class NewMasterService
             LoadAccMaster.udtSalemanDetails.Commission1 = rsCmm.Fields("V40").Value
             LoadAccMaster.udtSalemanDetails.SalesmanName2 = rsCmm.Fields("V41").Value
             LoadAccMaster.udtSalemanDetails.Mode2 = rsCmm.Fields("V42").Value
-            LoadAccMaster.udtSalemanDetails.Commission3 = rsCmm.Fields("V43").Value
+            LoadAccMaster.udtSalemanDetails.Commission2 = rsCmm.Fields("V43").Value
             LoadAccMaster.udtSalemanDetails.SalesmanName3 = rsCmm.Fields("V44").Value
             LoadAccMaster.udtSalemanDetails.Mode3 = rsCmm.Fields("V45").Value
             LoadAccMaster.udtSalemanDetails.Commission3 = rsCmm.Fields("V46").Value
@@ -154,7 +154,7 @@ Partial Public Class NewMasterService
             LoadAccMaster.OptFld15 = rsCmm.Fields("T65").Value
             LoadAccMaster.OptFld16 = rsCmm.Fields("T66").Value
             LoadAccMaster.OptFld17 = rsCmm.Fields("T67").Value
-            LoadAccMaster.OptFld18 = rsCmm.Fields("T67").Value
+            LoadAccMaster.OptFld18 = rsCmm.Fields("T68").Value
             LoadAccMaster.OptFld19 = rsCmm.Fields("T69").Value
             LoadAccMaster.OptFld20 = rsCmm.Fields("T70").Value
             LoadAccMaster.PinCode = rsCmm.Fields("T71").Value
@@ -192,9 +192,11 @@ Partial Public Class NewMasterService
         rsCmm.Open("SELECT (select name from Master1 as M where M.code= master1.v19) as StateNameString,(select name from Master1 as M where M.code= master1.v5) as DefaultSaleTypeName,(select name from Master1 as M where M.code= master1.v9) as DefaultPurcTypeName  FROM Master1 where Code = " & Master_Code & " ", GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         Do While Not rsCmm.EOF
-            ' Unlike the two names below, this has no IsDBNull check. A v19 with no matching
-            ' master therefore raises an error here and ends the load through the error handler.
-            LoadAccMaster.StateNameString = rsCmm.Fields("StateNameString").Value
+            ' Like the two names below, this is checked for NULL, so a v19 with no matching
+            ' master leaves StateNameString at its default.
+            If Not IsDBNull(rsCmm.Fields("StateNameString").Value) Then
+                LoadAccMaster.StateNameString = rsCmm.Fields("StateNameString").Value
+            End If
             If Not IsDBNull(rsCmm.Fields("DefaultSaleTypeName").Value) Then
                 LoadAccMaster.DefaultSaleTypeName = rsCmm.Fields("DefaultSaleTypeName").Value
             End If
@@ -302,8 +304,9 @@ Partial Public Class NewMasterService
         rsCmm.Open(stSql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         FlxC1 = 0
 
-' Both normal completion and any error end here. The recordsets are not closed on either path.
+' Both normal completion and any error end here. The open recordset is closed on either path.
 Err_Renamed:
+        If rsCmm IsNot Nothing AndAlso rsCmm.State = 1 Then rsCmm.Close()
 
     End Function
 End Class
