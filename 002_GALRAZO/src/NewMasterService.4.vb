@@ -4,8 +4,8 @@ Imports System.Security.Cryptography
 Partial Public Class NewMasterService
 
     ''' <summary>
-    ''' Deletes every BatchDetails row for BinCode, whatever its MasterCode2. It then reads the rows
-    ''' for BinCode and MasterCode in Srno order, copies each into OpnItmInfo.udtItemBatchRef and
+    ''' Reads the rows for BinCode and MasterCode in Srno order, then deletes every BatchDetails row
+    ''' for BinCode, whatever its MasterCode2. It copies each row read into OpnItmInfo.udtItemBatchRef and
     ''' inserts it back into BatchDetails.
     ''' </summary>
     Private Sub GetBatchNumberDetails(ByVal GridRowIndex As Integer, _
@@ -17,19 +17,19 @@ Partial Public Class NewMasterService
         Dim rsBin As New ADODB.Recordset
         rsBin.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
-        If rsBin.State = 1 Then rsBin.Close()
-        ' The delete is keyed on bincode alone, so it also clears rows for every other MasterCode2
-        ' in this bin.
-        rsBin.Open("Delete from  BatchDetails  where bincode = " & BinCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-
         Dim stStmt As String
         rsTemp = New ADODB.Recordset
+        rsTemp.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         ' BinCode and MasterCode are Long, so they go into the SQL unquoted. Order by Srno fixes
         ' the order of the array elements and of the inserts.
         stStmt = "SELECT *  FROM BatchDetails  where bincode = " & BinCode & " and MasterCode2 = " & MasterCode & "  order by Srno "
         cnt = 0
         If rsBin.State = 1 Then rsBin.Close()
         rsTemp.Open(stStmt, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        If rsBin.State = 1 Then rsBin.Close()
+        ' The delete is keyed on bincode alone, so it also clears rows for every other MasterCode2
+        ' in this bin.
+        rsBin.Open("Delete from  BatchDetails  where bincode = " & BinCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         ' If no rows come back, the array is never redimensioned and keeps whatever OpnItmInfo
         ' already held.
         Do Until rsTemp.EOF
@@ -96,7 +96,7 @@ Partial Public Class NewMasterService
             ' from the array and not from the recordset.
             Dim st As String
             'save qty into batchdetails
-            st = "INSERT INTO BatchDetails (Vchcode , Vchtype , Method ,VchNo , Dated , ExpDated , MfgDated , BatchNo,MasterCode1 ,MasterCode2, bincode ,ItemSrno ,Srno, MainQty ,MainPrice ,AltQty,AltPrice,SubQty ,SubPrice ,MRP, SalePrice1, SalePrice2, SalePrice3, Narration,ManufactureName,SupplierName,Desc1,Desc2,Desc3,Desc4,Desc5,Desc6,Desc7,Desc8,Desc9,Desc10,Desc11,Desc12,Desc13,Desc14,Desc15,Desc16,Desc17,Desc18,Desc19,Desc20,v1,v2,v3  ) VALUES  ("
+            st = "INSERT INTO BatchDetails (Vchcode , Vchtype , Method ,VchNo , Dated , ExpDated , MfgDated , BatchNo,MasterCode1 ,MasterCode2, bincode ,ItemSrno ,Srno, MainQty ,MainPrice ,AltQty,AltPrice,SubQty ,SubPrice ,MRP, SalePrice1, SalePrice2, SalePrice3, Narration,DrugLic1,DrugLic2,ManufactureName,SupplierName,Desc1,Desc2,Desc3,Desc4,Desc5,Desc6,Desc7,Desc8,Desc9,Desc10,Desc11,Desc12,Desc13,Desc14,Desc15,Desc16,Desc17,Desc18,Desc19,Desc20,v1,v2,v3  ) VALUES  ("
             ' Text fields have each single quote doubled so they stay valid SQL string literals.
             ' Numeric fields are concatenated without quotes.
             st = st & " " & OpnItmInfo.udtItemBatchRef(cnt).Vchcode & "," & OpnItmInfo.udtItemBatchRef(cnt).Vchtype & " ," & _
@@ -106,7 +106,7 @@ Partial Public Class NewMasterService
             MasterStuctures.KP_DateQry(OpnItmInfo.udtItemBatchRef(cnt).MfgDated, 0) & " ," & _
             "'" & Replace(OpnItmInfo.udtItemBatchRef(cnt).BatchNo, "'", "''") & "', " & OpnItmInfo.udtItemBatchRef(cnt).MasterCode1 & ", " & OpnItmInfo.udtItemBatchRef(cnt).MasterCode2 & " , " & OpnItmInfo.udtItemBatchRef(cnt).BinCode & ", " & OpnItmInfo.udtItemBatchRef(cnt).ItemSrno & ", " & OpnItmInfo.udtItemBatchRef(cnt).Srno & ", " & _
             OpnItmInfo.udtItemBatchRef(cnt).MainQty & ", " & OpnItmInfo.udtItemBatchRef(cnt).MainPrice & ", " & OpnItmInfo.udtItemBatchRef(cnt).AltQty & ", " & OpnItmInfo.udtItemBatchRef(cnt).AltPrice & ", " & OpnItmInfo.udtItemBatchRef(cnt).SubQty & ", " & OpnItmInfo.udtItemBatchRef(cnt).SubPrice & ", " & OpnItmInfo.udtItemBatchRef(cnt).MRP & ", " & OpnItmInfo.udtItemBatchRef(cnt).SalePrice1 & ", " & OpnItmInfo.udtItemBatchRef(cnt).SalePrice2 & " , " & OpnItmInfo.udtItemBatchRef(cnt).SalePrice3 & _
-            ", '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Narration, "'", "''") & "' , " & OpnItmInfo.udtItemBatchRef(cnt).ManufactureName & ", " & _
+            ", '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Narration, "'", "''") & "' , '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).DrugLic1, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).DrugLic2, "'", "''") & "', " & OpnItmInfo.udtItemBatchRef(cnt).ManufactureName & ", " & _
             OpnItmInfo.udtItemBatchRef(cnt).SupplierName & " , '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc1, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc2, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc3, "'", "''") & "', '" & _
             Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc4, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc5, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc6, "'", "''") & "', '" & _
             Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc7, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc8, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemBatchRef(cnt).Desc9, "'", "''") & "', '" & _
