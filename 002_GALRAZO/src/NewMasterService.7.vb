@@ -4,7 +4,8 @@ Imports ADODB
 Partial Public Class NewMasterService
     ''' <summary>
     ''' Builds a udtMasterItem for the item whose Code is Master_Code from Master1, Master2 and
-    ''' ItemCriticalLevel, then copies the item's MutiPriceList rows under VchDated. If no Master1
+    ''' ItemCriticalLevel, then copies the item's latest MutiPriceList rows under VchDated unless
+    ''' rows under VchDated already exist. If no Master1
     ''' row matches, the members keep their defaults and the remaining queries still run. VchDated
     ''' defaults to Nothing, which for a Date is its minimum value, and that is the AppDate the
     ''' copies get when the caller passes no date.
@@ -46,7 +47,8 @@ Partial Public Class NewMasterService
             LoadItemMaster.UnderGrp = MainRS.Fields("ParentGrp").Value
             ' Only 0, 1 and 2 set a name; any other value, or a Null taxtype, leaves TaxTypeName
             ' as it was.
-            If MainRS.Fields("taxtype").Value = 0 Then
+            If IsDBNull(MainRS.Fields("taxtype").Value) Then
+            ElseIf MainRS.Fields("taxtype").Value = 0 Then
                 LoadItemMaster.TaxTypeName = "Exempt"
             ElseIf MainRS.Fields("taxtype").Value = 1 Then
                 LoadItemMaster.TaxTypeName = "Zero Rated"
@@ -462,11 +464,11 @@ Partial Public Class NewMasterService
                         LoadItemMaster.MainMRPPrice = MainRs1.Fields("MRP").Value
                         LoadItemMaster.NotionalPer = MainRs1.Fields("Notional").Value
                         If Vchtype = 9 Then
-                            If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.SaleCompDis = MainRs1.Fields("CompDiscount").Value & "0+0+0+0+0"
-                            If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.SaleCompMarkup = MainRs1.Fields("Markup1").Value & "0+0+0+0+0"
+                            If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.SaleCompDis = MainRs1.Fields("CompDiscount").Value & "+0+0+0+0+0"
+                            If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.SaleCompMarkup = MainRs1.Fields("Markup1").Value & "+0+0+0+0+0"
                         ElseIf Vchtype = 2 Then
-                            If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.PurCompDis = MainRs1.Fields("CompDiscount").Value & "0+0+0+0+0"
-                            If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.PurCompMarkup = MainRs1.Fields("Markup1").Value & "0+0+0+0+0"
+                            If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.PurCompDis = MainRs1.Fields("CompDiscount").Value & "+0+0+0+0+0"
+                            If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.PurCompMarkup = MainRs1.Fields("Markup1").Value & "+0+0+0+0+0"
                         End If
                     End If
                     MainRs1.Close()
@@ -625,11 +627,11 @@ Partial Public Class NewMasterService
                     LoadItemMaster.MainMRPPrice = MainRs1.Fields("MRP").Value
                     LoadItemMaster.NotionalPer = MainRs1.Fields("Notional").Value
                     If Vchtype = 9 Then
-                        If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.SaleCompDis = MainRs1.Fields("CompDiscount").Value & "0+0+0+0+0"
-                        If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.SaleCompMarkup = MainRs1.Fields("Markup1").Value & "0+0+0+0+0"
+                        If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.SaleCompDis = MainRs1.Fields("CompDiscount").Value & "+0+0+0+0+0"
+                        If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.SaleCompMarkup = MainRs1.Fields("Markup1").Value & "+0+0+0+0+0"
                     ElseIf Vchtype = 2 Then
-                        If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.PurCompDis = MainRs1.Fields("CompDiscount").Value & "0+0+0+0+0"
-                        If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.PurCompMarkup = MainRs1.Fields("Markup1").Value & "0+0+0+0+0"
+                        If Val(MainRS.Fields("CompDiscount").Value) > 0 Then LoadItemMaster.PurCompDis = MainRs1.Fields("CompDiscount").Value & "+0+0+0+0+0"
+                        If Val(MainRS.Fields("Markup1").Value) > 0 Then LoadItemMaster.PurCompMarkup = MainRs1.Fields("Markup1").Value & "+0+0+0+0+0"
                     End If
                 End If
                 MainRs1.Close()
@@ -640,12 +642,11 @@ Partial Public Class NewMasterService
         ' price-list snapshot between them.
         MultiAliasNameRs = New ADODB.Recordset
         If MainRS.State = 1 Then MainRS.Close()
-        ' Every price-list row of the item is copied, whatever its AppDate or SalePurType, and
-        ' each copy is stamped with VchDated while keeping its source row's SalePurType and
-        ' PriceListCode. Nothing checks for a row already present with the same date, so each call
-        ' adds one row per row already there: 3 rows become 6, and a second call with the same
-        ' date makes 12.
-        MainRS.Open("select * from MutiPriceList where mastercode = " & Master_Code & " ", KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic)
+        ' The item's price-list rows with its latest AppDate are copied, whatever their
+        ' SalePurType, and each copy is stamped with VchDated while keeping its source row's
+        ' SalePurType and PriceListCode. Nothing is copied when the item already has rows dated
+        ' VchDated, so a second call with the same date adds no rows.
+        MainRS.Open("select * from MutiPriceList where mastercode = " & Master_Code & " and AppDate = (select max(AppDate) from MutiPriceList where mastercode = " & Master_Code & ") and not exists (select * from MutiPriceList where mastercode = " & Master_Code & " and AppDate = " & KP_DateQry(VchDated, 0) & ") ", KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic)
         Do While Not MainRS.EOF
             priceQry = " INSERT INTO MutiPriceList ([MasterCode],[AppDate] ,[SalePurType],[PriceListCode]   ,[Price] ,[MRP] ,[CompDis] ,[CompMark] ,[Notional] )   "
             priceQry = priceQry & "  VALUES ( "
