@@ -268,6 +268,9 @@ Partial Public Class NewMasterService
         If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         rs.Open(tmpsql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         If rs.RecordCount > 0 Then
+            Dim PartyLastSaleFlag, PartyLastPurFlag As Boolean
+            PartyLastSaleFlag = (rs.Fields("B61").Value = True)
+            PartyLastPurFlag = (rs.Fields("b66").Value = True)
             ' For sale-side types 9, 12 and 26 with configuration flag B62 set, this picks the
             ' newest tran2 line for this item and voucher type dated on or before VchDated, from
             ' any party. Only the main-unit list price (v21) is applied.
@@ -339,7 +342,7 @@ Partial Public Class NewMasterService
             ' This is the same lookup narrowed to LastParty through v150 and gated by flag B61. A
             ' match overwrites the price taken from the any-party line, so the party's own last
             ' price wins.
-            If (Vchtype = 9 Or Vchtype = 12 Or Vchtype = 26) And (rs.Fields("B61").Value = True) Then
+            If (Vchtype = 9 Or Vchtype = 12 Or Vchtype = 26) And (PartyLastSaleFlag = True) Then
                 tmpsql = "select top 1 * from (SELECT  Mastercode1 as itemcode,v21 as ListPriceMU,v6 as ListPriceAU,V9 as ListPriceSU,v150 as PartyCode," &
                     "v22 as discount1,v23 as discount2,v24 as discount3,v25 as discount4,v26 as discount5,v27 as Markup1,v28 as Markup2,v29 as Markup3,v30 as Markup4,v31 as Markup5" &
                     " from tran2 where MasterCode1 = " & Master_Code & " and  v150 = " & LastParty & " and  mastercode2 > 0 and vchtype =  " & Vchtype & " and Dated <= " & MasterStuctures.KP_DateQry(VchDated, 0) & "  order by Dated desc)"
@@ -366,7 +369,7 @@ Partial Public Class NewMasterService
 
                 End If
                 rs.Close()
-            ElseIf (Vchtype = 2 Or Vchtype = 13 Or Vchtype = 27) And (rs.Fields("b66").Value = True) Then
+            ElseIf (Vchtype = 2 Or Vchtype = 13 Or Vchtype = 27) And (PartyLastPurFlag = True) Then
                 tmpsql = "select top 1 * from (SELECT  Mastercode1 as itemcode,v21 as ListPriceMU,v6 as ListPriceAU,V9 as ListPriceSU,v150 as PartyCode," &
                     "v22 as discount1,v23 as discount2,v24 as discount3,v25 as discount4,v26 as discount5,v27 as Markup1,v28 as Markup2,v29 as Markup3,v30 as Markup4,v31 as Markup5" &
                     " from tran2 where MasterCode1 = " & Master_Code & " and  v150 = " & LastParty & " and  mastercode2 > 0 and vchtype =  " & Vchtype & " and Dated <= " & MasterStuctures.KP_DateQry(VchDated, 0) & "  order by Dated desc)"
@@ -550,10 +553,10 @@ Partial Public Class NewMasterService
                         LoadItemInfo_Vch2.MainMRPPrice = rs.Fields("MRP").Value
                         If Vchtype = 9 Then
                             If Val(rs.Fields("CompDiscount").Value) > 0 Then
-                                LoadItemInfo_Vch2.SaleCompDis = rs.Fields("CompDiscount").Value & "0+0+0+0+0"
+                                LoadItemInfo_Vch2.SaleCompDis = rs.Fields("CompDiscount").Value & "+0+0+0+0+0"
                             End If
                             If Val(rs.Fields("Markup1").Value) > 0 Then
-                                LoadItemInfo_Vch2.SaleCompMarkup = rs.Fields("Markup1").Value & "0+0+0+0+0"
+                                LoadItemInfo_Vch2.SaleCompMarkup = rs.Fields("Markup1").Value & "+0+0+0+0+0"
                             End If
 
                             LoadItemInfo_Vch2.SaleNotionalValue = rs.Fields("Notional").Value
@@ -674,10 +677,10 @@ Partial Public Class NewMasterService
                     LoadItemInfo_Vch2.MainMRPPrice = rs.Fields("MRP").Value
                     If Vchtype = 9 Then
                         If Val(rs.Fields("CompDiscount").Value) > 0 Then
-                            LoadItemInfo_Vch2.SaleCompDis = rs.Fields("CompDiscount").Value & "0+0+0+0+0"
+                            LoadItemInfo_Vch2.SaleCompDis = rs.Fields("CompDiscount").Value & "+0+0+0+0+0"
                         End If
                         If Val(rs.Fields("Markup1").Value) > 0 Then
-                            LoadItemInfo_Vch2.SaleCompMarkup = rs.Fields("Markup1").Value & "0+0+0+0+0"
+                            LoadItemInfo_Vch2.SaleCompMarkup = rs.Fields("Markup1").Value & "+0+0+0+0+0"
                         End If
 
                         LoadItemInfo_Vch2.SaleNotionalValue = rs.Fields("Notional").Value
@@ -793,10 +796,10 @@ Partial Public Class NewMasterService
                     LoadItemInfo_Vch2.MainMRPPrice = rs.Fields("MRP").Value
                     If Vchtype = 9 Then
                         If Val(rs.Fields("CompDiscount").Value) > 0 Then
-                            LoadItemInfo_Vch2.SaleCompDis = rs.Fields("CompDiscount").Value & "0+0+0+0+0"
+                            LoadItemInfo_Vch2.SaleCompDis = rs.Fields("CompDiscount").Value & "+0+0+0+0+0"
                         End If
                         If Val(rs.Fields("Markup1").Value) > 0 Then
-                            LoadItemInfo_Vch2.SaleCompMarkup = rs.Fields("Markup1").Value & "0+0+0+0+0"
+                            LoadItemInfo_Vch2.SaleCompMarkup = rs.Fields("Markup1").Value & "+0+0+0+0+0"
                         End If
 
                         LoadItemInfo_Vch2.SaleNotionalValue = rs.Fields("Notional").Value
@@ -953,12 +956,12 @@ Partial Public Class NewMasterService
         End If
 
 
-        ' A positive SalePurReturnVchcode loads the first line of that voucher that has a party
+        ' A positive SalePurReturnVchcode loads this item's first line of that voucher that has a party
         ' (Mastercode2 > 0). Its v2 is copied into all six sale and purchase price fields,
         ' replacing any price chosen above. Zero skips this step.
         If SalePurReturnVchcode > 0 Then
             If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            rs.Open("SELECT top 1 *  FROM Tran2 where Mastercode2 > 0 and vchcode =  " & SalePurReturnVchcode, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+            rs.Open("SELECT top 1 *  FROM Tran2 where Mastercode2 > 0 and MasterCode1 = " & Master_Code & " and vchcode =  " & SalePurReturnVchcode, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
             If rs.RecordCount > 0 Then
                 DataFound = True
@@ -992,6 +995,7 @@ Partial Public Class NewMasterService
             End If
         End If
 
+        If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
 
         ' Stock valuation runs last, so when ApplyStkValue is set, ItemCosting for MCCode at
         ' VchDated replaces every sale and purchase price loaded above. It is called once per
