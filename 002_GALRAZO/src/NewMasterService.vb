@@ -59,6 +59,7 @@ Partial Public Class NewMasterService
                 BooksFromDate = RsTemp.Fields(0).Value
             End If
         End If
+        RsTemp.Close()
         GetLastVchDate = BooksFromDate
 
     End Function
@@ -81,6 +82,7 @@ Partial Public Class NewMasterService
                 GetLastVchMCName = RsTemp.Fields(1).Value
             End If
         End If
+        RsTemp.Close()
 
 
     End Function
@@ -100,6 +102,7 @@ Partial Public Class NewMasterService
                 GetLastVchSTPTName = RsTemp.Fields(1).Value
             End If
         End If
+        RsTemp.Close()
 
 
     End Function
