@@ -13,7 +13,7 @@ Partial Public Class PrintFuntions
         ' keeps the highest of them, which is the fourth rate. For example, with rates 0, 5, 12,
         ' 18 and 28, the inner query yields 0, 5, 12 and 18, and 18 is printed. The fields are 0
         ' rate, 1 taxable, 2 IGST, 3 CGST, 4 SGST and 5 the total of the three tax amounts.
-        TMPSTR = "select top 1 * from (SELECT top 4 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+        TMPSTR = "select top 1 * from (SELECT top 4 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 4 order by taxrate desc"
 
         ' KP_DBFY_Rs is shared, so it is closed before reopening, because ADODB raises an error
         ' when Open is called on a recordset that is already open. It is left open with this
@@ -40,7 +40,7 @@ Partial Public Class PrintFuntions
         Else
             ' This query has the same shape as the first one, so the field positions used below
             ' stay the same.
-            TMPSTR = "select top 1 * from (SELECT top 4 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+            TMPSTR = "select top 1 * from (SELECT top 4 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 4 order by taxrate desc"
 
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(TMPSTR, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -67,7 +67,7 @@ Partial Public Class PrintFuntions
         Tax_Summary_Line5 = ""
         ' Top 5 ascending, then top 1 descending, gives the fifth rate. For example, with rates 0,
         ' 5, 12, 18 and 28, this gives 28.
-        TMPSTR = "select top 1 * from (SELECT top 5 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+        TMPSTR = "select top 1 * from (SELECT top 5 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 5 order by taxrate desc"
 
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPSTR, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -82,7 +82,7 @@ Partial Public Class PrintFuntions
             End If
         Else
             ' Fallback to the other vouchers' summary, using the same fifth-rate selection.
-            TMPSTR = "select top 1 * from (SELECT top 5 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+            TMPSTR = "select top 1 * from (SELECT top 5 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 5 order by taxrate desc"
 
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(TMPSTR, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -107,7 +107,7 @@ Partial Public Class PrintFuntions
         Dim STR As String, TMPSTR As String
         Tax_Summary_Line6 = ""
         ' Top 6 ascending, then top 1 descending, gives the sixth rate.
-        TMPSTR = "select top 1 * from (SELECT top 6 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+        TMPSTR = "select top 1 * from (SELECT top 6 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 6 order by taxrate desc"
 
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPSTR, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -122,7 +122,7 @@ Partial Public Class PrintFuntions
             End If
         Else
             ' Fallback to the other vouchers' summary, using the same sixth-rate selection.
-            TMPSTR = "select top 1 * from (SELECT top 6 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+            TMPSTR = "select top 1 * from (SELECT top 6 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 6 order by taxrate desc"
 
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(TMPSTR, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
