@@ -98,7 +98,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TmpSql, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            RetStr = KP_DBFY_Rs.Fields(0).Value
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then RetStr = KP_DBFY_Rs.Fields(0).Value
         End If
 
         Recieve_Finish_Goods_Item_Name = RetStr
@@ -206,7 +206,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TmpSql, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            RetStr = KP_DBFY_Rs.Fields(0).Value
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then RetStr = KP_DBFY_Rs.Fields(0).Value
         End If
         ' The name lookup runs even when no row matched, with "" as the code.
         RetStr = MasterParameterCode2Name(RetStr)
@@ -322,8 +322,12 @@ Partial Public Class PrintFuntions
                 If KP_DBFY_Rs.Fields("v1").Value < 0 Then GTSub = CDbl(KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields("v1").Value * -1), 2))
 
 
-                ' These holders are not cleared for each row, so a null field repeats the value
-                ' from the row before it.
+                ' These holders are cleared for each row, so a null field prints as empty
+                ' for that row.
+                TMPProcessName = ""
+                TMPItemName = ""
+                TMPDueDate = ""
+                TMPTrackingNo = ""
                 If Not IsDBNull(KP_DBFY_Rs.Fields("ProcessName").Value) Then TMPProcessName = KP_DBFY_Rs.Fields("ProcessName").Value
                 If Not IsDBNull(KP_DBFY_Rs.Fields("ItemName").Value) Then TMPItemName = KP_DBFY_Rs.Fields("ItemName").Value
                 If Not IsDBNull(KP_DBFY_Rs.Fields("DueDated").Value) Then TMPDueDate = Format(KP_DBFY_Rs.Fields("DueDated").Value, "dd-MM-yyyy")
