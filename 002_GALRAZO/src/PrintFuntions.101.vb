@@ -43,8 +43,11 @@ Partial Public Class PrintFuntions
                 ' than a padded two-place string.
                 TMPQTY = NumToWords.KPCurrencyFormat(KP_DBFY_Rs("v2").Value, 2)
 
-                ' These fields are not cleared per row, so a NULL value repeats the previous row's
-                ' text in that column.
+                ' These fields are cleared per row, so a NULL value leaves that column blank.
+                Dname3 = ""
+                Dname1 = ""
+                TMPDUEDATE = ""
+                TMPREFNO = ""
                 If Not IsDBNull(KP_DBFY_Rs("ProcessName").Value) Then
                     Dname3 = KP_DBFY_Rs("ProcessName").Value
                 End If
@@ -84,9 +87,9 @@ Partial Public Class PrintFuntions
         notemessgae = notemessgae & "{BOLD_OFF}{HLINE,10,2000} " & vbCrLf
 
         TOTALALT_QTY = 0
-        ' The total is the sum of v1 over the whole voucher, read from the single row the
+        ' The total is the sum of v2 over the whole voucher, read from the single row the
         ' aggregate returns.
-        SQL_Str = "select sum(v1) as MT  from trackfinishgoods where vchcode=" & TMPVCHCODE & ""
+        SQL_Str = "select sum(v2) as MT  from trackfinishgoods where vchcode=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL_Str, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -149,6 +152,11 @@ Partial Public Class PrintFuntions
                     TMPQTY = NumToWords.KPCurrencyFormat(KP_DBFY_Rs("v3").Value * -1, 2)
                 End If
 
+                Dname3 = ""
+                Dname1 = ""
+                TMPDUEDATE = ""
+                TMPREFNO = ""
+
                 If Not IsDBNull(KP_DBFY_Rs("ProcessName").Value) Then
                     Dname3 = KP_DBFY_Rs("ProcessName").Value
                 End If
@@ -185,8 +193,8 @@ Partial Public Class PrintFuntions
         notemessgae = notemessgae & "{BOLD_OFF}{HLINE,10,2000} " & vbCrLf
 
         TOTALALT_QTY = 0
-        ' This total also sums v1, not the v3 shown in the rows.
-        SQL_Str = "select sum(v1) as MT  from trackfinishgoods where vchcode=" & TMPVCHCODE & ""
+        ' This total sums the v3 shown in the rows.
+        SQL_Str = "select sum(v3) as MT  from trackfinishgoods where vchcode=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL_Str, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
