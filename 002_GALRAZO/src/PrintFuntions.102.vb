@@ -75,11 +75,11 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQL, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
-            P1Title = GlobalConntion.KP_DBFY_Rs.Fields("p1").Value
-            P2Title = GlobalConntion.KP_DBFY_Rs.Fields("p2").Value
-            P3Title = GlobalConntion.KP_DBFY_Rs.Fields("p3").Value
-            P4Title = GlobalConntion.KP_DBFY_Rs.Fields("p4").Value
-            P5Title = GlobalConntion.KP_DBFY_Rs.Fields("p5").Value
+            P1Title = GlobalConntion.KP_DBFY_Rs.Fields("p1").Value & ""
+            P2Title = GlobalConntion.KP_DBFY_Rs.Fields("p2").Value & ""
+            P3Title = GlobalConntion.KP_DBFY_Rs.Fields("p3").Value & ""
+            P4Title = GlobalConntion.KP_DBFY_Rs.Fields("p4").Value & ""
+            P5Title = GlobalConntion.KP_DBFY_Rs.Fields("p5").Value & ""
         End If
         ' Parameter widths start from the title lengths so the bold header text fits even when no
         ' detail row has a longer parameter name.
@@ -104,8 +104,8 @@ Partial Public Class PrintFuntions
                     M1Qty = NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields("v1").Value, 2)
                 End If
 
-                ' A NULL field leaves the value from the previous row in place. Widths and printed
-                ' cells can therefore show a value carried over from an earlier row.
+                ' A NULL field leaves the value from the previous row in place, so a width can
+                ' follow a value carried over from an earlier row. The printing pass clears them.
                 If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("ProcessName").Value) Then
                     ProcessName = GlobalConntion.KP_DBFY_Rs.Fields("ProcessName").Value
                 End If
@@ -115,8 +115,8 @@ Partial Public Class PrintFuntions
                 If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("DueDated").Value) Then
                     DueDate = Format(GlobalConntion.KP_DBFY_Rs.Fields("DueDated").Value, "dd-MM-yyyy")
                 End If
-                ' Len on the Double M1Qty measures its string form, which is what gets printed.
-                If MainLen <= Len(M1Qty) Then MainLen = Len(M1Qty)
+                ' Len on the string form of M1Qty measures what gets printed.
+                If MainLen <= Len(CStr(M1Qty)) Then MainLen = Len(CStr(M1Qty))
                 ' LotLen sizes the "Process Name" column, so it grows with the process name.
                 If LotLen <= Len(ProcessName) Then LotLen = Len(ProcessName)
                 If ItLen <= Len(Itemname) Then ItLen = Len(Itemname)
@@ -158,10 +158,15 @@ Partial Public Class PrintFuntions
                         ' The column sized by DueLen is the one headed "Tracking ID". It holds the
                         ' lot number on detail rows, so its width follows BatchNo.
                         If DueLen <= Len(BatchNo) Then DueLen = Len(BatchNo)
+                        If Not IsDBNull(rssr1.Fields("Mainqty").Value) Then
+                            M1Qty = NumToWords.KPCurrencyFormat(rssr1.Fields("Mainqty").Value, 2)
+                            If MainLen <= Len(CStr(M1Qty)) Then MainLen = Len(CStr(M1Qty))
+                        End If
 
                         rssr1.MoveNext()
                     End While
                 End If
+                If rssr1.State = 1 Then rssr1.Close()
                 GlobalConntion.KP_DBFY_Rs.MoveNext()
             End While
         End If
@@ -187,10 +192,16 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             While Not GlobalConntion.KP_DBFY_Rs.EOF
 
+                M1Qty = 0
+                ProcessName = ""
+                Itemname = ""
+                DueDate = ""
                 ' Negative quantities are printed as their absolute value.
-                M1Qty = NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields("v1").Value, 2)
-                If GlobalConntion.KP_DBFY_Rs.Fields("v1").Value < 0 Then
-                    M1Qty = NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields("v1").Value * -1, 2)
+                If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("v1").Value) Then
+                    M1Qty = NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields("v1").Value, 2)
+                    If GlobalConntion.KP_DBFY_Rs.Fields("v1").Value < 0 Then
+                        M1Qty = NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields("v1").Value * -1, 2)
+                    End If
                 End If
 
                 If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("ProcessName").Value) Then
@@ -246,6 +257,13 @@ Partial Public Class PrintFuntions
                 If rssr1.RecordCount > 0 Then
                     While Not rssr1.EOF
 
+                        M1Qty = 0
+                        P1Head = ""
+                        P2head = ""
+                        P3head = ""
+                        P4head = ""
+                        P5head = ""
+                        BatchNo = ""
                         If Not IsDBNull(rssr1.Fields("para1").Value) Then
                             P1Head = MasterParameterCode2Name(rssr1.Fields("para1").Value)
                         End If
@@ -268,9 +286,11 @@ Partial Public Class PrintFuntions
 
                         ' A detail quantity comes from Mainqty, not from the item's v1, and is
                         ' printed as an absolute value.
-                        M1Qty = NumToWords.KPCurrencyFormat(rssr1.Fields("Mainqty").Value, 2)
-                        If rssr1.Fields("Mainqty").Value < 0 Then
-                            M1Qty = NumToWords.KPCurrencyFormat(rssr1.Fields("Mainqty").Value * -1, 2)
+                        If Not IsDBNull(rssr1.Fields("Mainqty").Value) Then
+                            M1Qty = NumToWords.KPCurrencyFormat(rssr1.Fields("Mainqty").Value, 2)
+                            If rssr1.Fields("Mainqty").Value < 0 Then
+                                M1Qty = NumToWords.KPCurrencyFormat(rssr1.Fields("Mainqty").Value * -1, 2)
+                            End If
                         End If
 
                         ' Detail rows leave the process and item cells blank, so each row sits
@@ -309,6 +329,7 @@ Partial Public Class PrintFuntions
                         rssr1.MoveNext()
                     End While
                 End If
+                If rssr1.State = 1 Then rssr1.Close()
 
                 GlobalConntion.KP_DBFY_Rs.MoveNext()
             End While
