@@ -134,9 +134,8 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not KP_DBFY_Rs.EOF
                 TMPAmount = KPCurrencyFormat(KP_DBFY_Rs.Fields!v2.Value, 2)
-                ' A null field does not reset its variable, so the value from the previous row is
-                ' used for it again. The second pass does the same thing, so the measured widths
-                ' match the printed text.
+                ' A null field does not reset its variable, so a width can follow the value from
+                ' the previous row. The second pass clears them for each row.
                 If Not IsDBNull(KP_DBFY_Rs.Fields!ProcessName.Value) Then TMPProcessName = KP_DBFY_Rs.Fields!ProcessName.Value
                 If Not IsDBNull(KP_DBFY_Rs.Fields!ItemName.Value) Then TMPItemName = KP_DBFY_Rs.Fields!ItemName.Value
                 If Not IsDBNull(KP_DBFY_Rs.Fields!DueDated.Value) Then TMPDueDated = Format(KP_DBFY_Rs.Fields!DueDated.Value, "dd-MM-yyyy")
@@ -154,7 +153,7 @@ Partial Public Class PrintFuntions
 
                 If Not IsDBNull(KP_DBFY_Rs.Fields!TrackingNo.Value) Then TMPTrackingNo = KP_DBFY_Rs.Fields!TrackingNo.Value
 
-                If TMPAltQty_Width <= Len(TMPAmount) Then TMPAltQty_Width = Len(TMPAmount)
+                If TMPAltQty_Width <= Len(CStr(TMPAmount)) Then TMPAltQty_Width = Len(CStr(TMPAmount))
                 If TMPProcess_Width <= Len(TMPProcessName) Then TMPProcess_Width = Len(TMPProcessName)
                 If TMPItemName_With <= Len(TMPItemName) Then TMPItemName_With = Len(TMPItemName)
                 If TMPPar1_With <= Len(TMPPar1_Name) Then TMPPar1_With = Len(TMPPar1_Name)
@@ -191,6 +190,15 @@ Partial Public Class PrintFuntions
                 TMPAmount = KPCurrencyFormat(KP_DBFY_Rs.Fields!v2.Value, 2)
                 ' A negative v2 prints as its magnitude. For example, -12.5 prints as 12.50.
                 If KP_DBFY_Rs.Fields!v2.Value < 0 Then TMPAmount = KPCurrencyFormat(KP_DBFY_Rs.Fields!v2.Value * (-1), 2)
+                TMPProcessName = ""
+                TMPItemName = ""
+                TMPDueDated = ""
+                TMPPar1_Name = ""
+                TMPPar2_Name = ""
+                TMPPar3_Name = ""
+                TMPPar4_Name = ""
+                TMPPar5_Name = ""
+                TMPTrackingNo = ""
                 If Not IsDBNull(KP_DBFY_Rs.Fields!ProcessName.Value) Then TMPProcessName = KP_DBFY_Rs.Fields!ProcessName.Value
                 If Not IsDBNull(KP_DBFY_Rs.Fields!ItemName.Value) Then TMPItemName = KP_DBFY_Rs.Fields!ItemName.Value
                 If Not IsDBNull(KP_DBFY_Rs.Fields!DueDated.Value) Then TMPDueDated = Format(KP_DBFY_Rs.Fields!DueDated.Value, "dd-MM-yyyy")
