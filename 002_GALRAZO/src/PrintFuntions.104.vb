@@ -74,11 +74,11 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPSTR123, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            TmpPar1 = KP_DBFY_Rs.Fields("p1").Value
-            TmpPar2 = KP_DBFY_Rs.Fields("p2").Value
-            TmpPar3 = KP_DBFY_Rs.Fields("p3").Value
-            TmpPar4 = KP_DBFY_Rs.Fields("p4").Value
-            TmpPar5 = KP_DBFY_Rs.Fields("p5").Value
+            If IsDBNull(KP_DBFY_Rs.Fields("p1").Value) = False Then TmpPar1 = KP_DBFY_Rs.Fields("p1").Value
+            If IsDBNull(KP_DBFY_Rs.Fields("p2").Value) = False Then TmpPar2 = KP_DBFY_Rs.Fields("p2").Value
+            If IsDBNull(KP_DBFY_Rs.Fields("p3").Value) = False Then TmpPar3 = KP_DBFY_Rs.Fields("p3").Value
+            If IsDBNull(KP_DBFY_Rs.Fields("p4").Value) = False Then TmpPar4 = KP_DBFY_Rs.Fields("p4").Value
+            If IsDBNull(KP_DBFY_Rs.Fields("p5").Value) = False Then TmpPar5 = KP_DBFY_Rs.Fields("p5").Value
         End If
 
         ' Each parameter column is widened to at least its caption length, so the header text fits
@@ -152,6 +152,15 @@ Partial Public Class PrintFuntions
                 If KP_DBFY_Rs.Fields("v3").Value < 0 Then
                     TmpQty = NumToWords.KPCurrencyFormat((KP_DBFY_Rs.Fields("v3").Value * -1), 2)
                 End If
+                TmpProcessName = ""
+                TmpItemName = ""
+                TmpDueDate = ""
+                TmpP1 = ""
+                TmpP2 = ""
+                TmpP3 = ""
+                TmpP4 = ""
+                TmpP5 = ""
+                TmpTrackingID = ""
                 If IsDBNull(KP_DBFY_Rs.Fields("ProcessName").Value) = False Then TmpProcessName = KP_DBFY_Rs.Fields("ProcessName").Value
                 If IsDBNull(KP_DBFY_Rs.Fields("ItemName").Value) = False Then TmpItemName = KP_DBFY_Rs.Fields("ItemName").Value
                 If IsDBNull(KP_DBFY_Rs.Fields("DueDated").Value) = False Then TmpDueDate = Format(KP_DBFY_Rs.Fields("DueDated").Value, "dd-MM-yyyy")
