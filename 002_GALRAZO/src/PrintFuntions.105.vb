@@ -246,6 +246,7 @@ Partial Public Class PrintFuntions
                 rsDEC.MoveNext()
             Loop
         End If
+        rsDEC.Close()
         KPMainQtyFormat = FormatNumber(AmtValue, DecimalPlaces)
     End Function
     ''' <summary>
@@ -268,6 +269,7 @@ Partial Public Class PrintFuntions
                 rsDEC.MoveNext()
             Loop
         End If
+        rsDEC.Close()
         KPAltQtyFormat = FormatNumber(AmtValue, DecimalPlaces)
     End Function
     ''' <summary>
@@ -290,6 +292,7 @@ Partial Public Class PrintFuntions
                 rsDEC.MoveNext()
             Loop
         End If
+        rsDEC.Close()
         KPSubQtyFormat = FormatNumber(AmtValue, DecimalPlaces)
     End Function
     ''' <summary>
@@ -314,6 +317,7 @@ Partial Public Class PrintFuntions
         End If
         ' With V8 = 2, 1234.567 prints as 1,234.57. The grouping and decimal symbols follow the
         ' regional settings.
+        rsDEC.Close()
         KPPriceFormat = FormatNumber(AmtValue, DecimalPlaces)
     End Function
 
