@@ -17,9 +17,8 @@ Partial Public Class PrintFuntions
         Dim TMPTEXT As String
         ' The inner query keeps the seven lowest rates in ascending order, and the outer query
         ' takes the highest of those. The result is the seventh distinct rate. With fewer than
-        ' seven rates it falls back to the highest rate, so for rates 0, 5, 12 and 18 this line
-        ' repeats the 18% row.
-        STRSQL = "select top 1 * from (SELECT top 7 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+        ' seven rates the count condition gives no row, so nothing is printed.
+        STRSQL = "select top 1 * from (SELECT top 7 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 7 order by taxrate desc"
         ' KP_DBFY_RS is shared, so each call closes whatever recordset a caller left open and
         ' replaces its contents. ADO will not open a recordset that is already open.
         If KP_DBFY_RS.State = 1 Then KP_DBFY_RS.Close()
@@ -40,7 +39,7 @@ Partial Public Class PrintFuntions
                 End If
             End If
         Else
-            STRSQL = "select top 1 * from (SELECT top 7 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+            STRSQL = "select top 1 * from (SELECT top 7 taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 7 order by taxrate desc"
             If KP_DBFY_RS.State = 1 Then KP_DBFY_RS.Close()
             KP_DBFY_RS.Open(STRSQL, KP_DBFY_CONN, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             TMPTEXT = ""
@@ -66,7 +65,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_RS.State = 1 Then KP_DBFY_RS.Close()
         KP_DBFY_RS.Open(STRSQL, KP_DBFY_CONN, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPTEXT = ""
-        If KP_DBFY_RS.RecordCount > 0 Then
+        If KP_DBFY_RS.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_RS.Fields(0).Value) = False Then
             If IsDBNull(KP_DBFY_RS.Fields(0).Value) = False Then
                 ' Fields are 0 taxable, 1 IGST, 2 CGST, 3 SGST and 4 total tax. This is one
                 ' position less than the rate rows because there is no rate column. The column
@@ -112,10 +111,10 @@ Partial Public Class PrintFuntions
                 If TMPSRNO = 1 Then
                     ' Fields are 0 hsn, 1 rate, 2 taxable, 3 IGST, 4 CGST, 5 SGST and 6 total tax.
                     ' The 15-wide HSN column pushes the rate to a right-aligned 9-wide cell.
-                    TMPMAINSTR = "{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(0).Value, 2) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(4).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(5).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
+                    TMPMAINSTR = "{TEXT," & CStr(KP_DBFY_RS.Fields(0).Value) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(4).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(5).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
                 ElseIf TMPSRNO = 2 Then
                     ' The IGST layout skips fields 4 and 5.
-                    TMPMAINSTR = "{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(0).Value, 2) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(3).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
+                    TMPMAINSTR = "{TEXT," & CStr(KP_DBFY_RS.Fields(0).Value) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(3).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
                 End If
             End If
         Else
@@ -126,9 +125,9 @@ Partial Public Class PrintFuntions
             If KP_DBFY_RS.RecordCount > 0 Then
                 If IsDBNull(KP_DBFY_RS.Fields(0).Value) = False Then
                     If TMPSRNO = 1 Then
-                        TMPMAINSTR = "{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(0).Value, 2) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(4).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(5).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
+                        TMPMAINSTR = "{TEXT," & CStr(KP_DBFY_RS.Fields(0).Value) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(4).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(5).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
                     ElseIf TMPSRNO = 2 Then
-                        TMPMAINSTR = "{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(0).Value, 2) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(3).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
+                        TMPMAINSTR = "{TEXT," & CStr(KP_DBFY_RS.Fields(0).Value) & ",15,L}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(1).Value, 2) & "%,9,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(2).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(3).Value, 2) & ",10,R}{TEXT," & NumToWords.KPCurrencyFormat(KP_DBFY_RS.Fields(6).Value, 2) & ",10,R}"
                     End If
                 End If
             End If
