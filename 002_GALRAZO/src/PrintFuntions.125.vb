@@ -21,8 +21,8 @@ Partial Public Class PrintFuntions
         Org_Vch_Date_Sale_Purc_Return = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
-            ' A NULL date leaves the result as an empty string instead of reaching Format. This is
-            ' the only lookup in this class that checks for DBNull.
+            ' A NULL date leaves the result as an empty string instead of reaching Format. Most
+            ' other lookups in this class do not check for DBNull.
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 ' The dd-MM-yyyy layout pads day and month to two digits and writes the year in
                 ' full, so day 9 of month 3 prints as 09-03 followed by the four-digit year.
@@ -319,7 +319,7 @@ Partial Public Class PrintFuntions
 
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        If KP_DBFY_Rs.RecordCount > 0 Then FG_Param_Narration = KP_DBFY_Rs.Fields(0).Value
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then FG_Param_Narration = KP_DBFY_Rs.Fields(0).Value
     End Function
 
 End Class
