@@ -23,7 +23,7 @@ Partial Public Class PrintFuntions
         ' same lookup with type 2 elsewhere opens a dynamic cursor instead.
         KP_DBFY_Rs.Open(sSql, KP_DBFY_Conn, 1, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            tmpStr = KP_DBFY_Rs.Fields(0).Value
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then tmpStr = KP_DBFY_Rs.Fields(0).Value
         End If
         Return tmpStr
     End Function
@@ -70,7 +70,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sSql, KP_DBFY_Conn, 1, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
         End If
         Return tmpStr
     End Function
@@ -81,7 +81,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sSql, KP_DBFY_Conn, 1, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
         End If
         Return tmpStr
     End Function
@@ -92,7 +92,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sSql, KP_DBFY_Conn, 1, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
         End If
         Return tmpStr
     End Function
@@ -103,7 +103,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sSql, KP_DBFY_Conn, 1, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
         End If
         Return tmpStr
     End Function
@@ -114,7 +114,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sSql, KP_DBFY_Conn, 1, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then tmpStr = MasterParameterCode2Name(CStr(KP_DBFY_Rs.Fields(0).Value))
         End If
         Return tmpStr
     End Function
