@@ -642,7 +642,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not (KP_DBFY_Rs.EOF)
                 ' Rows with a null mrp are skipped and add nothing to the total.
-                If Not IsDBNull(KP_DBFY_Rs(0).Value) Then
+                If Not IsDBNull(KP_DBFY_Rs(0).Value) AndAlso Not IsDBNull(KP_DBFY_Rs(1).Value) Then
                     ' Despite its name, MainQty adds up money, not quantity: each row adds its mrp
                     ' times its MainQty. Rows of mrp 50 with quantity 2 and mrp 20 with quantity 3
                     ' give 100 + 60 = 160.
@@ -682,7 +682,7 @@ Partial Public Class PrintFuntions
         ' so the saving becomes minus the billed amount.
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not (KP_DBFY_Rs.EOF)
-                If Not IsDBNull(KP_DBFY_Rs(0).Value) Then
+                If Not IsDBNull(KP_DBFY_Rs(0).Value) AndAlso Not IsDBNull(KP_DBFY_Rs(1).Value) Then
                     MainQty = MainQty + (CDbl(KP_DBFY_Rs(0).Value) * CDbl(KP_DBFY_Rs(1).Value))
                 End If
                 KP_DBFY_Rs.MoveNext()
