@@ -18,8 +18,8 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(SQLSTR, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMP = ""
 
-        If KP_DBFY_Rs.RecordCount > 0 Then
-            ' The sums are NULL when no row matches the voucher, and then nothing is printed.
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+            ' The sums are NULL when no row matches the voucher, and then the other-voucher table is read.
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
                 If TMPSRNO = 1 Then
                     TMP = "{BOLD_ON}{TEXT,Totals,15,L}{TEXT,"",9,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{BOLD_OFF}{HLINE,10,310}"
