@@ -218,15 +218,16 @@ Partial Public Class PrintFuntions
 
 
     ''' <summary>
-    ''' Reads T19 of the master named by TRAN1.V1 for the voucher, not a TRAN2 line, so TMPSRNO has
-    ''' no effect.
+    ''' Two steps through V21 on the master of TRAN2 line TMPSRNO; returns the NAME of the row it
+    ''' points to.
     ''' </summary>
     Public Function Account_Shipping_City(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim STRSQL2 As String
         Dim TMPARDESC As String
         Dim STRSQL As String
         Account_Shipping_City = ""
-        STRSQL = "SELECT T19 FROM MASTER1 WHERE CODE IN (SELECT V1 FROM TRAN1 WHERE  VCHCODE=" & TMPVCHCODE & ") "
+        STRSQL = "SELECT NAME FROM MASTER1 WHERE CODE IN (SELECT V21 FROM MASTER1 WHERE CODE IN (SELECT mastercode1 FROM TRAN2 WHERE trantype=0 and srno=" & TMPSRNO & " and " & _
+                                         " VCHCODE=" & TMPVCHCODE & ")) "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(STRSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPARDESC = ""
@@ -339,15 +340,15 @@ Partial Public Class PrintFuntions
     End Function
 
     ''' <summary>
-    ''' Reads T10 of the master named by TRAN1.V1, the same row the party lookups use, so TMPSRNO
-    ''' has no effect.
+    ''' Reads T10 of the master on TRAN2 line TMPSRNO with trantype 0.
     ''' </summary>
     Public Function Account_GSTNo(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim STRSQL2 As String
         Dim TMPARDESC As String
         Dim STRSQL As String
         Account_GSTNo = ""
-        STRSQL = "SELECT T10 FROM MASTER1 WHERE CODE IN (SELECT V1 FROM TRAN1 WHERE  VCHCODE=" & TMPVCHCODE & ") "
+        STRSQL = "SELECT T10 FROM MASTER1 WHERE CODE IN (SELECT mastercode1 FROM TRAN2 WHERE trantype=0 and srno=" & TMPSRNO & " and " & _
+                                         " VCHCODE=" & TMPVCHCODE & ") "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(STRSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPARDESC = ""
