@@ -141,10 +141,9 @@ Partial Public Class PrintFuntions
         Account_Payee_Catogery = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                ' This does not map V36 to a category name the way Party_Payee_Catogery does. It
-                ' passes the number to NumToWords.KPCurrencyFormat with 2. CDbl throws if the
-                ' stored value is not numeric.
-                AccountINDData = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value), 2)
+                ' Maps V36 to the same category names as Party_Payee_Catogery. Any other number
+                ' leaves the result as "". CDbl throws if the stored value is not numeric.
+                AccountINDData = If(Choose(CDbl(KP_DBFY_Rs.Fields(0).Value) + 1, "Domestic Company", "Partnership Firm", "Individual - Residents", "Individual - Non Residents", "Co-operative Society", "Govt. Body", "Foreign Company", "Body of Individuals", "Association of Persons", "Hindu Undivided Family", "Trust", "Others"), "")
             End If
         End If
         Return AccountINDData
@@ -217,9 +216,9 @@ Partial Public Class PrintFuntions
     End Function
     Function Account_Bank_Branch(TMPVCHCODE As Long, TMPSRNO As Long) As String
         Dim AccountINDData As String = ""
-        ' Unlike every other account lookup in this class, this one matches TRAN2 lines with
-        ' trantype=2 instead of trantype=0.
-        Dim SQLString As String = "SELECT T38 FROM MASTER1 WHERE CODE IN (SELECT mastercode1 FROM TRAN2 WHERE trantype=2 and srno=" & TMPSRNO & " and VCHCODE=" & TMPVCHCODE & ") "
+        ' Like every other account lookup in this class, this one matches TRAN2 lines with
+        ' trantype=0.
+        Dim SQLString As String = "SELECT T38 FROM MASTER1 WHERE CODE IN (SELECT mastercode1 FROM TRAN2 WHERE trantype=0 and srno=" & TMPSRNO & " and VCHCODE=" & TMPVCHCODE & ") "
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQLString, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Account_Bank_Branch = ""
