@@ -347,7 +347,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Or Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) And Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
                 TMPBALAMT = GetAccountBalance(KP_DBFY_Rs.Fields(0).Value, KP_DBFY_Rs.Fields(1).Value, 0)
                 ' A negative balance prints as Dr with the sign removed, while zero and positive
                 ' balances print as Cr. For example, -1500 is formatted as 1500 and followed by "
@@ -371,7 +371,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Or Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) And Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
                 TMPBALAMT = GetAccountBalance(KP_DBFY_Rs.Fields(0).Value, KP_DBFY_Rs.Fields(1).Value, 0)
                 If TMPBALAMT < 0 Then
                     ' The text differs from Party_Balance: it is wrapped as "(Cur. Balance. ...
