@@ -13,8 +13,8 @@ Partial Public Class PrintFuntions
         ' Cursor type 2 and lock type 3 are the ADO dynamic cursor and optimistic locking.
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            ' Either column being non-null is enough to go on to the balance lookup.
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            ' Both columns must be non-null to go on to the balance lookup.
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 AccBal = GetAccountBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, 0)
                 ' The amount in words carries no sign, so it does not show whether the balance is
                 ' Dr or Cr.
@@ -38,7 +38,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 ' The voucher code is also passed to GetAccountPrevBalance, unlike the
                 ' current-balance lookups.
                 AccBal = GetAccountPrevBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, KP_DBFY_Rs(2).Value, 0)
@@ -63,7 +63,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 AccBal = GetAccountPrevBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, KP_DBFY_Rs(2).Value, 0)
                 If AccBal < 0 Then
                     MsgStr = NumToWords.AmtInWord(AccBal * -1)
@@ -85,7 +85,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 AccBal = GetAccountBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, 0)
                 If AccBal < 0 Then
                     MsgStr = NumToWords.KPCurrencyFormat((AccBal * -1), 2) & " Dr"
@@ -106,7 +106,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 AccBal = GetAccountBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, 0)
                 If AccBal < 0 Then
                     MsgStr = NumToWords.AmtInWord(AccBal * -1)
@@ -223,7 +223,7 @@ Partial Public Class PrintFuntions
         TMPActstt = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Then
-                If Len(KP_DBFY_Rs(0).Value) < 1 Then
+                If Len(CStr(KP_DBFY_Rs(0).Value)) < 2 Then
                     TMPActst = "0" & KP_DBFY_Rs(0).Value
                 Else
                     TMPActst = KP_DBFY_Rs(0).Value
@@ -276,7 +276,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 AccBal = GetAccountBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, 0)
                 If AccBal > 0 Then
                     MsgStr = NumToWords.KPCurrencyFormat(AccBal, 2) & " Cr."
@@ -295,7 +295,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Qry, KP_DBFY_Conn, 2, 3)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True Or Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
+            If Not IsDBNull(KP_DBFY_Rs(0).Value) = True And Not IsDBNull(KP_DBFY_Rs(1).Value) = True Then
                 AccBal = GetAccountBalance(KP_DBFY_Rs(0).Value, KP_DBFY_Rs(1).Value, 0)
                 If AccBal > 0 Then
                     MsgStr = NumToWords.KPCurrencyFormat(AccBal, 2) & " Cr."
