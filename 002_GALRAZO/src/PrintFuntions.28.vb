@@ -201,7 +201,7 @@ Partial Public Class PrintFuntions
                                        "& ' ; ' & T69" & _
                                         "& ' ; ' & T70 "
 
-            FIELDING = FIELDING & " FROM MASTER1 WHERE CODE IN (SELECT V2 FROM TRAN1 WHERE  VCHCODE=" & TMPVCHCODE & ") "
+            FIELDING = FIELDING & " FROM MASTER1 WHERE CODE IN (SELECT V1 FROM TRAN1 WHERE  VCHCODE=" & TMPVCHCODE & ") "
         End If
         tmpsql = FIELDING
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -241,8 +241,8 @@ Partial Public Class PrintFuntions
 
         Dim fld1 As String : fld1 = "t52"
 
-        ' Unlike the neighbouring functions, this query matches CODE against TRAN1.V2.
-        tmpsql = "SELECT " & fld1 & " FROM MASTER1 WHERE CODE IN (SELECT V2 FROM TRAN1 WHERE  VCHCODE=" & TMPVCHCODE & ") "
+        ' Like the neighbouring functions, this query matches CODE against TRAN1.V1.
+        tmpsql = "SELECT " & fld1 & " FROM MASTER1 WHERE CODE IN (SELECT V1 FROM TRAN1 WHERE  VCHCODE=" & TMPVCHCODE & ") "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(tmpsql, KP_DBFY_Conn, 2, 3)
         tmpans = ""
