@@ -337,7 +337,7 @@ Partial Public Class PrintFuntions
     End Function
     ''' <summary>
     ''' Sums V5 over all TRANTYPE 1 lines with no srno filter. The result is formatted with
-    ''' KPMainQtyFormat.
+    ''' KPAltQtyFormat.
     ''' </summary>
     Public Function Quantity_Sub_Total_Alt_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
@@ -351,9 +351,9 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
-                    Quantity_Sub_Total_Alt_Unit = KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value * -1)
+                    Quantity_Sub_Total_Alt_Unit = KPAltQtyFormat(KP_DBFY_Rs.Fields(0).Value * -1)
                 Else
-                    Quantity_Sub_Total_Alt_Unit = KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value)
+                    Quantity_Sub_Total_Alt_Unit = KPAltQtyFormat(KP_DBFY_Rs.Fields(0).Value)
                 End If
             End If
         End If
@@ -362,7 +362,7 @@ Partial Public Class PrintFuntions
     End Function
     ''' <summary>
     ''' Sums V8 over all TRANTYPE 1 lines with no srno filter. The result is formatted with
-    ''' KPMainQtyFormat.
+    ''' KPSubQtyFormat.
     ''' </summary>
     Public Function Quantity_Sub_Total_Sub_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
@@ -376,9 +376,9 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
-                    Quantity_Sub_Total_Sub_Unit = KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value * -1)
+                    Quantity_Sub_Total_Sub_Unit = KPSubQtyFormat(KP_DBFY_Rs.Fields(0).Value * -1)
                 Else
-                    Quantity_Sub_Total_Sub_Unit = KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value)
+                    Quantity_Sub_Total_Sub_Unit = KPSubQtyFormat(KP_DBFY_Rs.Fields(0).Value)
                 End If
             End If
 
