@@ -172,14 +172,15 @@ Partial Public Class PrintFuntions
         Dim StrSQLQuery As String = ""
         Dim tmpsql As String
 
-        ' In SQL, adding the three sums gives NULL if any one of them is NULL, and an empty string
-        ' is then returned. With no matching rows, SUM still returns one row, holding NULL, so the
-        ' result is also empty. For example, CGST 90 + SGST 90 + IGST 0 gives 180.
+        ' In SQL, adding the three sums gives NULL if any one of them is NULL, and the
+        ' other-voucher summary is then read. With no matching rows, SUM still returns one row,
+        ' holding NULL, so the other-voucher summary is read as well. For example, CGST 90 +
+        ' SGST 90 + IGST 0 gives 180.
         tmpsql = "SELECT SUM(cgstamt)+sum(sgstamt)+sum(igstamt) FROM gstsummary WHERE VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(tmpsql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         StrSQLQuery = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
                 ' Negative totals are flipped before formatting, so -180 and 180 print the same.
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -193,8 +194,8 @@ Partial Public Class PrintFuntions
             End If
         Else
 
-            ' The other-voucher summary is queried only when the gstsummary query reports no
-            ' records.
+            ' The other-voucher summary is queried only when the gstsummary query gives no
+            ' total.
             tmpsql = "SELECT SUM(cgstamt)+sum(sgstamt)+sum(igstamt) FROM GSTSummaryOtherVch WHERE VCHCODE= " & TMPVCHCODE & " "
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(tmpsql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -226,7 +227,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(tmpsql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         StrSQLQuery = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
 
@@ -274,7 +275,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(tmpsql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         StrSQLQuery = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
 
