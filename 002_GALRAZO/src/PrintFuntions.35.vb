@@ -47,6 +47,7 @@ Partial Public Class PrintFuntions
                     KPRows = PosRs(0).Value
                 End If
             End If
+            PosRs.Close()
         End If
 
 
