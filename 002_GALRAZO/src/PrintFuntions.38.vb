@@ -89,12 +89,11 @@ Partial Public Class PrintFuntions
     End Function
 
     ''' <summary>
-    ''' This query is the same as BS_Sale_Party_Account_Name (column v5), so for the same arguments
-    ''' both return the same name.
+    ''' Follows column v4 of the sundry master to reach the sales account.
     ''' </summary>
     Function BS_Sales_Account_Name(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         BS_Sales_Account_Name = ""
-        Dim sSQL As String = "select name from master1 where code in (SELECT v5 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=" & TMPSRNO & "  AND VCHCODE=" & TMPVCHCODE & ")) "
+        Dim sSQL As String = "select name from master1 where code in (SELECT v4 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=" & TMPSRNO & "  AND VCHCODE=" & TMPVCHCODE & ")) "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         BS_Sales_Account_Name = ""
