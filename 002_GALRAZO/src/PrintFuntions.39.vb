@@ -289,7 +289,9 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(TMPSQL, KP_DBFY_Conn, 2, 3)
         TMPST1 = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
-            TMPST = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPST = KP_DBFY_Rs.Fields(0).Value
+            End If
         End If
         BS_Narration = TMPST
     End Function
@@ -309,7 +311,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
                 If KP_DBFY_Rs.Fields(0).Value > 0 Then
-                    BS_SubTotal(TMPVCHCODE, TMPSRNO)
+                    TMPST = BS_SubTotal(TMPVCHCODE, TMPSRNO)
                 Else
                     TMPST = "0.0"
                 End If
