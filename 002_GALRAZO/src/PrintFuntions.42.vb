@@ -25,7 +25,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' A TRAN2 row whose v26 is 0 returns "*" at once and the master lookup never runs, so
             ' "*" takes precedence over "ADD" or "LESS".
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 AA = "*"
                 Return AA
             End If
@@ -63,7 +63,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(ST1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 AA = "*"
                 Return AA
             End If
@@ -94,7 +94,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(ST1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 AA = "*"
                 Return AA
             End If
