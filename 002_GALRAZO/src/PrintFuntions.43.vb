@@ -195,12 +195,12 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' Zero amounts are left out. A nonzero amount gets a trailing ";" so that the pieces
             ' separate when joined.
-            If KP_DBFY_Rs(0).Value <> 0 Then TMPSRVC1 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(0).Value, 2) & ";" Else TMPSRVC1 = ""
-            If KP_DBFY_Rs(1).Value <> 0 Then TMPSRVC2 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(1).Value, 2) & ";" Else TMPSRVC2 = ""
-            If KP_DBFY_Rs(2).Value <> 0 Then TMPSRVC3 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(2).Value, 2) & ";" Else TMPSRVC3 = ""
-            If KP_DBFY_Rs(3).Value <> 0 Then TMPSRVC4 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(3).Value, 2) & ";" Else TMPSRVC4 = ""
-            If KP_DBFY_Rs(4).Value <> 0 Then TMPSRVC5 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(4).Value, 2) & ";" Else TMPSRVC5 = ""
-            If KP_DBFY_Rs(5).Value <> 0 Then TMPSRVC6 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(5).Value, 2) & ";" Else TMPSRVC6 = ""
+            If IsDBNull(KP_DBFY_Rs(0).Value) = False AndAlso KP_DBFY_Rs(0).Value <> 0 Then TMPSRVC1 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(0).Value, 2) & ";" Else TMPSRVC1 = ""
+            If IsDBNull(KP_DBFY_Rs(1).Value) = False AndAlso KP_DBFY_Rs(1).Value <> 0 Then TMPSRVC2 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(1).Value, 2) & ";" Else TMPSRVC2 = ""
+            If IsDBNull(KP_DBFY_Rs(2).Value) = False AndAlso KP_DBFY_Rs(2).Value <> 0 Then TMPSRVC3 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(2).Value, 2) & ";" Else TMPSRVC3 = ""
+            If IsDBNull(KP_DBFY_Rs(3).Value) = False AndAlso KP_DBFY_Rs(3).Value <> 0 Then TMPSRVC4 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(3).Value, 2) & ";" Else TMPSRVC4 = ""
+            If IsDBNull(KP_DBFY_Rs(4).Value) = False AndAlso KP_DBFY_Rs(4).Value <> 0 Then TMPSRVC5 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(4).Value, 2) & ";" Else TMPSRVC5 = ""
+            If IsDBNull(KP_DBFY_Rs(5).Value) = False AndAlso KP_DBFY_Rs(5).Value <> 0 Then TMPSRVC6 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs(5).Value, 2) & ";" Else TMPSRVC6 = ""
             ' A missing account name leaves no label, and the amount then appears on its own.
             If IsDBNull(KP_DBFY_Rs(6).Value) = False Then TMPSRVC7 = KP_DBFY_Rs(6).Value & " : " Else TMPSRVC7 = ""
             If IsDBNull(KP_DBFY_Rs(7).Value) = False Then TMPSRVC8 = KP_DBFY_Rs(7).Value & " : " Else TMPSRVC8 = ""
