@@ -106,6 +106,39 @@ Public Class ImportVouchersTests
         Assert.Equal({"P-1 | Beta Supplies | New Ref. | B-77 | -1888 | 2"}, Target(BillRefs))
     End Sub
 
+    ''' <summary>Runs SQL on the source's year database or the target's (files in Dir).</summary>
+    Private Shared Sub Execute(ByVal Dir As String, ByVal Source As Boolean, ByVal Sql As String)
+        Dim Cn As New ADODB.Connection
+        Cn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & If(Source, Path.Combine(Dir, "Busy", SampleData.CompanyCode, "db1" & SampleData.FinYear & ".bds"), Path.Combine(Dir, "Dollar", SampleData.CompanyCode, "db" & SampleData.FinYear & ".dds")))
+        Cn.Execute(Sql)
+        Cn.Close()
+    End Sub
+
+    ''' <summary>A freight of 100 on the purchase is posted to the bill sundry's purchase account (V10), not its sale account.</summary>
+    <Fact>
+    Public Sub APurchaseBillSundryPostsToItsPurchaseAccount()
+        Dim Dir As String = SignInTests.NewSample(False)
+        Execute(Dir, True, "INSERT INTO Tran2 (VchCode, RecType, SrNo, MasterCode1, Value3) VALUES (2, 3, 1, 901, 100)")
+        Execute(Dir, True, "Update Tran1 Set VchAmtBaseCur=1988 Where VchCode=2")
+        Execute(Dir, False, "INSERT INTO Master1 (Code, MasterType, Name, PrintName) VALUES (990, 2, 'Freight Outward', 'Freight Outward'), (991, 2, 'Freight Inward', 'Freight Inward')")
+        Execute(Dir, False, "INSERT INTO Master1 (Code, MasterType, Name, PrintName, V5, V6, B2, B9, B14) VALUES (992, 9, 'Freight', 'Freight', 990, 991, True, True, True)")
+        Assert.Equal({"Purchase | P-1 | Voucher Save Successfully !"}, Run(3, Sub(F) F.CheckBoxInv2.Checked = True))
+        Assert.Equal({"P-1 | Freight | 100 | Freight Inward"},
+                     Target("Select T.VchNo, B.Name, T.V3, A.Name From Tran2 T, Master1 B, Master1 A Where T.TranType=2 And B.Code=T.Mastercode1 And A.Code=T.V10"))
+    End Sub
+
+    ''' <summary>Bill references without a narration (null in the source) land, on a receipt and on a purchase alike.</summary>
+    <Fact>
+    Public Sub BillReferencesWithoutANarrationAreImported()
+        Dim Dir As String = SignInTests.NewSample(False)
+        Execute(Dir, True, "Update Tran3 Set Narration=Null")
+        Dim Log = Run(3, Sub(F)
+                             F.CheckBoxAcc1.Checked = True : F.CheckBoxInv2.Checked = True
+                         End Sub)
+        Assert.Equal({"Purchase | P-1 | Voucher Save Successfully !", "Receipt | R-1 | Voucher Save Successfully !"}, Log.OrderBy(Function(s) s))
+        Assert.Equal({"P-1 | Beta Supplies | New Ref. | B-77 | -1888 | 2", "R-1 | Alpha Traders | Adj. Ref. | 1 | -1280 | 2"}, Target(BillRefs))
+    End Sub
+
     ''' <summary>The source's year 2025 keeps item-level material centres and the target does not: listed, nothing saved.</summary>
     <Fact>
     Public Sub J8_ListsTheConfigurationMismatch()
