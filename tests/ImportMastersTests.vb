@@ -180,6 +180,14 @@ Public Class ImportMastersTests
         End If
     End Sub
 
+    ''' <summary>An item with no compound markup text takes its plain sale markup (D11), as its discount takes D16.</summary>
+    <Fact>
+    Public Sub J4_AnItemWithoutCompoundMarkupTakesItsPlainMarkup()
+        Source1("Update Master1 Set D11=12.5, D16=5 Where Name='Widget'")
+        Import({4})
+        Assert.Equal({"5|12.5"}, Target1("Select T6, T8 From Master1 Where Name='Widget'"))
+    End Sub
+
     <Fact>
     Public Sub J7_ListsSavedAndFailedPerKindAndEachKindsRows()
         ' Rent's group is missing in the source, so Rent fails; Enter on the summary's rows lists Account, then Account Group.
