@@ -173,6 +173,18 @@ Public Class MasterVoucherTests
         Assert.Equal(750.0, CDbl(Rows("Select Sum(Amount) From MasterOpening Where RefCode = " & Ref).Single()(0)))
     End Sub
 
+    ' G6: a journal (type 16) with a GST summary row keeps each figure in its own column, and the
+    ' caller gets the save's result.
+    <Fact> Public Sub JournalGSTSummaryIsSavedColumnByColumn()
+        KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V1, V6, V9) VALUES (216, 21, 'Main', 16, 2, 1)")
+        Dim V = ReceiptVch(1180, #5/10/2024#)
+        V.SeriesCode = 216 : V.VchType = 16
+        V.udtAccGSTSummaryDetails = {New AccountingVoucherUDT.udtAccGSTSummary With {.SrNo = 1, .RecType = 16, .PartyCode = Party, .HSNCode = "", .SENo = "",
+            .OrgVchNo = "", .OrgVchDate = #5/10/2024#, .ActualAmt = 1180, .TaxAmt = 1000, .TaxRate = 18, .CGSTAmt = 90, .SGSTAmt = 90, .ACessAmt = 10}}
+        Assert.Equal("True", New AccountingVoucherUDT().SetAccvchDetails(V, 16, "Admin", BooksFrom))
+        Assert.Equal({1180.0, 1000.0, 90.0, 10.0}, Rows("Select ActualAmt, TaxAmt, CGSTAmt, ACessAmt From GSTSummary Where VchCode = " & SaveAfterVchcode).Single().Select(Function(x) CDbl(x)))
+    End Sub
+
     ' G7: a sale saved through SaveInvVoucher is in Tran1 and Tran2 as GALRAZO reads it back (its
     ' quantity leaves stock, the party is debited), and AfterSaveRegenerate costs its line: a bill
     ' sundry that affects the goods in a sale adds to their cost.
