@@ -26,6 +26,15 @@ Public Class CompanyTests
         End Try
     End Sub
 
+    ' G1: the default grid settings name each column once: the SerialNo Out grid by its own tags,
+    ' optional field 13 by its own name.
+    <Fact>
+    Public Sub G1_DefaultGridSettingsNameEachColumnOnce()
+        TargetCompany.Create(2024)
+        Assert.Equal(0, Count("ColumnConfig where Type = 'SerialNo_Out' and TagName like 'GrdTag_S_In%'", 1))
+        Assert.Equal("Optional_Field_13", C_EQ.RunSqlQueryReturn("select FieldName from AccItemMultiConfig where TagName = 'GrdTag_Acc_OptFld13'").Fields(0).Value)
+    End Sub
+
     <Fact>
     Public Sub G2_UpdateRelease_BringsCompanyToRunningReleaseOnce()
         TargetCompany.Create(2024)
