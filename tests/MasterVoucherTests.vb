@@ -222,6 +222,29 @@ Public Class MasterVoucherTests
         Assert.Equal(Stock, C_MS.GetBinStk_Balance(Item, Store, C_MS.MasterMC2BinDefCode(Store), YearEnd).MainStkBalance)
     End Sub
 
+    ' G4: Widget (opening 10 worth 500 in Main Store) costed by its own method over stock lines of the given movements.
+    Private Sub CostBy(ByVal Method As Integer, ByVal ParamArray Moves()() As Double)
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET B23 = True, V56 = " & Method & " WHERE Code = " & Item)
+        For i = 0 To Moves.Length - 1
+            KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, VchType, Dated, VchNo, SrNo, TranType, Mastercode1, Mastercode2, AdjRecType, V145, V151) VALUES (" &
+                i + 1 & ", " & Moves(i)(0) & ", " & KP_DateQry(BooksFrom.AddDays(i + 1)) & ", '" & i + 1 & "', 1, 1, " & Item & ", " & Store & ", 0, " & Moves(i)(1) & ", " & Moves(i)(2) & ")")
+        Next
+    End Sub
+
+    ' FIFO values a closing stock spread over three lots at each lot's own rate: 500 + 8 at 60 + 12 at 70.
+    <Fact> Public Sub FifoValuesEachRemainingLotAtItsOwnRate()
+        CostBy(0, {Purchase, 8, 480}, {Purchase, 12, 840})
+        Assert.Equal(1820.0, C_MS.ItemCostingValue(Item, Store, YearEnd))
+        Assert.Equal(1820.0, C_MS.ItemCostingValueWithoutMC(Item, YearEnd))
+    End Sub
+
+    ' A running average keeps its rate of 50 over a zero balance into a sales return (type 3), which adds no value of its own.
+    <Fact> Public Sub AverageCostCarriesItsRateOverAZeroBalance()
+        CostBy(3, {Sale, -10, 600}, {3, 5, 300})
+        Assert.Equal(50.0, C_MS.ItemCosting(Item, Store, YearEnd, 0))
+        Assert.Equal(50.0, C_MS.CostSheetCostingMCWise(Item, Store, YearEnd, 3))
+    End Sub
+
     ' A modified inventory voucher replaces its lines and bin entries under its own code.
     <Fact> Public Sub ModifyingAnInventoryVoucherReplacesIt()
         Dim Inv As New InventryVoucherUDT
