@@ -28,4 +28,37 @@ Public Class PrintTests
         Assert.Equal("Main Store", P.Source_Bin_Name(V, 2))
         Assert.Equal(("Tax Invoice", "1,300.00 Dr."), (P.Invoice_Heading(V, 1), P.Party_Balance(V, 1)))
     End Sub
+
+    ' The tax summary prints one line per rate the voucher has and no more; its totals and a
+    ' voucher's GST fall back to the other-voucher summary; an HSN code prints as stored.
+    <Fact> Public Sub TaxSummaryLinesFollowTheVouchersRates()
+        For Each r In {(5, 100, 2.5), (12, 200, 6), (18, 300, 27), (28, 400, 56)}
+            If r.Item1 < 18 Then KP_DBFY_Conn.Execute("INSERT INTO GSTSummary (VchCode, HSNCode, TaxRate, TaxAmt, IGSTAmt, CGSTAmt, SGSTAmt) VALUES (501, '8471', " & r.Item1 & ", " & r.Item2 & ", 0, " & r.Item3 & ", " & r.Item3 & ")")
+            KP_DBFY_Conn.Execute("INSERT INTO GSTSummaryOtherVch (VchCode, HSNCode, TaxRate, TaxAmt, IGSTAmt, CGSTAmt, SGSTAmt) VALUES (502, '8471', " & r.Item1 & ", " & r.Item2 & ", 0, " & r.Item3 & ", " & r.Item3 & ")")
+        Next
+        Assert.StartsWith("{TEXT,28.00%", P.Tax_Summary_Line4(502, 1))
+        Assert.Equal(("", "", ""), (P.Tax_Summary_Line4(501, 1), P.Tax_Summary_Line5(502, 1), P.Tax_Summary_Line7(501, 1)))
+        Assert.StartsWith("{TEXT,8471,15,L}{TEXT,5.00%", P.Tax_Summary_With_HSN_Line1(501, 1, "8471"))
+        Assert.Equal("{BOLD_ON}{TEXT,Totals,9,L}{TEXT,1,000.00,10,R}{TEXT,91.50,10,R}{TEXT,91.50,10,R}{TEXT,183.00,10,R}{BOLD_OFF}{HLINE,10,310}", P.Tax_Summary_Total(502, 1))
+        Assert.Equal(("183.00", "91.50"), (P.GST_Value_Invoice(502, 1), P.CGST_Value_Invoice(502, 1)))
+    End Sub
+
+    ' Account fields read the master of the line asked for, not the voucher's party.
+    <Fact> Public Sub AccountFieldsFollowTheLine()
+        Call New AccountingVoucherUDT().SetAccvchDetails(ReceiptVch(500, #5/10/2024#), Receipt, "Admin", BooksFrom)
+        Dim V = SaveAfterVchcode
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET T10 = '27AAACR1234A1Z5' WHERE Code = " & Party)
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET T10 = '07AAACC5678B1Z2', V21 = " & City & " WHERE Code = " & Cash)
+        Assert.Equal(("07AAACC5678B1Z2", "Pune"), (P.Account_GSTNo(V, 2), P.Account_Shipping_City(V, 2)))
+    End Sub
+
+    ' The finished-goods reports total the quantity column they print, and a row without a process
+    ' prints none.
+    <Fact> Public Sub FinishedGoodsTotalsFollowTheirColumn()
+        KP_DBFY_Conn.Execute("INSERT INTO TrackFinishGoods (Srno, vchcode, ItemCode, ProcessCode, v1, v2, v3) VALUES (1, 601, " & Item & ", " & Store & ", 2, 4, 6)")
+        KP_DBFY_Conn.Execute("INSERT INTO TrackFinishGoods (Srno, vchcode, ItemCode, v1, v2, v3) VALUES (2, 601, " & Item & ", 3, 5, 7)")
+        Assert.Contains("{TEXT,,30,L}{TEXT,,30,L}{TEXT,Widget,30,L}{TEXT,5,16,R}", P.FG_Items_Receivable_With_Process_Alt_Qty(601, 1))
+        Assert.EndsWith("{TEXT,9,16,R}{TEXT,,15,C}{BOLD_OFF}{HLINE,10,2000}" & vbCrLf, P.FG_Items_Receivable_With_Process_Alt_Qty(601, 1))
+        Assert.EndsWith("{TEXT,13,16,R}{TEXT,,15,C}{BOLD_OFF}{HLINE,10,2000}" & vbCrLf, P.FG_Items_Receivable_With_Process_Sub_Qty(601, 1))
+    End Sub
 End Class
