@@ -91,6 +91,26 @@ Public Class MasterVoucherTests
         Assert.Equal(10.0, CDbl(C_MS.GetStkBalance(Item, Store, YearEnd)))
     End Sub
 
+    ' An account is read back with its second and third salesman commissions and optional field 18
+    ' in their own members, and a state code naming no master leaves the later sections loaded.
+    <Fact> Public Sub LoadedAccountKeepsItsColumnsAndLaterSections()
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET V43 = 2.5, V46 = 1.5, T67 = 'Field 17', T68 = 'Field 18' WHERE Code = " & Party)
+        KP_DBFY_Conn.Execute("INSERT INTO MasterCategory (MasterCode, SNo, CateCode) VALUES (" & Party & ", 1, 77)")
+        Dim A = C_NMS.LoadAccMaster(Party)
+        Assert.Equal((2.5, 1.5, "Field 18", 77L), (A.udtSalemanDetails.Commission2, A.udtSalemanDetails.Commission3, A.OptFld18, A.udtMasterCategoryDetail(0).CateCode))
+    End Sub
+
+    ' Loading an item for a voucher date copies its price list to that date once, however often it is loaded.
+    <Fact> Public Sub LoadingAnItemCopiesItsPriceListToTheDateOnce()
+        For Each L In {"A", "B"}
+            KP_DBFY_Conn.Execute("INSERT INTO MutiPriceList (MasterCode, AppDate, SalePurType, PriceListCode, Price) VALUES (" & Item & ", #01-Apr-2024#, 9, '" & L & "', '55')")
+        Next
+        Dim D = #5/10/2024#
+        C_NMS.LoadItemMaster(Item, VchDated:=D)
+        C_NMS.LoadItemMaster(Item, VchDated:=D)
+        Assert.Equal(4, Rows("Select PriceListCode From MutiPriceList Where MasterCode = " & Item).Length)
+    End Sub
+
     ' The import tool rewrites a master it already has by passing its code: the code stays, the row is
     ' not doubled, and a credit opening counts positive.
     <Fact> Public Sub SavingUnderAnExistingCodeRewritesTheMaster()
@@ -145,6 +165,15 @@ Public Class MasterVoucherTests
         Assert.Equal(-650.0, C_MS.GetAccountBalance(Party, YearEnd))
         Assert.Equal(-750.0, C_MS.GetAccountBalance(Party, #5/20/2024#))
         Assert.Equal(-350.0, C_MS.GetAccountBalance(Cash, YearEnd))
+    End Sub
+
+    ' A series numbered by month with the month after the number ends in the month's short name.
+    <Fact> Public Sub MonthlySeriesEndsInTheMonthName()
+        KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V1, V6, V7, V9, T1, T2) VALUES (200, 21, 'Monthly', 14, 1, 2, 1, '/', 'R')")
+        Dim V = ReceiptVch(250, #5/10/2024#)
+        V.SeriesCode = 200
+        Call New AccountingVoucherUDT().SetAccvchDetails(V, Receipt, "Admin", BooksFrom)
+        Assert.Equal("R1/MAY", Trim(Rows("Select VchNo From Tran1").Single()(0)))
     End Sub
 
     ' Saving again under a voucher's code rewrites it: one header, only the new lines.
