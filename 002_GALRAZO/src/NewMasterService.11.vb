@@ -115,9 +115,7 @@ Partial Public Class NewMasterService
                 my_recordset.Open(ItmSelQry, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If my_recordset.RecordCount > 0 Then
                     While Not my_recordset.EOF
-                        If Not IsDBNull(my_recordset.Fields("MQty").Value) Then
-                            ' A non-null but zero opening quantity divides by zero and yields
-                            ' Infinity or NaN.
+                        If Not IsDBNull(my_recordset.Fields("MQty").Value) AndAlso CDbl(my_recordset.Fields("MQty").Value) <> 0 Then
                             ItmRate = CDbl(my_recordset.Fields("MAmt").Value) / CDbl(my_recordset.Fields("MQty").Value)
                         End If
                         my_recordset.MoveNext()
@@ -413,7 +411,7 @@ Partial Public Class NewMasterService
                             ' is revalued at the previous unit rate times the new quantity.
                             If my_recordset.Fields("vchtype").Value = 9 Or my_recordset.Fields("vchtype").Value = 3 Then
                                 Popnval = Popnval
-                                Popnval = (NumToWords.KPCurrencyFormat(Popnval / TMainOpnStock, DecPnt)) * MainOpnStock
+                                If TMainOpnStock <> 0 Then Popnval = (NumToWords.KPCurrencyFormat(Popnval / TMainOpnStock, DecPnt)) * MainOpnStock Else Popnval = (NumToWords.KPCurrencyFormat(TP_Qty, DecPnt)) * MainOpnStock
                             Else
                                 Popnval = Popnval + MVal
                             End If
