@@ -67,7 +67,7 @@ Partial Public Class PrintFuntions
     Public Function Tax_Summary_Line2(ByVal TMPVCHCODE As Int64, ByVal TMPSRNO As Int64) As String
         Dim RtnStr As String = "", strSql As String, TMPAMT As String
         strSql = "select top 1 * from (SELECT top 2 taxrate," &
-                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 2 order by taxrate desc"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(strSql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPAMT = ""
@@ -88,7 +88,7 @@ Partial Public Class PrintFuntions
             End If
         Else
             strSql = "select top 1 * from (SELECT top 2 taxrate," &
-                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 2 order by taxrate desc"
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(strSql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             TMPAMT = ""
@@ -115,7 +115,7 @@ Partial Public Class PrintFuntions
     Public Function Tax_Summary_Line3(ByVal TMPVCHCODE As Int64, ByVal TMPSRNO As Int64) As String
         Dim RtnStr As String = "", strSql As String, TMPAMT As String
         strSql = "select top 1 * from (SELECT top 3 taxrate," &
-                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 3 order by taxrate desc"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(strSql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPAMT = ""
@@ -135,10 +135,8 @@ Partial Public Class PrintFuntions
                 End If
             End If
         Else
-            ' The fallback table uses the same nested selection, so the same repeat happens there
-            ' when it holds fewer than three rates.
             strSql = "select top 1 * from (SELECT top 3 taxrate," &
-                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v order by taxrate desc"
+                 "sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & "  group by taxrate order by taxrate asc ) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " group by taxrate) as c) >= 3 order by taxrate desc"
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(strSql, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             TMPAMT = ""
