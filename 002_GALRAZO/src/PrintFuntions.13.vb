@@ -11,9 +11,9 @@ Partial Public Class PrintFuntions
         Dim TMPSTR As String = ""
         ' The inner query keeps the five lowest rates in ascending order, and the outer query
         ' takes the highest of those. For rates 0, 5, 12, 18 and 28 it yields 28. With fewer than
-        ' five rates, the highest existing rate comes back. Doubling single quotes keeps the HSN
+        ' five rates, the count condition gives no row. Doubling single quotes keeps the HSN
         ' code inside its string literal.
-        MSQL1 = "select top 1 * from (SELECT top 5 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v order by taxrate desc"
+        MSQL1 = "select top 1 * from (SELECT top 5 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "' group by taxrate) as c) >= 5 order by taxrate desc"
 
         ' The recordset is shared, and ADO raises an error when Open is called on one that is
         ' already open.
@@ -27,18 +27,18 @@ Partial Public Class PrintFuntions
                     ' Layout 1 shows the HSN code, rate, taxable value, CGST, SGST and total tax,
                     ' in columns 15+9+10+10+10+10 = 64 wide. Field 6 holds IGST+CGST+SGST, so with
                     ' CGST 9 and SGST 9 it prints 18.
-                    TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                    TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                 ElseIf TMPSRNO = 2 Then
                     ' Layout 2 shows IGST in place of CGST and SGST, in columns 15+9+10+10+10 = 54
                     ' wide.
-                    TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                    TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                 End If
             End If
 
         Else
             ' The other-voucher table is read only when the GST summary returned no row. Its
             ' columns come in the same order, so the field indexes below still apply.
-            MSQL1 = "select top 1 * from (SELECT top 5 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v order by taxrate desc"
+            MSQL1 = "select top 1 * from (SELECT top 5 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "' group by taxrate) as c) >= 5 order by taxrate desc"
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(MSQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             MSQL11 = ""
@@ -46,9 +46,9 @@ Partial Public Class PrintFuntions
 
                 If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                     If TMPSRNO = 1 Then
-                        TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                        TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                     ElseIf TMPSRNO = 2 Then
-                        TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                        TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                     End If
                 End If
 
@@ -64,8 +64,8 @@ Partial Public Class PrintFuntions
     Function Tax_Summary_With_HSN_Line6(TMPVCHCODE As Long, TMPSRNO As Long, TMPHSN As String) As String
         Dim MSQL1 As String, MSQL11 As String
         Dim TMPSTR As String = ""
-        ' With fewer than six rates for this HSN code, the highest existing rate is returned.
-        MSQL1 = "select top 1 * from (SELECT top 6 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v order by taxrate desc"
+        ' With fewer than six rates for this HSN code, no row is returned.
+        MSQL1 = "select top 1 * from (SELECT top 6 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "' group by taxrate) as c) >= 6 order by taxrate desc"
 
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(MSQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -74,16 +74,16 @@ Partial Public Class PrintFuntions
 
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If TMPSRNO = 1 Then
-                    TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                    TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                 ElseIf TMPSRNO = 2 Then
-                    TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                    TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                 End If
             End If
 
         Else
             ' The other-voucher table is queried only when the GST summary has no row for this
             ' voucher and HSN code.
-            MSQL1 = "select top 1 * from (SELECT top 6 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v order by taxrate desc"
+            MSQL1 = "select top 1 * from (SELECT top 6 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "' group by taxrate) as c) >= 6 order by taxrate desc"
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(MSQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             MSQL11 = ""
@@ -91,9 +91,9 @@ Partial Public Class PrintFuntions
 
                 If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                     If TMPSRNO = 1 Then
-                        TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                        TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                     ElseIf TMPSRNO = 2 Then
-                        TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                        TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                     End If
                 End If
 
@@ -109,8 +109,8 @@ Partial Public Class PrintFuntions
     Function Tax_Summary_With_HSN_Line7(TMPVCHCODE As Long, TMPSRNO As Long, TMPHSN As String) As String
         Dim MSQL1 As String, MSQL11 As String
         Dim TMPSTR As String = ""
-        ' With fewer than seven rates for this HSN code, the highest existing rate is returned.
-        MSQL1 = "select top 1 * from (SELECT top 7 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v order by taxrate desc"
+        ' With fewer than seven rates for this HSN code, no row is returned.
+        MSQL1 = "select top 1 * from (SELECT top 7 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v where (select count(*) from (select taxrate from gstsummary where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "' group by taxrate) as c) >= 7 order by taxrate desc"
 
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(MSQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -119,16 +119,16 @@ Partial Public Class PrintFuntions
 
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If TMPSRNO = 1 Then
-                    TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                    TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                 ElseIf TMPSRNO = 2 Then
-                    TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                    TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                 End If
             End If
 
         Else
             ' The other-voucher table is queried only when the GST summary has no row for this
             ' voucher and HSN code.
-            MSQL1 = "select top 1 * from (SELECT top 7 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v order by taxrate desc"
+            MSQL1 = "select top 1 * from (SELECT top 7 hsncode,taxrate,sum(taxamt),sum(igstamt),sum(cgstamt),sum(sgstamt),sum(igstamt)+sum(cgstamt)+sum(sgstamt) from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "'  group by taxrate,hsncode order by taxrate asc) as v where (select count(*) from (select taxrate from GSTSummaryOtherVch where vchcode=" & TMPVCHCODE & " and hsncode='" & Replace(TMPHSN, "'", "''") & "' group by taxrate) as c) >= 7 order by taxrate desc"
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(MSQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             MSQL11 = ""
@@ -136,9 +136,9 @@ Partial Public Class PrintFuntions
 
                 If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                     If TMPSRNO = 1 Then
-                        TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                        TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(4).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(5).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                     ElseIf TMPSRNO = 2 Then
-                        TMPSTR = "{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
+                        TMPSTR = "{TEXT," & CStr(KP_DBFY_Rs.Fields(0).Value) & ",15,L}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(1).Value, 2) & "%,9,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(2).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(3).Value, 2) & ",10,R}{TEXT," & KPCurrencyFormat(KP_DBFY_Rs.Fields(6).Value, 2) & ",10,R}"
                     End If
                 End If
 
