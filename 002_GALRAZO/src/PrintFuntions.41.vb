@@ -139,7 +139,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' Only the first tran2 row for this serial is checked. When v26 is 0 the answer is "*"
             ' and master1 is never read.
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 BS_Type_Add_Less = "*"
             Else
                 ' Reopening the shared recordset drops the v26 row, which is no longer needed once
@@ -174,7 +174,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry1_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=1 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -203,7 +203,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry2_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=2 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -232,7 +232,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry3_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=3 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -261,7 +261,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry4_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=4 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -290,7 +290,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry5_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=5 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -319,7 +319,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry6_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=6 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -348,7 +348,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields(0).Value = 0 Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
                 Bill_Sundry7_Type_Add_Less = "*"
             Else
                 SqlStr1 = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=7 AND VCHCODE=" & TMPVCHCODE & ")"
