@@ -283,7 +283,7 @@ Partial Public Class UpdateRelease
         Save_Sql_Access_Table(sqlstring, 1)
         sqlstring = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 117,'Optional_Field_12','GrdTag_Acc_OptFld12',1,2 )"
         Save_Sql_Access_Table(sqlstring, 1)
-        sqlstring = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 118,'Optional_Field_3','GrdTag_Acc_OptFld13',1,2 )"
+        sqlstring = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 118,'Optional_Field_13','GrdTag_Acc_OptFld13',1,2 )"
         Save_Sql_Access_Table(sqlstring, 1)
         sqlstring = " INSERT INTO AccItemMultiConfig ([SrNo],[FieldName],[TagName],[List],[Type]) VALUES ( 119,'Optional_Field_14','GrdTag_Acc_OptFld14',1,2 )"
         Save_Sql_Access_Table(sqlstring, 1)
