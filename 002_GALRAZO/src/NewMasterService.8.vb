@@ -29,8 +29,7 @@ Partial Public Class NewMasterService
         If rst.State = ADODB.ObjectStateEnum.adStateOpen Then rst.Close()
         ' Nothing is written back here, so the batch-optimistic lock only shapes the cursor.
         rst.Open(qry, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-        Dim rstIsOpen As Boolean = (rst.State = ADODB.ObjectStateEnum.adStateOpen)
-        If Not rstIsOpen Then Exit Function
+        If rst.State <> ADODB.ObjectStateEnum.adStateOpen Then Exit Function
 
         With rst
 
