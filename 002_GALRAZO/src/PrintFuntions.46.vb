@@ -175,14 +175,14 @@ Partial Public Class PrintFuntions
     End Function
 
     ''' <summary>
-    ''' Same lookup and negative-TMPSRNO rule as Item_Sale_Price_Alt_Unit, reading V28.
+    ''' Same lookup and negative-TMPSRNO rule as Item_Sale_Price_Alt_Unit, reading V30.
     ''' </summary>
     Public Function Item_Min_Price_Sub_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
         Dim Tmp_Z As String
-        Tmp_Z = "SELECT V28 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V28 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Tmp_Z = "SELECT V30 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then Tmp_Z = "SELECT V30 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
@@ -195,14 +195,14 @@ Partial Public Class PrintFuntions
     End Function
 
     ''' <summary>
-    ''' Same lookup and negative-TMPSRNO rule as Item_Sale_Price_Alt_Unit, reading V28.
+    ''' Same lookup and negative-TMPSRNO rule as Item_Sale_Price_Alt_Unit, reading V29.
     ''' </summary>
     Public Function Item_Min_Price_Alt_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
         Dim Tmp_Z As String
-        Tmp_Z = "SELECT V28 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V28 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Tmp_Z = "SELECT V29 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then Tmp_Z = "SELECT V29 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
