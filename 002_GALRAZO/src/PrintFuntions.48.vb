@@ -165,7 +165,7 @@ Partial Public Class PrintFuntions
         Dim rsA As String
         Invoice_Removal_Date_Time = ""
         ' The first field is null-checked before the two are joined with a space.
-        sq = "select t7,t8 from tran1 where vchcode=" & TMPVCHCODE & ""
+        sq = "select t8,t9 from tran1 where vchcode=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(sq, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         rsA = ""
