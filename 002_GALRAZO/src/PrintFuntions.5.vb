@@ -108,9 +108,10 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             ' If several caption rows match the series and srno, only the first one is used.
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name1 = Str123
     End Function
@@ -131,9 +132,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 2 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name2 = Str123
     End Function
@@ -154,9 +156,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 3 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name3 = Str123
     End Function
@@ -177,9 +180,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 4 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name4 = Str123
     End Function
@@ -200,9 +204,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 5 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name5 = Str123
     End Function
@@ -223,9 +228,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 6 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name6 = Str123
     End Function
@@ -246,9 +252,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 7 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name7 = Str123
     End Function
@@ -269,9 +276,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 8 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name8 = Str123
     End Function
@@ -292,9 +300,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 9 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name9 = Str123
     End Function
@@ -315,9 +324,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 10 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name10 = Str123
     End Function
@@ -338,9 +348,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 11 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name11 = Str123
     End Function
@@ -361,9 +372,10 @@ Partial Public Class PrintFuntions
             SQL1 = "SELECT caption FROM masteroptional WHERE Mastercode = " & KP_DBFY_Rs.Fields(0).Value & " and  srno = " & 12 & " "
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            If Rs.RecordCount > 0 Then
+            If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
                 Str123 = Rs.Fields(0).Value
             End If
+            Rs.Close()
         End If
         Voucher_Optional_Field_Name12 = Str123
     End Function
