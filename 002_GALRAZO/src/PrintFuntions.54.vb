@@ -17,7 +17,7 @@ Partial Public Class PrintFuntions
             ' voucher dated on or before this line's date. The current voucher is excluded, so the
             ' figure leaves out this voucher's own lines, and other vouchers on the same date are
             ' all counted whatever their order.
-            RsTemp2 = " select sum(opnstock) as opnstockTotal from ( select sum(v1) as opnstock from tran2 as t  where t.mastercode1=" & KP_DBFY_Rs.Fields(0).Value & " and t.mastercode2 = " & KP_DBFY_Rs.Fields(1).Value & " and t.vchcode <> " & KP_DBFY_Rs.Fields(3).Value & " and t.dated <=  " & Me.getDate(KP_DBFY_Rs.Fields(2).Value) & ""
+            RsTemp2 = " select sum(opnstock) as opnstockTotal from ( select sum(v1) as opnstock from tran2 as t  where t.mastercode1=" & KP_DBFY_Rs.Fields(0).Value & " and t.mastercode2 = " & KP_DBFY_Rs.Fields(1).Value & " and t.vchcode <> " & KP_DBFY_Rs.Fields(3).Value & " and t.dated <=  " & KP_DateQry(KP_DBFY_Rs.Fields(2).Value, 0) & ""
             RsTemp2 = RsTemp2 & " union all"
             ' UNION ALL adds the item's opening stock from masteropnitem as one more row. The
             ' outer SUM skips NULL rows, so an item with no other transactions still shows its
@@ -34,6 +34,7 @@ Partial Public Class PrintFuntions
                     Item_Current_Stock = KPMainQtyFormat(CDbl(RsTemp.Fields(0).Value))
                 End If
             End If
+            If RsTemp.State = 1 Then RsTemp.Close()
         End If
     End Function
 
