@@ -143,10 +143,11 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(sqlstr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPFORUSE = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
                 ' Net price per alternate unit is V151 divided by v5; with V151 = 600 and v5 = 12
-                ' this prints 50. Only v5 is tested for null before dividing.
-                TMPQTY = KP_DBFY_Rs.Fields(1).Value / KP_DBFY_Rs.Fields(0).Value
+                ' this prints 50. A zero v5 prints a zero price, as Price_Before_GST_Tax_Alt_Unit does.
+                TMPQTY = 0
+                If KP_DBFY_Rs.Fields(0).Value <> 0 Then TMPQTY = KP_DBFY_Rs.Fields(1).Value / KP_DBFY_Rs.Fields(0).Value
                 Nett_Price_Alt_Unit = KPPriceFormat(TMPQTY)
                 ' A negative result is printed without its sign, so -50 prints the same as 50.
                 If TMPQTY < 0 Then Nett_Price_Alt_Unit = KPPriceFormat(TMPQTY * -1)
@@ -162,10 +163,11 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(sqlstr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         TMPFORUSE = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
                 ' Net price per sub unit is V151 divided by v8; with V151 = 600 and v8 = 120 this
                 ' prints 5.
-                TMPQTY = KP_DBFY_Rs.Fields(1).Value / KP_DBFY_Rs.Fields(0).Value
+                TMPQTY = 0
+                If KP_DBFY_Rs.Fields(0).Value <> 0 Then TMPQTY = KP_DBFY_Rs.Fields(1).Value / KP_DBFY_Rs.Fields(0).Value
                 Nett_Price_Sub_Unit = KPPriceFormat(TMPQTY)
                 ' The sign is dropped here too, so credit lines print positive prices.
                 If TMPQTY < 0 Then Nett_Price_Sub_Unit = KPPriceFormat(TMPQTY * -1)
