@@ -135,14 +135,14 @@ Partial Public Class PrintFuntions
     End Function
 
     ''' <summary>
-    ''' V27 to V31 are joined with " + " inside the SQL, so the single MARKUP column is the value
-    ''' KPCurrencyFormat receives.
+    ''' V27 to V31 are added inside the SQL, as in Multiple_Discount_Amount_Item_Total, so the
+    ''' single MARKUP column is the total KPCurrencyFormat receives.
     ''' </summary>
     Public Function Multiple_Markup_Basis_Item_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         'These 5 columns are similar to Multiple Discount.Item Total
         Multiple_Markup_Basis_Item_Total = ""
         Dim DE As String
-        DE = "SELECT ( V27 & ' + ' & V28 & ' + ' & V29 & ' + ' & V30 & ' + ' & V31 ) AS MARKUP FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        DE = "SELECT ( V27 + V28 + V29 + V30 + V31 ) AS MARKUP FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(DE, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Multiple_Markup_Basis_Item_Total = ""
