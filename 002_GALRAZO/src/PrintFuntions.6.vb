@@ -27,8 +27,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name13 = RETRUN_VALUE
     End Function
@@ -50,8 +51,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name14 = RETRUN_VALUE
     End Function
@@ -73,8 +75,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name15 = RETRUN_VALUE
     End Function
@@ -96,8 +99,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name16 = RETRUN_VALUE
     End Function
@@ -119,8 +123,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name17 = RETRUN_VALUE
     End Function
@@ -142,8 +147,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name18 = RETRUN_VALUE
     End Function
@@ -165,8 +171,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name19 = RETRUN_VALUE
     End Function
@@ -188,8 +195,9 @@ Partial Public Class PrintFuntions
             If RST.State = 1 Then RST.Close()
             RST.Open(JSSQL, KP_DBFY_Conn, 1, 3)
             If RST.RecordCount > 0 Then
-                RETRUN_VALUE = RST.Fields(0).Value
+                If Not IsDBNull(RST.Fields(0).Value) Then RETRUN_VALUE = RST.Fields(0).Value
             End If
+            RST.Close()
         End If
         Voucher_Optional_Field_Name20 = RETRUN_VALUE
     End Function
@@ -233,13 +241,15 @@ Partial Public Class PrintFuntions
                             If TMPRST.State = 1 Then TMPRST.Close()
                             TMPRST.Open(IIIISQL, KP_DBFY_Conn, 1, 3)
                             If TMPRST.RecordCount > 0 Then
-                                RETRUN_VALUE = TMPRST.Fields(0).Value
+                                If Not IsDBNull(TMPRST.Fields(0).Value) Then RETRUN_VALUE = TMPRST.Fields(0).Value
                             End If
                         End If
                     End If
                 End If
             End If
         End If
+        If RST.State = 1 Then RST.Close()
+        If TMPRST.State = 1 Then TMPRST.Close()
         Vch_Opt_Field = RETRUN_VALUE
     End Function
     ''' <summary>
@@ -276,12 +286,14 @@ Partial Public Class PrintFuntions
                         If TMPRST.State = 1 Then TMPRST.Close()
                         TMPRST.Open(IIIISQL, KP_DBFY_Conn, 1, 3)
                         If TMPRST.RecordCount > 0 Then
-                            RETRUN_VALUE = TMPRST.Fields(0).Value
+                            If Not IsDBNull(TMPRST.Fields(0).Value) Then RETRUN_VALUE = TMPRST.Fields(0).Value
                         End If
                     End If
                 End If
             End If
         End If
+        If RST.State = 1 Then RST.Close()
+        If TMPRST.State = 1 Then TMPRST.Close()
         Voucher_Optional_Field = RETRUN_VALUE
     End Function
     ''' <summary>
