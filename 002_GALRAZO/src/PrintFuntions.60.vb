@@ -187,27 +187,27 @@ Partial Public Class PrintFuntions
             ' before it still appear. Example: v27=2, v28=0, v29=1.5, v30=0, v31=0 with dsc1=0,
             ' dsc2=1, dsc3=2 and item name Kg gives "%+/Amt+/Kg". If all five are zero the result
             ' stays empty.
-            If GlobalConntion.KP_DBFY_Rs.Fields(0).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(0).Value <> 0 Then
                 Markup_Basis_Details = ""
                 Markup_Basis_Details = Markup_Basis_Details & MarkupStr1
 
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(1).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(1).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(1).Value <> 0 Then
                 Markup_Basis_Details = ""
                 Markup_Basis_Details = Markup_Basis_Details & MarkupStr1 & "+" & MarkupStr2
 
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(2).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(2).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(2).Value <> 0 Then
                 Markup_Basis_Details = ""
                 Markup_Basis_Details = Markup_Basis_Details & MarkupStr1 & "+" & MarkupStr2 & "+" & MarkupStr3
 
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(3).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(3).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(3).Value <> 0 Then
                 Markup_Basis_Details = ""
                 Markup_Basis_Details = Markup_Basis_Details & MarkupStr1 & "+" & MarkupStr2 & "+" & MarkupStr3 & "+" & MarkupStr4
 
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(4).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(4).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(4).Value <> 0 Then
                 Markup_Basis_Details = ""
                 Markup_Basis_Details = Markup_Basis_Details & MarkupStr1 & "+" & MarkupStr2 & "+" & MarkupStr3 & "+" & MarkupStr4 & "+" & MarkupStr5
 
@@ -233,10 +233,10 @@ Partial Public Class PrintFuntions
         Dim MarkupStr As String = ""
 
 
-        ' In SQL, if any one of V124..V128 is null the whole sum is null, so the total comes back
-        ' empty instead of adding the others. Example: 10, 0, 5.5, 0 and 0 give 15.5, formatted
+        ' The five amounts V124..V128 are read separately and the non-null ones are added here.
+        ' Example: 10, 0, 5.5, 0 and 0 give 15.5, formatted
         ' with 2 decimals.
-        Dim TMPSTR = "SELECT (V124+V125+V126+V127+V128) as amt FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim TMPSTR = "SELECT V124,V125,V126,V127,V128 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = ConnectionState.Open Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(TMPSTR, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
@@ -244,9 +244,18 @@ Partial Public Class PrintFuntions
 
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
 
-            ' A null sum is left as an empty string and is not passed to the formatter.
-            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
-                Mkp = NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
+            ' If all five amounts are null the result is left as an empty string and nothing is
+            ' passed to the formatter.
+            Dim Total As Decimal = 0
+            Dim Found As Boolean = False
+            For i As Integer = 0 To 4
+                If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(i).Value) Then
+                    Total += CDec(GlobalConntion.KP_DBFY_Rs.Fields(i).Value)
+                    Found = True
+                End If
+            Next
+            If Found Then
+                Mkp = NumToWords.KPCurrencyFormat(Total, 2)
             End If
         End If
 
