@@ -23,23 +23,23 @@ Partial Public Class PrintFuntions
         ' branch wins and the text is v38+v39+v40, such as "2+1.5+3". The flags must be checked in
         ' this order, v27 first and v31 last, so the longest applicable chain survives.
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
-            If GlobalConntion.KP_DBFY_Rs.Fields(0).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(0).Value <> 0 Then
                 TmpSql = ""
                 TmpSql = TmpSql & GlobalConntion.KP_DBFY_Rs.Fields(5).Value
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(1).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(1).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(1).Value <> 0 Then
                 TmpSql = ""
                 TmpSql = TmpSql & GlobalConntion.KP_DBFY_Rs.Fields(5).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(6).Value
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(2).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(2).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(2).Value <> 0 Then
                 TmpSql = ""
                 TmpSql = TmpSql & GlobalConntion.KP_DBFY_Rs.Fields(5).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(6).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(7).Value
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(3).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(3).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(3).Value <> 0 Then
                 TmpSql = ""
                 TmpSql = TmpSql & GlobalConntion.KP_DBFY_Rs.Fields(5).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(6).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(7).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(8).Value
             End If
-            If GlobalConntion.KP_DBFY_Rs.Fields(4).Value <> 0 Then
+            If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(4).Value) AndAlso GlobalConntion.KP_DBFY_Rs.Fields(4).Value <> 0 Then
                 TmpSql = ""
                 TmpSql = TmpSql & GlobalConntion.KP_DBFY_Rs.Fields(5).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(6).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(7).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(8).Value & "+" & GlobalConntion.KP_DBFY_Rs.Fields(9).Value
             End If
@@ -240,9 +240,8 @@ Partial Public Class PrintFuntions
         TmpStr = ""
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
-                ' Here the rate is converted implicitly, while the GSTSummaryOtherVch branch below
-                ' passes it through KPCurrencyFormat with 2 decimals. So the printed text depends
-                ' on which table held the row.
+                ' Here the rate is converted implicitly, as in the GSTSummaryOtherVch branch below,
+                ' so the printed text is the same whichever table held the row.
                 TmpStr = GlobalConntion.KP_DBFY_Rs.Fields(0).Value
                 If GlobalConntion.KP_DBFY_Rs.Fields(0).Value < 0 Then TmpStr = GlobalConntion.KP_DBFY_Rs.Fields(0).Value * -1
             End If
@@ -253,8 +252,8 @@ Partial Public Class PrintFuntions
             GlobalConntion.KP_DBFY_Rs.Open(TmpSql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
                 If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
-                    TmpStr = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
-                    If GlobalConntion.KP_DBFY_Rs.Fields(0).Value < 0 Then TmpStr = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value * -1, 2)
+                    TmpStr = GlobalConntion.KP_DBFY_Rs.Fields(0).Value
+                    If GlobalConntion.KP_DBFY_Rs.Fields(0).Value < 0 Then TmpStr = GlobalConntion.KP_DBFY_Rs.Fields(0).Value * -1
                 End If
             End If
         End If
