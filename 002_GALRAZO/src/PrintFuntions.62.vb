@@ -294,32 +294,41 @@ Partial Public Class PrintFuntions
         Dim vQuery As String
         Dim vAmt As String
 
-        ' The division happens inside SQL, so tax per unit is the line's total tax over
-        ' itmmainqty. For example, 180 / 10 gives 18.
-        vQuery = "SELECT ((igstamt+cgstamt+sgstamt)/itmmainqty) FROM gstsummary WHERE SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim vTax As Double
+        ' Tax per unit is the line's total tax over itmmainqty; a zero quantity prints a zero
+        ' value. For example, 180 / 10 gives 18.
+        vQuery = "SELECT (igstamt+cgstamt+sgstamt), itmmainqty FROM gstsummary WHERE SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(vQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         GST_Per_Unit = ""
         vAmt = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                If KP_DBFY_Rs.Fields(0).Value < 0 Then
-                    GST_Per_Unit = KPCurrencyFormat((KP_DBFY_Rs.Fields(0).Value * -1), 2)
+            If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
+                vTax = 0
+                If KP_DBFY_Rs.Fields(1).Value <> 0 Then
+                    vTax = (KP_DBFY_Rs.Fields(0).Value / KP_DBFY_Rs.Fields(1).Value)
+                End If
+                If vTax < 0 Then
+                    GST_Per_Unit = KPCurrencyFormat((vTax * -1), 2)
                 Else
-                    GST_Per_Unit = KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
+                    GST_Per_Unit = KPCurrencyFormat(vTax, 2)
                 End If
             End If
         Else
-            vQuery = "SELECT ((igstamt+cgstamt+sgstamt)/itmmainqty) FROM GSTSummaryOtherVch WHERE SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+            vQuery = "SELECT (igstamt+cgstamt+sgstamt), itmmainqty FROM GSTSummaryOtherVch WHERE SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
             KP_DBFY_Rs.Open(vQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             If KP_DBFY_Rs.RecordCount > 0 Then
-                If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                    If KP_DBFY_Rs.Fields(0).Value < 0 Then
-                        GST_Per_Unit = KPCurrencyFormat((KP_DBFY_Rs.Fields(0).Value * -1), 2)
+                If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(1).Value) Then
+                    vTax = 0
+                    If KP_DBFY_Rs.Fields(1).Value <> 0 Then
+                        vTax = (KP_DBFY_Rs.Fields(0).Value / KP_DBFY_Rs.Fields(1).Value)
+                    End If
+                    If vTax < 0 Then
+                        GST_Per_Unit = KPCurrencyFormat((vTax * -1), 2)
                     Else
-                        GST_Per_Unit = KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
+                        GST_Per_Unit = KPCurrencyFormat(vTax, 2)
                     End If
                 End If
             End If
