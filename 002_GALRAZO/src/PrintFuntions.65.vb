@@ -13,9 +13,9 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             ' A SUM over no matching rows still returns one row holding NULL. So a voucher with no
-            ' summary rows leaves the result as the empty string.
+            ' summary rows falls through to the other-voucher table.
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 Cess_GST_Grand_Total = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value), 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -23,7 +23,7 @@ Partial Public Class PrintFuntions
                 End If
             End If
         Else
-            ' The other-voucher table is read only when the first query reports no records. Its
+            ' The other-voucher table is read only when the first sum is NULL. Its
             ' sum then replaces, not adds to, the first.
             SQL = "SELECT sum(SurchargeAmt) FROM GSTSummaryOtherVch WHERE VCHCODE= " & TMPVCHCODE & " "
             If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -49,7 +49,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 IGST_Value_Invoice = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value), 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -81,7 +81,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 ' The words text keeps the sign of the sum and converts through Decimal rather
                 ' than Double.
@@ -109,7 +109,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 CGST_Amount_Sub_Total = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value), 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -143,7 +143,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 CGST_Grand_Total = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value), 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -175,7 +175,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 CGST_In_Words = NumToWords.AmtInWord(CDec(KP_DBFY_Rs.Fields(0).Value))
             End If
@@ -200,7 +200,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 SGST_Grand_Total = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value), 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -234,7 +234,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 SGST_In_Words = NumToWords.AmtInWord(CDec(KP_DBFY_Rs.Fields(0).Value))
             End If
@@ -260,7 +260,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, 2, 3)
         Dim TMPDRCR As String = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 ' Unlike the state tax grand total, this subtotal passes a negative sum with its
                 ' sign.
