@@ -442,7 +442,7 @@ Partial Public Class PrintFuntions
 		Multiple_Disc_Amt_Grand_Total = ""
 		If KP_DBFY_Rs.RecordCount > 0 Then
 			If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-				op = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value) + CDbl(KP_DBFY_Rs.Fields(1).Value) + CDbl(KP_DBFY_Rs.Fields(2).Value) + CDbl(KP_DBFY_Rs.Fields(3).Value) + CDbl(KP_DBFY_Rs.Fields(4).Value), 2)
+				op = NumToWords.KPCurrencyFormat(CDbl(KP_DBFY_Rs.Fields(0).Value) + CDbl(IIf(IsDBNull(KP_DBFY_Rs.Fields(1).Value), 0, KP_DBFY_Rs.Fields(1).Value)) + CDbl(IIf(IsDBNull(KP_DBFY_Rs.Fields(2).Value), 0, KP_DBFY_Rs.Fields(2).Value)) + CDbl(IIf(IsDBNull(KP_DBFY_Rs.Fields(3).Value), 0, KP_DBFY_Rs.Fields(3).Value)) + CDbl(IIf(IsDBNull(KP_DBFY_Rs.Fields(4).Value), 0, KP_DBFY_Rs.Fields(4).Value)), 2)
 			End If
 		End If
 		Return op
