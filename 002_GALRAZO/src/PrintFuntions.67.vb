@@ -17,7 +17,7 @@ Partial Public Class PrintFuntions
         ' Adds the five summed columns into one figure, e.g. 10 + 5 + 0 + 0 + 2.5 prints as 17.50.
         ' When the voucher has no matching lines, the first sum is NULL and an empty string is
         ' returned.
-        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Discount_Amt_Grand_Total = KPCurrencyFormat(CDbl(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(1).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(2).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(3).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(4).Value), 2)
+        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Discount_Amt_Grand_Total = KPCurrencyFormat(CDbl(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) + CDbl(IIf(IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(1).Value), 0, GlobalConntion.KP_DBFY_Rs.Fields(1).Value)) + CDbl(IIf(IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(2).Value), 0, GlobalConntion.KP_DBFY_Rs.Fields(2).Value)) + CDbl(IIf(IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(3).Value), 0, GlobalConntion.KP_DBFY_Rs.Fields(3).Value)) + CDbl(IIf(IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(4).Value), 0, GlobalConntion.KP_DBFY_Rs.Fields(4).Value)), 2)
     End Function
 
     Public Function Multiple_Markup_Amt_Grand_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
@@ -80,7 +80,7 @@ Partial Public Class PrintFuntions
         ' With UNION ALL, each part adds its own row. A part with no data gives NULL, which the
         ' outer SUM skips. Opening 1000 with postings of -250 and CurrentAmt 50 gives 800.
         Dim SQLStr1 As String = " select sum(AccBal) as AccBalance from (select v12  as AccBal from master1 where code= " & MasterCode _
-            & " union all Select sum(v3) as AccBal from tran2 where [Mastercode1]  = " & MasterCode & " and  [dated] <= " & getDate(RepDate) & " ) as v"
+            & " union all Select sum(v3) as AccBal from tran2 where [Mastercode1]  = " & MasterCode & " and  [dated] <= " & KP_DateQry(RepDate, 0) & " ) as v"
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLStr1, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
@@ -99,7 +99,7 @@ Partial Public Class PrintFuntions
     Public Function GetAccountPrevBalance(ByVal MasterCode As Long, ByVal RepDate As Date, ByVal Vchcode As Long, Optional CurrentAmt As Double = 0) As Double
         GetAccountPrevBalance = CurrentAmt
         Dim SQLStr1 As String = " select sum(AccBal) as AccBalance from (select v12  as AccBal from master1 where code= " & MasterCode _
-            & " union all Select sum(v3) as AccBal from tran2 where [Mastercode1]  = " & MasterCode & " and  [dated] <= " & getDate(RepDate) & " and [vchcode] <> " & Vchcode & " ) as v"
+            & " union all Select sum(v3) as AccBal from tran2 where [Mastercode1]  = " & MasterCode & " and  [dated] <= " & KP_DateQry(RepDate, 0) & " and [vchcode] <> " & Vchcode & " ) as v"
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLStr1, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenKeyset, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
@@ -130,7 +130,7 @@ Partial Public Class PrintFuntions
         ' Rows with vchcode 0 are left out of the tran2 part. The masteropnitem part has no date
         ' filter, so it always counts.
         Dim SQLQuery As String = " select sum(opnstock) as opnstockTotal from ( select sum(v1) as opnstock from tran2 as t " &
-            " where t.mastercode1=" & ItemMasterCode & " and t.mastercode2 = " & MCMasterCode & " and t.vchcode <> 0 and t.dated <=  " & getDate(RepDate) & "" &
+            " where t.mastercode1=" & ItemMasterCode & " and t.mastercode2 = " & MCMasterCode & " and t.vchcode <> 0 and t.dated <=  " & KP_DateQry(RepDate, 0) & "" &
             "" &
             " union all" &
             " select (v1) as opnstock " &
@@ -199,13 +199,13 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         IGST_Total = ""
-        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
+        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                 IGST_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
             End If
         Else
-            ' GSTSummaryOtherVch is read only when the first query reports zero rows. A NULL sum
-            ' from gstsummary leaves an empty string and does not fall back.
+            ' GSTSummaryOtherVch is read when the first query reports zero rows or a NULL sum
+            ' from gstsummary.
             SQLstr = "SELECT sum(igstamt) FROM GSTSummaryOtherVch WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
             If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
             GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
@@ -225,7 +225,7 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         CGST_Total = ""
-        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
+        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                 CGST_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
             End If
@@ -248,7 +248,7 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         SGST_Total = ""
-        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
+        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then
                 SGST_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
             End If
