@@ -74,7 +74,7 @@ Partial Public Class PrintFuntions
 
         ' The three sums are added in SQL, where NULL plus a number gives NULL. If the matched
         ' rows hold only NULL in one tax column, for example 9 + 9 + NULL, the whole total is NULL
-        ' and the field prints empty.
+        ' and the other-voucher table is read instead.
         TMPSTR1 = "SELECT sum(igstamt)+sum(cgstamt)+sum(sgstamt) FROM gstsummary" & " WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
 
 
@@ -83,13 +83,13 @@ Partial Public Class PrintFuntions
 
 
         GST_Total = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
                 TMPSTR2 = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
             End If
         Else
 
-            ' This second table is read only when the first query reports no positive RecordCount.
+            ' This second table is read only when the first query gives no row or a NULL total.
             ' It uses the same running-total rule of SRNO up to and including TMPSRNO.
             TMPSTR1 = "SELECT sum(igstamt)+sum(cgstamt)+sum(sgstamt) FROM GSTSummaryOtherVch" & " WHERE SRNO <= " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
 
@@ -128,7 +128,7 @@ Partial Public Class PrintFuntions
 
 
         GST_Grand_Total = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
 
 
