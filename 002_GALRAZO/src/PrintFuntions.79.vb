@@ -105,9 +105,9 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(tmpSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            ' When the item's parent group has V11 = 1, that group's own parameter count replaces
-            ' the default. Only the first group row is read.
-            If KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            ' When the item's parent group has V11 = 1 and a parameter count, that group's own count
+            ' replaces the default. Only the first group row is read.
+            If Not IsDBNull(KP_DBFY_Rs.Fields("V11").Value) AndAlso KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields("pno").Value) Then
                 no = KP_DBFY_Rs.Fields("pno").Value
             End If
         End If
