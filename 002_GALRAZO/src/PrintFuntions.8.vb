@@ -36,10 +36,10 @@ Partial Public Class PrintFuntions
     End Function
     Function Voucher_Printing_Time(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim TMPSTR = " "
-        ' HH gives a 24-hour clock, and tt adds the culture's AM/PM designator as well, so 2:05:09
-        ' in the afternoon prints as "14:05:09 PM". This is the clock at print time, not the
+        ' hh gives a 12-hour clock, and tt adds the culture's AM/PM designator, so 2:05:09
+        ' in the afternoon prints as "02:05:09 PM". This is the clock at print time, not the
         ' stored entry time.
-        TMPSTR = Format(Now, "HH:mm:ss tt")
+        TMPSTR = Format(Now, "hh:mm:ss tt")
         Voucher_Printing_Time = TMPSTR
     End Function
     Function Voucher_Creation_Date(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
@@ -378,7 +378,9 @@ Partial Public Class PrintFuntions
 
         msg = ""
         If KP_DBFY_Rs.RecordCount = 1 Then
-            TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            End If
         Else
             TMPSTR = "Unit"
         End If
@@ -399,7 +401,9 @@ Partial Public Class PrintFuntions
 
         msg = ""
         If KP_DBFY_Rs.RecordCount = 1 Then
-            TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            End If
         Else
             TMPSTR = "Unit"
         End If
@@ -420,7 +424,9 @@ Partial Public Class PrintFuntions
 
         msg = ""
         If KP_DBFY_Rs.RecordCount = 1 Then
-            TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            End If
         Else
             TMPSTR = "Unit"
         End If
@@ -441,7 +447,9 @@ Partial Public Class PrintFuntions
 
         msg = ""
         If KP_DBFY_Rs.RecordCount = 1 Then
-            TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            End If
         Else
             TMPSTR = "Unit"
         End If
@@ -462,7 +470,9 @@ Partial Public Class PrintFuntions
 
         msg = ""
         If KP_DBFY_Rs.RecordCount = 1 Then
-            TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            End If
         Else
             TMPSTR = "Unit"
         End If
@@ -484,7 +494,9 @@ Partial Public Class PrintFuntions
 
         msg = ""
         If KP_DBFY_Rs.RecordCount = 1 Then
-            TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
+                TMPSTR = KP_DBFY_Rs.Fields(0).Value
+            End If
         Else
             TMPSTR = "Unit"
         End If
