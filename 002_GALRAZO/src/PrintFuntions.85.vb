@@ -44,9 +44,9 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(strSQL, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
-            ' The group's own count replaces the configured one only when its V11 is 1, and only
-            ' the first returned group is checked.
-            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            ' The group's own count replaces the configured one only when its V11 is 1 and it has
+            ' a count, and only the first returned group is checked.
+            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("pno").Value) Then
                 T_PNos = GlobalConntion.KP_DBFY_Rs.Fields("pno").Value
             End If
         End If
@@ -139,6 +139,10 @@ Partial Public Class PrintFuntions
                     If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("Para5").Value) Then
                         BT_str = BT_str & MasterParameterCode2Name(GlobalConntion.KP_DBFY_Rs.Fields("Para5").Value)
                     End If
+                End If
+
+                If BT_str.EndsWith(" , ") Then
+                    BT_str = BT_str.Substring(0, BT_str.Length - 3)
                 End If
 
                 ' A null or zero quantity is left out entirely, not printed as 0.
