@@ -67,9 +67,9 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(QRy, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' The parameter count from Configuration2 is replaced by the item group's own
-            ' NumberOfParameter only when the group's V11 is 1. Only the first returned group row
-            ' is read.
-            If KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            ' NumberOfParameter only when the group's V11 is 1 and the group has a NumberOfParameter.
+            ' Only the first returned group row is read.
+            If KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields("pno").Value) Then
                 ParamNumber = KP_DBFY_Rs.Fields("pno").Value
             End If
         End If
@@ -97,8 +97,8 @@ Partial Public Class PrintFuntions
                 TMPTxt = ""
 
 
-                ' The lot number is always followed by a separator, so the parameters that come
-                ' next are set apart from it.
+                ' The lot number is followed by a separator, so the parameters that come
+                ' next are set apart from it. A separator left at the end is dropped below.
                 If Not IsDBNull(KP_DBFY_Rs.Fields("LotNo").Value) And ShowLotNo Then  'Lot No
                     TMPTxt = TMPTxt & KP_DBFY_Rs.Fields("LotNo").Value & " , "
                 End If
@@ -158,6 +158,10 @@ Partial Public Class PrintFuntions
                     If Not IsDBNull(KP_DBFY_Rs.Fields("Para5").Value) Then
                         TMPTxt = TMPTxt & MasterParameterCode2Name(KP_DBFY_Rs.Fields("Para5").Value)
                     End If
+                End If
+
+                If TMPTxt.EndsWith(" , ") Then
+                    TMPTxt = TMPTxt.Substring(0, TMPTxt.Length - 3)
                 End If
 
                 ' A zero or null MRP is skipped. From here on, each value is prefixed with a
