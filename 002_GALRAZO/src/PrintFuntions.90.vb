@@ -19,7 +19,7 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not GlobalConntion.KP_DBFY_Rs.EOF
                 If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
-                    Str = Str & "{SET_LEFT,*}{TEXT," & KPSubQtyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) & ",16,R}" & vbCrLf
+                    If GlobalConntion.KP_DBFY_Rs.Fields(0).Value >= 0 Then Str = Str & "{SET_LEFT,*}{TEXT," & KPSubQtyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) & ",16,R}" & vbCrLf
                     If GlobalConntion.KP_DBFY_Rs.Fields(0).Value < 0 Then
                         Str = Str & "{SET_LEFT,*}{TEXT," & KPSubQtyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value * -1) & ",16,R}" & vbCrLf
                     End If
@@ -50,7 +50,7 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not GlobalConntion.KP_DBFY_Rs.EOF
                 If Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) Then
-                    Str = Str & "{SET_LEFT,*}{TEXT," & NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2) & ",16,R}" & vbCrLf
+                    If GlobalConntion.KP_DBFY_Rs.Fields(0).Value >= 0 Then Str = Str & "{SET_LEFT,*}{TEXT," & NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2) & ",16,R}" & vbCrLf
                     If GlobalConntion.KP_DBFY_Rs.Fields(0).Value < 0 Then
                         Str = Str & "{SET_LEFT,*}{TEXT," & NumToWords.KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value * -1, 2) & ",16,R}" & vbCrLf
                     End If
@@ -76,13 +76,13 @@ Partial Public Class PrintFuntions
         ' Any runtime error jumps to ErrLst and returns the empty string set below.
         On Error GoTo ErrLst
         MasterParameterCode2Name = ""
+        Dim Rs As New ADODB.Recordset
         If Left(Master_Code, 6) = "@#@#@#" Then
             ' The remainder must be numeric before it is put into the SQL text. Otherwise the
             ' function returns "".
             If Not IsNumeric(Replace(Master_Code, "@#@#@#", "", 1, -1, CompareMethod.Binary)) Then GoTo ErrLst
             Dim Sqlstr As String = "Select Name  from PreDefineParameter where [MasterCode] = " & Replace(Master_Code, "@#@#@#", "", 1, -1, CompareMethod.Binary) & ""
             Dim Tmpcode As String
-            Dim Rs As New ADODB.Recordset
             ' A client-side cursor lets RecordCount report the real row count. With no matching
             ' row, the function returns "".
             Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -90,12 +90,13 @@ Partial Public Class PrintFuntions
             Rs.Open(Sqlstr, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Tmpcode = ""
             If Rs.RecordCount > 0 Then
-                Return Rs.Fields(0).Value
+                MasterParameterCode2Name = Rs.Fields(0).Value
             End If
         Else
             MasterParameterCode2Name = Master_Code
         End If
 ErrLst:
+        If Rs.State = 1 Then Rs.Close()
     End Function
 
     ''' <summary>
@@ -104,22 +105,23 @@ ErrLst:
     Function MasterParameterCode2Alias(ByVal Master_Code As String) As String
         On Error GoTo ErrLst
         MasterParameterCode2Alias = ""
+        Dim Rs As New ADODB.Recordset
         If Left(Master_Code, 6) = "@#@#@#" Then
             If Not IsNumeric(Replace(Master_Code, "@#@#@#", "", 1, -1, CompareMethod.Binary)) Then GoTo ErrLst
             Dim Sqlstr As String = "Select Alias  from PreDefineParameter where [MasterCode] = " & Replace(Master_Code, "@#@#@#", "", 1, -1, CompareMethod.Binary) & ""
             Dim Tmpcode As String
-            Dim Rs As New ADODB.Recordset
             Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             If Rs.State = 1 Then Rs.Close()
             Rs.Open(Sqlstr, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             Tmpcode = ""
             If Rs.RecordCount > 0 Then
-                Return Rs.Fields(0).Value
+                MasterParameterCode2Alias = Rs.Fields(0).Value
             End If
         Else
             MasterParameterCode2Alias = Master_Code
         End If
 ErrLst:
+        If Rs.State = 1 Then Rs.Close()
     End Function
 
     ''' <summary>
