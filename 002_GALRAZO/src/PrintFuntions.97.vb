@@ -87,6 +87,10 @@ Partial Public Class PrintFuntions
            " From ItemParameterDetails Where  VchCode=" & TMPVCHCODE & " and ItemSrNo=" & TMPSRNO &
            " Group By Para1,Para2,Para3,Para4  Order By Para1,Para2,Para3,Para4 "
             End If
+            If TempNoParams = "" Then
+                TMPGrp.Close()
+                Return "{FONT_OFF}"
+            End If
             TMPParameter.Open(TMPSQL, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             TMPData = "{BLANK_SPACE,4}{START_H_LINE}{BOLD_OFF}{FONT_ON,Tahoma,10}"
             ' SrNo 4, 20, 36, 52 and 68 are the slots for P1 to P5, and 84 is the total column.
@@ -171,6 +175,8 @@ Partial Public Class PrintFuntions
                 TMPParameter.MoveNext()
             End While
         End If
+        If TMPParameter.State = 1 Then TMPParameter.Close()
+        If TMPGrp.State = 1 Then TMPGrp.Close()
         TMPData = TMPData & "{FONT_OFF}"
         Return TMPData
     End Function
