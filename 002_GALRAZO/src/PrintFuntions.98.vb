@@ -86,6 +86,7 @@ Partial Public Class PrintFuntions
                     End If
                 End If
             End If
+            .Close()
         End With
         Return BarcodeNo
     End Function
@@ -120,6 +121,7 @@ Partial Public Class PrintFuntions
             MasterOptFldCode2Name = Master_Code
         End If
 ERR_HANDLER1:
+        If (Not mRs Is Nothing) AndAlso mRs.State = 1 Then mRs.Close()
         Return MasterOptFldCode2Name
     End Function
 
