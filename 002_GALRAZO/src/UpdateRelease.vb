@@ -12,6 +12,7 @@ Partial Public Class UpdateRelease
         sql = "select entrydate  from CheckList "
         If RS.State = 1 Then RS.Close()
         RS.Open(sql, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+        Try
         n = 0
         If RS.RecordCount > 0 Then
             While Not RS.EOF
@@ -28,6 +29,9 @@ Partial Public Class UpdateRelease
                 RS.MoveNext()
             End While
         End If
+        Finally
+            If RS.State = 1 Then RS.Close()
+        End Try
     End Sub
 
     Private Sub UpgradeUserSrNo()
@@ -50,6 +54,7 @@ Partial Public Class UpdateRelease
                 RS.MoveNext()
             End While
         End If
+        If RS.State = 1 Then RS.Close()
     End Sub
 
     Private Sub MasterVoucherApproval()
@@ -78,6 +83,7 @@ Partial Public Class UpdateRelease
                 RS.MoveNext()
             End While
         End If
+        If RS.State = 1 Then RS.Close()
 
         ' Runs even when no masters were found, setting the flags on every type 2 and 6 master.
         sql = "Update Master1 set G1=0,G2=1 where Mastertype in (2,6)"
