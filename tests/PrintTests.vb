@@ -61,4 +61,26 @@ Public Class PrintTests
         Assert.EndsWith("{TEXT,9,16,R}{TEXT,,15,C}{BOLD_OFF}{HLINE,10,2000}" & vbCrLf, P.FG_Items_Receivable_With_Process_Alt_Qty(601, 1))
         Assert.EndsWith("{TEXT,13,16,R}{TEXT,,15,C}{BOLD_OFF}{HLINE,10,2000}" & vbCrLf, P.FG_Items_Receivable_With_Process_Sub_Qty(601, 1))
     End Sub
+
+    ' An item's minimum prices print from their own unit's column, an invoice's removal date and time
+    ' from the two columns after its preparation's, and a line without alternate or sub quantity a zero price.
+    <Fact> Public Sub UnitPricesAndRemovalTimeReadTheirOwnColumns()
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET V28 = 50, V29 = 600, V30 = 5 WHERE Code = " & Item)
+        Assert.Equal(("50.00", "600.00", "5.00"), (P.Item_Min_Price_Main_Unit(Item, -1), P.Item_Min_Price_Alt_Unit(Item, -1), P.Item_Min_Price_Sub_Unit(Item, -1)))
+        KP_DBFY_Conn.Execute("INSERT INTO Tran1 (VchCode, T6, T7, T8, T9) VALUES (701, '20-05-2024', '10:00', '21-05-2024', '18:30')")
+        Assert.Equal(("20-05-2024 10:00", "21-05-2024 18:30"), (P.Invoice_Prepration_Date_Time(701, 1), P.Invoice_Removal_Date_Time(701, 1)))
+        KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V5, V8, V151) VALUES (701, 1, 1, 0, 0, 600)")
+        Assert.Equal(("0.00", "0.00"), (P.Nett_Price_Alt_Unit(701, 1), P.Nett_Price_Sub_Unit(701, 1)))
+    End Sub
+
+    ' A series' caption or a voucher's text optional field left Null prints a space.
+    <Fact> Public Sub NullOptionalFieldsPrintASpace()
+        KP_DBFY_Conn.Execute("INSERT INTO Tran1 (VchCode, SeriesCode) VALUES (702, 109)")
+        KP_DBFY_Conn.Execute("INSERT INTO VchOtherInfo (Vchcode, Op13) VALUES (702, NULL)")
+        For Each n In {1, 2, 13}
+            KP_DBFY_Conn.Execute("INSERT INTO MasterOptional (MasterCode, SrNo, Caption, MaintainData) VALUES (109, " & n & ", NULL, 0)")
+        Next
+        Assert.Equal((" ", " ", " "), (P.Voucher_Optional_Field_Name1(702, 1), P.Voucher_Optional_Field_Name2(702, 1), P.Voucher_Optional_Field_Name13(702, 1)))
+        Assert.Equal((" ", " "), (P.Vch_Opt_Field(702, 13), P.Voucher_Optional_Field(702, 13)))
+    End Sub
 End Class
