@@ -83,4 +83,22 @@ Public Class PrintTests
         Assert.Equal((" ", " ", " "), (P.Voucher_Optional_Field_Name1(702, 1), P.Voucher_Optional_Field_Name2(702, 1), P.Voucher_Optional_Field_Name13(702, 1)))
         Assert.Equal((" ", " "), (P.Vch_Opt_Field(702, 13), P.Voucher_Optional_Field(702, 13)))
     End Sub
+
+    ' A line's markup basis total adds its five markup values, as the discount item total does; a
+    ' null markup value neither aborts the markup texts nor empties the line's markup amount total.
+    <Fact> Public Sub MarkupFieldsOfALineAddUp()
+        For Each r In {(1, 0), (2, 1), (3, 0)}
+            KP_DBFY_Conn.Execute("INSERT INTO DisStructure (Srno, MasterCode, NatureDisc) VALUES (" & r.Item1 & ", 901, " & r.Item2 & ")")
+        Next
+        KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V27, V29, V83) VALUES (701, 1, 1, 2, 1.5, 901)")
+        KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V27, V28, V29, V38, V39, V40, V83, V124, V125, V126) VALUES (701, 1, 2, 2, NULL, 1.5, 2, 0, 3, 901, 10, NULL, 5.5)")
+        Assert.Equal("3.50", P.Multiple_Markup_Basis_Item_Total(701, 1))
+        Assert.Equal(("%+/Amt+%", "2+0+3", "15.50"), (P.Markup_Basis_All(701, 2), P.Markup_Amount_All(701, 2), P.Multiple_Markup_Amount_Item_Total(701, 2)))
+    End Sub
+
+    ' A voucher whose tax rows are only in the other-voucher summary prints its tax totals from there.
+    <Fact> Public Sub TaxTotalsFallBackToTheOtherVoucherSummary()
+        KP_DBFY_Conn.Execute("INSERT INTO GSTSummaryOtherVch (VchCode, TaxRate, TaxAmt, IGSTAmt, CGSTAmt, SGSTAmt, SurchargeAmt) VALUES (702, 18, 500, 0, 45, 45, 12.5)")
+        Assert.Equal(("12.50", "45.00", "Forty Five Only"), (P.Cess_GST_Grand_Total(702, 1), P.CGST_Grand_Total(702, 1), P.SGST_In_Words(702, 1)))
+    End Sub
 End Class
