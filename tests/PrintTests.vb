@@ -96,9 +96,33 @@ Public Class PrintTests
         Assert.Equal(("%+/Amt+%", "2+0+3", "15.50"), (P.Markup_Basis_All(701, 2), P.Markup_Amount_All(701, 2), P.Multiple_Markup_Amount_Item_Total(701, 2)))
     End Sub
 
-    ' A voucher whose tax rows are only in the other-voucher summary prints its tax totals from there.
+    ' A voucher whose tax rows are only in the other-voucher summary prints its running and grand tax
+    ' totals from there.
     <Fact> Public Sub TaxTotalsFallBackToTheOtherVoucherSummary()
         KP_DBFY_Conn.Execute("INSERT INTO GSTSummaryOtherVch (VchCode, TaxRate, TaxAmt, IGSTAmt, CGSTAmt, SGSTAmt, SurchargeAmt) VALUES (702, 18, 500, 0, 45, 45, 12.5)")
         Assert.Equal(("12.50", "45.00", "Forty Five Only"), (P.Cess_GST_Grand_Total(702, 1), P.CGST_Grand_Total(702, 1), P.SGST_In_Words(702, 1)))
+        KP_DBFY_Conn.Execute("INSERT INTO GSTSummaryOtherVch (VchCode, SrNo, TaxRate, TaxAmt, IGSTAmt, CGSTAmt, SGSTAmt) VALUES (503, 1, 18, 100, 0, 9, 9)")
+        KP_DBFY_Conn.Execute("INSERT INTO GSTSummaryOtherVch (VchCode, SrNo, TaxRate, TaxAmt, IGSTAmt, CGSTAmt, SGSTAmt) VALUES (503, 2, 18, 100, 18, 0, 0)")
+        Assert.Equal(("18.00", "9.00", "9.00"), (P.IGST_Total(503, 2), P.CGST_Total(503, 2), P.SGST_Total(503, 2)))
+        Assert.Equal(("18.00", "36.00", "18.00"), (P.GST_Total(503, 1), P.GST_Grand_Total(503, 1), P.IGST_Grand_Total(503, 1)))
+    End Sub
+
+    ' A balance or an item's stock as of a voucher's date (10 May) leaves out later postings (3 June).
+    <Fact> Public Sub BalanceAsOfTheVoucherDateLeavesOutLaterPostings()
+        Call New AccountingVoucherUDT().SetAccvchDetails(ReceiptVch(500, #5/10/2024#), Receipt, "Admin", BooksFrom)
+        Dim V = SaveAfterVchcode
+        Call New AccountingVoucherUDT().SetAccvchDetails(ReceiptVch(200, #6/3/2024#), Receipt, "Admin", BooksFrom)
+        Assert.Equal("500.00 Dr.", P.Party_Balance(V, 1))
+        Dim S = New InventryVoucherUDT().SaveInvVoucher(InvVch(Sale, #5/10/2024#, 3), Sale, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Call New InventryVoucherUDT().SaveInvVoucher(InvVch(Purchase, #5/8/2024#, 4), Purchase, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Call New InventryVoucherUDT().SaveInvVoucher(InvVch(Purchase, #6/3/2024#, 7), Purchase, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Assert.Equal("14", P.Item_Current_Stock(S, 1))
+    End Sub
+
+    ' A sale whose lines have no alternate or sub unit prints the unit totals without failing.
+    <Fact> Public Sub UnitTotalsOfASaleWithoutAlternateUnits()
+        Dim V = New InventryVoucherUDT().SaveInvVoucher(InvVch(Sale, #5/20/2024#, 3, 2), Sale, Nothing, 0, "", BooksFrom, False, False, Date.MinValue)
+        Assert.Equal((" ", " ", " ", " "), (P.Unit_Total_Alt(V, 2), P.Alt_Unit_Total(V, 2), P.Unit_Total_Sub(V, 2), P.Sub_Unit_Total(V, 2)))
+        Assert.Equal(("Pcs", "Pcs"), (P.Unit_Total_Main(V, 2), P.Main_Unit_Total(V, 2)))
     End Sub
 End Class
