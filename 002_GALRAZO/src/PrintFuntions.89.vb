@@ -194,8 +194,8 @@ Partial Public Class PrintFuntions
         Return strPrint
     End Function
     ''' <summary>
-    ''' Unlike the per-row functions, this one returns a single total line for the item, or two
-    ''' lines when the total is negative.
+    ''' Unlike the per-row functions, this one returns a single total line for the item. A negative
+    ''' total prints without its sign.
     ''' </summary>
     Public Function Param_Qty_Main_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim strPrint As String = ""
@@ -208,9 +208,8 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not KP_DBFY_Rs.EOF
                 If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
-                    strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value) & ",16,R}" & vbNewLine
-                    ' A negative total adds a second line with the sign dropped, so -3 yields a
-                    ' line for -3 and then one for 3.
+                    If KP_DBFY_Rs.Fields(0).Value >= 0 Then strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value) & ",16,R}" & vbNewLine
+                    ' A negative total prints with the sign dropped, so -3 yields one line for 3.
                     If KP_DBFY_Rs.Fields(0).Value < 0 Then strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPMainQtyFormat(KP_DBFY_Rs.Fields(0).Value * -1) & ",16,R}" & vbNewLine
                 End If
                 ' A null sum means no matching rows. It prints zero in a 40,L field instead of the
@@ -230,9 +229,8 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While Not KP_DBFY_Rs.EOF
                 If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
-                    strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPAltQtyFormat(KP_DBFY_Rs.Fields(0).Value) & ",16,R}" & vbNewLine
-                    ' As with the main quantity, a negative sum prints twice: first signed, then
-                    ' unsigned.
+                    If KP_DBFY_Rs.Fields(0).Value >= 0 Then strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPAltQtyFormat(KP_DBFY_Rs.Fields(0).Value) & ",16,R}" & vbNewLine
+                    ' As with the main quantity, a negative sum prints once, unsigned.
                     If KP_DBFY_Rs.Fields(0).Value < 0 Then strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPAltQtyFormat(KP_DBFY_Rs.Fields(0).Value * -1) & ",16,R}" & vbNewLine
                 End If
                 If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = True Then strPrint = strPrint & "{SET_LEFT,*}{TEXT," & KPAltQtyFormat(0) & ",40,L}" & vbNewLine
