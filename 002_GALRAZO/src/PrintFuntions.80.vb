@@ -58,7 +58,7 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
             ' When the group's V11 is 1, its own parameter count replaces the one from
             ' Configuration2.
-            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("pno").Value) Then
                 TotalPara = GlobalConntion.KP_DBFY_Rs.Fields("pno").Value
             End If
         End If
