@@ -40,7 +40,7 @@ Partial Public Class PrintFuntions
         ' Only the first parent-group row is read. Its B7 replaces the b69 barcode setting. Its
         ' parameter count replaces V25 only when V11 is 1.
         If KP_DBFY_Rs.RecordCount > 0 Then
-            If KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            If KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields("pno").Value) Then
                 Showpara = KP_DBFY_Rs.Fields("pno").Value
             End If
             ShowBarCode = KP_DBFY_Rs.Fields("B7").Value
