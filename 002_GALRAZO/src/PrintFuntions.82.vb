@@ -49,7 +49,7 @@ Partial Public Class PrintFuntions
         ' values. When the group's V11 is 1, the parameter count becomes that group's first
         ' NumberOfParameter. B7 always replaces showIsQty, even when V11 is not 1.
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
-            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("pno").Value) Then
                 Sale_main_Param_Disp = GlobalConntion.KP_DBFY_Rs.Fields("pno").Value
             End If
             showIsQty = GlobalConntion.KP_DBFY_Rs.Fields("B7").Value
