@@ -47,7 +47,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' When the item's parent group has V11 = 1, that group's ParameterConfig count
             ' replaces the global parameter count. Only the first group row is read.
-            If KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            If KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields("pno").Value) Then
                 Para_flag = KP_DBFY_Rs.Fields("pno").Value
             End If
         End If
