@@ -47,7 +47,7 @@ Partial Public Class PrintFuntions
         ' NumberOfParameter replaces the V25 setting, so the group can print a different number of
         ' parameters.
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
-            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 Then
+            If GlobalConntion.KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields("pno").Value) Then
                 v25 = GlobalConntion.KP_DBFY_Rs.Fields("pno").Value
             End If
         End If
