@@ -64,7 +64,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' When the group's V11 is 1, its parameter count from ParameterConfig replaces the V25
             ' count from the MasterType 6 settings.
-            If KP_DBFY_Rs.Fields("V11").Value = 1 Then Param_Def = KP_DBFY_Rs.Fields("pno").Value
+            If KP_DBFY_Rs.Fields("V11").Value = 1 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields("pno").Value) Then Param_Def = KP_DBFY_Rs.Fields("pno").Value
             ' This group flag replaces the b69 setting read just above with no condition, so this
             ' query must stay after the MasterType 5 read.
             BarCodeNeed = KP_DBFY_Rs.Fields("B7").Value
