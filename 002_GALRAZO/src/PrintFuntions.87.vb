@@ -162,6 +162,10 @@ Partial Public Class PrintFuntions
                     End If
                 End If
 
+                If Tmpstr2.EndsWith(" , ") Then
+                    Tmpstr2 = Tmpstr2.Substring(0, Tmpstr2.Length - 3)
+                End If
+
                 If IsDBNull(KP_DBFY_Rs.Fields("MRP").Value) = False And MRP_Required = True Then
                     ' Zero prices are skipped along with nulls, so a missing value leaves no empty
                     ' slot between separators.
