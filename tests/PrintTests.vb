@@ -125,4 +125,30 @@ Public Class PrintTests
         Assert.Equal((" ", " ", " ", " "), (P.Unit_Total_Alt(V, 2), P.Alt_Unit_Total(V, 2), P.Unit_Total_Sub(V, 2), P.Sub_Unit_Total(V, 2)))
         Assert.Equal(("Pcs", "Pcs"), (P.Unit_Total_Main(V, 2), P.Main_Unit_Total(V, 2)))
     End Sub
+
+    ' A parameter line prints when the item's group (V11 1) has no ParameterConfig row, keeping the
+    ' configured count; a shown lot number with no parameter after it is set apart from the quantity
+    ' by one separator; a size-column print whose column parameter is none of the group's prints no grid.
+    <Fact> Public Sub ParameterLinesPrintWithoutAGroupCountOrAMatchingColumn()
+        KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V11) VALUES (301, 5, 'Shirts', 1)")
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET ParentGrp = 301 WHERE Code = " & Item)
+        KP_DBFY_Conn.Execute("INSERT INTO Configuration2 (MasterCode, MasterType, V25) VALUES (6, 6, 0)")
+        KP_DBFY_Conn.Execute("INSERT INTO Configuration2 (MasterCode, MasterType, B72) VALUES (6, 5, True)")
+        KP_DBFY_Conn.Execute("INSERT INTO ItemParameterDetails (Vchcode, Vchtype, ItemCode, ItemSrno, Srno, LotNo, MainQty) VALUES (701, 2, " & Item & ", 1, 1, 'L1', 5)")
+        Dim Line = "{SET_LEFT,*}{TEXT,L1 , 5.00,80,L}" & vbCrLf
+        Assert.Equal((Line, Line), (P.Param_Continuous_With_LotNo(701, 1), P.Param_Continuous_With_LotNo_Price(701, 1)))
+        KP_DBFY_Conn.Execute("INSERT INTO ParamColumnConfig (Code, GridNo, SrNo, Name) VALUES (-1, -1, -1, 'Size')")
+        KP_DBFY_Conn.Execute("INSERT INTO ParamColumnConfig (Code, GridNo, SrNo, Width, Name) VALUES (-1, 2, 4, 150, 'Colour')")
+        KP_DBFY_Conn.Execute("INSERT INTO ParameterConfig (ItemGrpCode, NumberOfParameter, P1) VALUES (-1, 1, 'Colour')")
+        Assert.Equal("{FONT_OFF}", P.ColumnerParameters(701, 1))
+    End Sub
+
+    ' A negative parameter total (a sale's stored quantities) prints once, without its sign.
+    <Fact> Public Sub NegativeParameterTotalsPrintOnce()
+        KP_DBFY_Conn.Execute("INSERT INTO ItemParameterDetails (Vchcode, Vchtype, ItemSrno, Srno, MainQty, AltQty, SubQty, V5) VALUES (702, 9, 1, 1, -4, -2, -3, -12.5)")
+        Assert.Equal("{SET_LEFT,*}{TEXT," & P.KPSubQtyFormat(3) & ",16,R}" & vbCrLf, P.Param_Qty_Sub_Total(702, 1))
+        Assert.Equal("{SET_LEFT,*}{TEXT,12.50,16,R}" & vbCrLf, P.Param_Amount_Total(702, 1))
+        Assert.Equal("{SET_LEFT,*}{TEXT," & P.KPMainQtyFormat(4) & ",16,R}" & vbNewLine, P.Param_Qty_Main_Total(702, 1))
+        Assert.Equal("{SET_LEFT,*}{TEXT," & P.KPAltQtyFormat(2) & ",16,R}" & vbNewLine, P.Param_Qty_Alt_Total(702, 1))
+    End Sub
 End Class
