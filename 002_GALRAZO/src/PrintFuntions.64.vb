@@ -231,7 +231,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         IGST_Amount_Sub_Total = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 TMPSTR = KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -265,7 +265,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         IGST_Grand_Total = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 TMPSTR = KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
@@ -298,7 +298,7 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TMPFULLSTR, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Addl_Cess_GST_Grand_Total = ""
-        If KP_DBFY_Rs.RecordCount > 0 Then
+        If KP_DBFY_Rs.RecordCount > 0 AndAlso Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 TMPSTR = KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
