@@ -1,14 +1,17 @@
 Imports GALRAZO
 Imports Xunit
 
-''' <summary>GALRAZO's company jobs G1, G2, G3, G9 and G10, each on a company made by CreateCompDB.</summary>
+''' <summary>
+''' GALRAZO's company database, release update, company information, users and SQL, each on a company made by
+''' CreateCompDB.
+''' </summary>
 Public Class CompanyTests
     Private Shared Function Count(ByVal Table As String, ByVal Db As Integer) As Integer
         Return C_EQ.RunSqlQueryReturn("select count(*) from " & Table, Db).Fields(0).Value
     End Function
 
     <Fact>
-    Public Sub G1_CreateCompDB_MakesCompanyWithDefaultsAndWorkDatabases()
+    Public Sub CreateCompDB_MakesCompanyWithDefaultsAndWorkDatabases()
         Dim Folder = TargetCompany.Create(2024)
         Assert.True(IO.File.Exists(IO.Path.Combine(Folder, "db2024.dds")))
         Assert.Equal(231, Count("EditionSetting", 0))
@@ -26,17 +29,17 @@ Public Class CompanyTests
         End Try
     End Sub
 
-    ' G1: the default grid settings name each column once: the SerialNo Out grid by its own tags,
+    ' The default grid settings name each column once: the SerialNo Out grid by its own tags,
     ' optional field 13 by its own name.
     <Fact>
-    Public Sub G1_DefaultGridSettingsNameEachColumnOnce()
+    Public Sub DefaultGridSettingsNameEachColumnOnce()
         TargetCompany.Create(2024)
         Assert.Equal(0, Count("ColumnConfig where Type = 'SerialNo_Out' and TagName like 'GrdTag_S_In%'", 1))
         Assert.Equal("Optional_Field_13", C_EQ.RunSqlQueryReturn("select FieldName from AccItemMultiConfig where TagName = 'GrdTag_Acc_OptFld13'").Fields(0).Value)
     End Sub
 
     <Fact>
-    Public Sub G2_UpdateRelease_BringsCompanyToRunningReleaseOnce()
+    Public Sub UpdateRelease_BringsCompanyToRunningReleaseOnce()
         TargetCompany.Create(2024)
         KP_DB_Conn.Execute("INSERT INTO UserControl ([Name],[SuperUser]) VALUES ('Clerk',False)")
         KP_DBFY_Conn.Execute("INSERT INTO CheckList ([Vchcode],[EntryDate]) VALUES (7,'05-Jan-2025 10:15:00')")
@@ -52,7 +55,7 @@ Public Class CompanyTests
     End Sub
 
     <Fact>
-    Public Sub G1_NextCompanyTakesTheFirstFreeCodeAndCopiesAnotherCompanysMasters()
+    Public Sub NextCompanyTakesTheFirstFreeCodeAndCopiesAnotherCompanysMasters()
         Dim First = TargetCompany.Create(2024)
         KP_DBFY_Conn.Execute("INSERT INTO Master1 ([Code],[MasterType],[Name]) VALUES (201,2,'Ravi Traders')")
         KP_DBFY_Conn.Execute("INSERT INTO MasterMiscInfo ([Code],[Date1]) VALUES (201,#15-May-2024#)")
@@ -70,7 +73,7 @@ Public Class CompanyTests
     End Sub
 
     <Fact>
-    Public Sub G3_ActiveDatase_OpensCompanyAndLoadsItsInfo()
+    Public Sub ActiveDatase_OpensCompanyAndLoadsItsInfo()
         Dim Folder = TargetCompany.Create(2024)
         Dim Cs = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Folder & "\db"
         ' On failure ActiveDatase shows a message box and waits, so it runs on its own thread.
@@ -95,7 +98,7 @@ Public Class CompanyTests
     End Sub
 
     <Fact>
-    Public Sub G9_UserControl_GivesSuperUserAllRightsAndOthersTheirListedOnes()
+    Public Sub UserControl_GivesSuperUserAllRightsAndOthersTheirListedOnes()
         TargetCompany.Create(2024)
         KP_DB_Conn.Execute("INSERT INTO UserControl ([Name],[SuperUser],[C1]) VALUES ('Clerk',False,'Print_Voucher; useradd')")
         Assert.True(C_User.loadUserControlSetting("Admin").AdminDetails.UserModify)
@@ -106,7 +109,7 @@ Public Class CompanyTests
     End Sub
 
     <Fact>
-    Public Sub G10_ExecuteQuery_RunsStatementsOnBothConnections()
+    Public Sub ExecuteQuery_RunsStatementsOnBothConnections()
         TargetCompany.Create(2024)
         Dim ErrNo As Integer
         C_EQ.RunSqlQuery("update CompanyInfo set PrintName = 'Target Print', EnableTDS = True", 0, ErrNo)

@@ -4,9 +4,9 @@ Imports BusyToDollar
 Imports Xunit
 
 ''' <summary>
-''' J4 and J7 on the sample companies (stubs/Sample): FrmImportOption signs in to both, FrmImportMasters imports the
-''' ticked kinds through MasterCreateModule and GALRAZO's MasterConfig, and FrmErrorList lists the run from
-''' DollarTBSummary, as the program joins them.
+''' Importing masters and the import summary on the sample companies (stubs/Sample): FrmImportOption signs in to both,
+''' FrmImportMasters imports the ticked kinds through MasterCreateModule and GALRAZO's MasterConfig, and FrmErrorList
+''' lists the run from DollarTBSummary, as the program joins them.
 ''' </summary>
 Public Class ImportMastersTests
     Private Target As String, Source As String, Mdb As String
@@ -138,7 +138,7 @@ Public Class ImportMastersTests
     End Function
 
     <Fact>
-    Public Sub J4_ImportsEveryKindOfMaster()
+    Public Sub ImportsEveryKindOfMaster()
         Import(Enumerable.Range(0, 13).ToArray())
         ' Each source master once, under its parent, and nothing else but the bin of the material centre; the party groups the
         ' target holds from the start (116, 117) are used as they stand, not made again nor logged.
@@ -170,7 +170,7 @@ Public Class ImportMastersTests
     <Theory>
     <InlineData("Cash,Rent", "Account|Cash|Saved,Account|Rent|Saved,Account Group|Cash-in-hand|Saved,Account Group|Current Assets|Saved,Account Group|Expenses (Indirect)|Saved")>
     <InlineData("", "")>
-    Public Sub J4_ImportsTheMastersPickedInFrmSelectedMaster(ByVal Picked As String, ByVal Expected As String)
+    Public Sub ImportsTheMastersPickedInFrmSelectedMaster(ByVal Picked As String, ByVal Expected As String)
         Import({1}, Picked.Split({","c}, StringSplitOptions.RemoveEmptyEntries))
         If Expected = "" Then   ' ticking none keeps the whole kind
             Assert.Equal(11, Masters(2).Count)
@@ -182,14 +182,14 @@ Public Class ImportMastersTests
 
     ''' <summary>An item with no compound markup text takes its plain sale markup (D11), as its discount takes D16.</summary>
     <Fact>
-    Public Sub J4_AnItemWithoutCompoundMarkupTakesItsPlainMarkup()
+    Public Sub AnItemWithoutCompoundMarkupTakesItsPlainMarkup()
         Source1("Update Master1 Set D11=12.5, D16=5 Where Name='Widget'")
         Import({4})
         Assert.Equal({"5|12.5"}, Target1("Select T6, T8 From Master1 Where Name='Widget'"))
     End Sub
 
     <Fact>
-    Public Sub J7_ListsSavedAndFailedPerKindAndEachKindsRows()
+    Public Sub ListsSavedAndFailedPerKindAndEachKindsRows()
         ' Rent's group is missing in the source, so Rent fails; Enter on the summary's rows lists Account, then Account Group.
         Source1("Update Master1 Set ParentGrp=999 Where Name='Rent'")
         Import({1}, Open:={2, 3})
@@ -205,7 +205,7 @@ Public Class ImportMastersTests
 
     ''' <summary>The voucher summary (P_Type 2) and a voucher type's list, from the rows FrmImportVouchers.SaveLog writes.</summary>
     <Fact>
-    Public Sub J7_ListsSavedAndFailedPerVoucherTypeAndItsVouchers()
+    Public Sub ListsSavedAndFailedPerVoucherTypeAndItsVouchers()
         FormID = "VTEST"
         Using V As New FrmImportVouchers
             Dim Log As MethodInfo = GetType(FrmImportVouchers).GetMethod("SaveLog", BindingFlags.NonPublic Or BindingFlags.Instance)

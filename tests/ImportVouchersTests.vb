@@ -3,8 +3,9 @@ Imports BusyToDollar
 Imports Xunit
 
 ''' <summary>
-''' J5, J6 and J8 on the sample companies (stubs/Sample): FrmImportOption signs in to both, its Import opens
-''' FrmImportVouchers, whose Import checks series and configuration and saves through GALRAZO, as the program joins them.
+''' Importing vouchers, vouchers with masters and the configuration mismatch list on the sample companies
+''' (stubs/Sample): FrmImportOption signs in to both, its Import opens FrmImportVouchers, whose Import checks series
+''' and configuration and saves through GALRAZO, as the program joins them.
 ''' </summary>
 Public Class ImportVouchersTests
     ''' <summary>
@@ -64,7 +65,7 @@ Public Class ImportVouchersTests
 
     ''' <summary>Only the ticked types dated within the range (both ends kept) land, with their amounts and signs.</summary>
     <Fact>
-    Public Sub J5_ImportsTheChosenTypesWithinTheDates()
+    Public Sub ImportsTheChosenTypesWithinTheDates()
         SignInTests.NewSample(False)
         Dim Log = Run(2, Sub(F)
                              F.CheckBoxAcc1.Checked = True : F.CheckBoxAcc3.Checked = True
@@ -93,7 +94,7 @@ Public Class ImportVouchersTests
 
     ''' <summary>Vouchers with masters creates the party, material centre, purchase type and item the purchase uses.</summary>
     <Fact>
-    Public Sub J6_CreatesTheMastersTheVouchersUse()
+    Public Sub CreatesTheMastersTheVouchersUse()
         SignInTests.NewSample(False)
         Dim Log = Run(3, Sub(F) F.CheckBoxInv2.Checked = True)
         Assert.Equal({"Purchase | P-1 | Voucher Save Successfully !"}, Log)
@@ -141,7 +142,7 @@ Public Class ImportVouchersTests
 
     ''' <summary>The source's year 2025 keeps item-level material centres and the target does not: listed, nothing saved.</summary>
     <Fact>
-    Public Sub J8_ListsTheConfigurationMismatch()
+    Public Sub ListsTheConfigurationMismatch()
         Dim Dir As String = SignInTests.NewSample(False)
         SampleData.Configure(Path.Combine(Dir, "BusyToDollar.mdb"), Path.Combine(Dir, "Busy"), Path.Combine(Dir, "Dollar"), "", SampleData.MismatchYear)
         Dim Log = Run(2, Sub(F) F.CmdSelectAll.Checked = True)

@@ -76,7 +76,7 @@ Public Class MasterVoucherTests
         Books.Open()
     End Sub
 
-    ' G5 + G4: a master saved through MasterConfig is found by MasterService's name, alias and code
+    ' A master saved through MasterConfig is found by MasterService's name, alias and code
     ' look-ups within its type, read back by NewMasterService, and its opening is its balance.
     <Fact> Public Sub SavedMastersAreFoundByNameAliasAndCode()
         Assert.Equal(Party, C_MS.MasterName2Code("Ravi's Traders", ConstMasterAcc))
@@ -154,7 +154,7 @@ Public Class MasterVoucherTests
         Assert.Equal(0L, C_MS.MasterSeriesName2Code("Other", Sale))
     End Sub
 
-    ' G6: accounting vouchers saved as the import tool saves them take the series' next numbers over
+    ' Accounting vouchers saved as the import tool saves them take the series' next numbers over
     ' the books year and move both accounts; a balance counts only vouchers up to its date.
     <Fact> Public Sub AccountingVouchersAreNumberedAndMoveBalances()
         Dim Acc As New AccountingVoucherUDT
@@ -202,7 +202,7 @@ Public Class MasterVoucherTests
         Assert.Equal(750.0, CDbl(Rows("Select Sum(Amount) From MasterOpening Where RefCode = " & Ref).Single()(0)))
     End Sub
 
-    ' G6: a journal (type 16) with a GST summary row keeps each figure in its own column, and the
+    ' A journal (type 16) with a GST summary row keeps each figure in its own column, and the
     ' caller gets the save's result.
     <Fact> Public Sub JournalGSTSummaryIsSavedColumnByColumn()
         KP_DBFY_Conn.Execute("INSERT INTO Master1 (Code, MasterType, Name, V1, V6, V9) VALUES (216, 21, 'Main', 16, 2, 1)")
@@ -214,7 +214,7 @@ Public Class MasterVoucherTests
         Assert.Equal({1180.0, 1000.0, 90.0, 10.0}, Rows("Select ActualAmt, TaxAmt, CGSTAmt, ACessAmt From GSTSummary Where VchCode = " & SaveAfterVchcode).Single().Select(Function(x) CDbl(x)))
     End Sub
 
-    ' G7: a sale saved through SaveInvVoucher is in Tran1 and Tran2 as GALRAZO reads it back (its
+    ' A sale saved through SaveInvVoucher is in Tran1 and Tran2 as GALRAZO reads it back (its
     ' quantity leaves stock, the party is debited), and AfterSaveRegenerate costs its line: a bill
     ' sundry that affects the goods in a sale adds to their cost.
     <Fact> Public Sub SaleIsSavedToTran1AndTran2AndRegenerated()
@@ -251,7 +251,7 @@ Public Class MasterVoucherTests
         Assert.Equal(Stock, C_MS.GetBinStk_Balance(Item, Store, C_MS.MasterMC2BinDefCode(Store), YearEnd).MainStkBalance)
     End Sub
 
-    ' G4: Widget (opening 10 worth 500 in Main Store) costed by its own method over stock lines of the given movements.
+    ' Widget (opening 10 worth 500 in Main Store) costed by its own method over stock lines of the given movements.
     Private Sub CostBy(ByVal Method As Integer, ByVal ParamArray Moves()() As Double)
         KP_DBFY_Conn.Execute("UPDATE Master1 SET B23 = True, V56 = " & Method & " WHERE Code = " & Item)
         For i = 0 To Moves.Length - 1

@@ -4,8 +4,8 @@ Imports BusyToDollar
 Imports Xunit
 
 ''' <summary>
-''' J2 and J3 on the sample companies (stubs/Sample), through FrmImportOption, FrmLoadCompany and FrmLogin as the
-''' program joins them, and the rules and refusals the sign-in rests on.
+''' Signing in to the source and the target company on the sample companies (stubs/Sample), through FrmImportOption,
+''' FrmLoadCompany and FrmLogin as the program joins them, and the rules and refusals the sign-in rests on.
 ''' </summary>
 Public Class SignInTests
     ''' <summary>Makes the sample in a fresh folder, points a settings database at it and opens it as MyAtConn.</summary>
@@ -71,7 +71,7 @@ Public Class SignInTests
     End Function
 
     <Theory, InlineData(False), InlineData(True)>
-    Public Sub J2_SignsInToTheSourceCompany(ByVal Server As Boolean)
+    Public Sub SignsInToTheSourceCompany(ByVal Server As Boolean)
         NewSample(Server)
         Dim Code As String = If(Server, SampleData.ServerCode, SampleData.CompanyCode), Listed As New List(Of String)
         Dim XmlDir As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Comfig XML")
@@ -96,7 +96,7 @@ Public Class SignInTests
     End Sub
 
     <Theory, InlineData(False), InlineData(True)>
-    Public Sub J3_SignsInToTheTargetCompany(ByVal Server As Boolean)
+    Public Sub SignsInToTheTargetCompany(ByVal Server As Boolean)
         NewSample(Server)
         Dim Code As String = If(Server, SampleData.ServerCode, SampleData.CompanyCode), Listed As New List(Of String)
         Using Opt As New FrmImportOption With {.P_ImportType = 2}

@@ -2,7 +2,7 @@ Imports BusyToDollar
 Imports Xunit
 
 ''' <summary>
-''' J1: the main window opens the tool's own database, and its import buttons open FrmImportOption.
+''' The main window opens the tool's own database, and its import buttons open FrmImportOption.
 ''' </summary>
 Public Class StartTests
     Friend Shared Function ShowMain() As FrmMain

@@ -2,7 +2,7 @@ Imports BusyToDollar
 Imports Xunit
 
 ''' <summary>
-''' J9: the testing screen, opened from the main window, lists the source company's Master1 and the target company's Tran2.
+''' The testing screen, opened from the main window, lists the source company's Master1 and the target company's Tran2.
 ''' </summary>
 Public Class TestingScreenTests
     <Fact>
