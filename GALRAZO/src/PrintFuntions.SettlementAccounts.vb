@@ -13,7 +13,7 @@ Partial Public Class PrintFuntions
     ''' When no such line exists, both queries find nothing and the result is "".
     ''' </summary>
     Function Bill_Sundry8_Type_Add_Less(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
-        Dim AA As String = ""
+        Dim Result As String = ""
         Dim NAME As String
 
         Dim ST1 As String = "SELECT v26 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=8 AND VCHCODE=" & TMPVCHCODE & ""
@@ -26,8 +26,8 @@ Partial Public Class PrintFuntions
             ' A TRAN2 row whose v26 is 0 returns "*" at once and the master lookup never runs, so
             ' "*" takes precedence over "ADD" or "LESS".
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
-                AA = "*"
-                Return AA
+                Result = "*"
+                Return Result
             End If
         End If
 
@@ -42,13 +42,13 @@ Partial Public Class PrintFuntions
                 ' Only the first returned row is read. A v1 of 0 gives "ADD" and 1 gives "LESS".
                 ' Any other value, a null, or no matching master row leaves the empty string.
                 If KP_DBFY_Rs.Fields(0).Value = 0 Then
-                    AA = "ADD"
+                    Result = "ADD"
                 ElseIf KP_DBFY_Rs.Fields(0).Value = 1 Then
-                    AA = "LESS"
+                    Result = "LESS"
                 End If
             End If
         End If
-        Return AA
+        Return Result
     End Function
 
 
@@ -56,7 +56,7 @@ Partial Public Class PrintFuntions
     ''' Same rules and result values as Bill_Sundry8_Type_Add_Less, for the TRAN2 line with SRNO 9.
     ''' </summary>
     Function Bill_Sundry9_Type_Add_Less(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
-        Dim AA As String = ""
+        Dim Result As String = ""
         Dim NAME As String
 
         Dim ST1 As String = "SELECT v26 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=9 AND VCHCODE=" & TMPVCHCODE & ""
@@ -64,8 +64,8 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(ST1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
-                AA = "*"
-                Return AA
+                Result = "*"
+                Return Result
             End If
         End If
         Dim SQL As String = "select v1 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=9 AND VCHCODE=" & TMPVCHCODE & ")"
@@ -75,19 +75,19 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If KP_DBFY_Rs.Fields(0).Value = 0 Then
-                    AA = "ADD"
+                    Result = "ADD"
                 ElseIf KP_DBFY_Rs.Fields(0).Value = 1 Then
-                    AA = "LESS"
+                    Result = "LESS"
                 End If
             End If
         End If
-        Return AA
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules and result values as Bill_Sundry8_Type_Add_Less, for the TRAN2 line with SRNO 10.
     ''' </summary>
     Function Bill_Sundry10_Type_Add_Less(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
-        Dim AA As String = ""
+        Dim Result As String = ""
         Dim NAME As String
 
         Dim ST1 As String = "SELECT v26 FROM TRAN2 WHERE TRANTYPE=2 AND SRNO=10 AND VCHCODE=" & TMPVCHCODE & ""
@@ -95,8 +95,8 @@ Partial Public Class PrintFuntions
         KP_DBFY_Rs.Open(ST1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) AndAlso KP_DBFY_Rs.Fields(0).Value = 0 Then
-                AA = "*"
-                Return AA
+                Result = "*"
+                Return Result
             End If
         End If
 
@@ -107,13 +107,13 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If KP_DBFY_Rs.Fields(0).Value = 0 Then
-                    AA = "ADD"
+                    Result = "ADD"
                 ElseIf KP_DBFY_Rs.Fields(0).Value = 1 Then
-                    AA = "LESS"
+                    Result = "LESS"
                 End If
             End If
         End If
-        Return AA
+        Return Result
     End Function
     ''' <summary>
     ''' Unlike the sundry helpers, the TRAN2 line is chosen by TMPSRNO. The result is " @ " with its
@@ -122,7 +122,7 @@ Partial Public Class PrintFuntions
     ''' </summary>
     Function At_The_Rate(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim AA As String = ""
+        Dim Result As String = ""
         Dim NAME As String
         Dim SQL2 As String = "select v8 from master1 where code in (SELECT mastercode1 FROM TRAN2 WHERE TRANTYPE=2 AND srno=" & TMPSRNO & " and " & " VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -131,13 +131,13 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
                 If KP_DBFY_Rs.Fields(0).Value = 0 Then
-                    AA = ""
+                    Result = ""
                 Else
-                    AA = " @ "
+                    Result = " @ "
                 End If
             End If
         End If
-        Return AA
+        Return Result
     End Function
     ''' <summary>
     ''' Returns tran1.v4 for the voucher, passed through NumToWords.KPCurrencyFormat. It is "" when
@@ -145,7 +145,7 @@ Partial Public Class PrintFuntions
     ''' </summary>
     Function Cash_Tendered(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim AA As String = ""
+        Dim Result As String = ""
         Dim NAME As String
         Dim SQL2 As String = "select v4 from tran1 where vchcode= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -153,14 +153,14 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                AA = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
+                Result = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
             End If
         End If
-        Return AA
+        Return Result
     End Function
     Function Cash_to_be_Return(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim AA As String = ""
+        Dim Result As String = ""
         Dim NAME As String
         ' Returns tran1.v5 for the voucher, formatted without its sign. It is "" when the row is
         ' missing or v5 is null.
@@ -173,14 +173,14 @@ Partial Public Class PrintFuntions
                 ' The sign is dropped before formatting. A stored v5 of -150.50 and one of 150.50
                 ' give the same printed text.
                 If KP_DBFY_Rs.Fields(0).Value < 0 Then
-                    AA = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value * -1, 2)
+                    Result = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value * -1, 2)
                 Else
-                    AA = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
+                    Result = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
                 End If
 
             End If
         End If
-        Return AA
+        Return Result
     End Function
     ''' <summary>
     ''' Name of the master whose code is in SETTLEMENT.CASHACC for the voucher. It is "" when there
@@ -189,7 +189,7 @@ Partial Public Class PrintFuntions
     ''' </summary>
     Function Settelment_Acc1(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CASHACC   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -197,18 +197,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules as Settelment_Acc1, for CARD1ACC.
     ''' </summary>
     Function Settelment_Acc2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CARD1ACC   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -216,18 +216,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules as Settelment_Acc1, for CARD2ACC.
     ''' </summary>
     Function Settelment_Acc3(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CARD2ACC    FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -235,18 +235,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules as Settelment_Acc1, for CARD3ACC.
     ''' </summary>
     Function Settelment_Acc4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CARD3ACC    FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -254,18 +254,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules as Settelment_Acc1, for CHEQUEACC.
     ''' </summary>
     Function Settelment_Acc5(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CHEQUEACC   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -273,18 +273,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules as Settelment_Acc1, for PARTYACC.
     ''' </summary>
     Function Settelment_Party_Acc(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT PARTYACC  FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -292,18 +292,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Runs the same query as Settelment_Party_Acc, so both return identical text for a voucher.
     ''' </summary>
     Function Settelment_Details_Party(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT PARTYACC  FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -311,11 +311,11 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Runs the same query as Settelment_Acc1 (CASHACC), so both return identical text for a
@@ -323,7 +323,7 @@ Partial Public Class PrintFuntions
     ''' </summary>
     Function Settelment_Account1(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CASHACC   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -331,18 +331,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Runs the same query as Settelment_Acc2 (CARD1ACC), so both return identical text.
     ''' </summary>
     Function Settelment_Account2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CARD1ACC   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -350,18 +350,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Runs the same query as Settelment_Acc3 (CARD2ACC), so both return identical text.
     ''' </summary>
     Function Settelment_Account3(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CARD2ACC    FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -369,18 +369,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Runs the same query as Settelment_Acc4 (CARD3ACC), so both return identical text.
     ''' </summary>
     Function Settelment_Account4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CARD3ACC    FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -388,18 +388,18 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
 
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Runs the same query as Settelment_Acc5 (CHEQUEACC), so both return identical text.
     ''' </summary>
     Function Settelment_Account5(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT NAME FROM MASTER1 WHERE  CODE IN (SELECT CHEQUEACC   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ")"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -407,10 +407,10 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = KP_DBFY_Rs.Fields(0).Value
+                Result = KP_DBFY_Rs.Fields(0).Value
             End If
         End If
-        Return HH
+        Return Result
     End Function
 
     ''' <summary>
@@ -420,7 +420,7 @@ Partial Public Class PrintFuntions
     ''' </summary>
     Function Settelment_Amt1(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT CASHAMT   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -428,17 +428,17 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
+                Result = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
             End If
         End If
-        Return HH
+        Return Result
     End Function
     ''' <summary>
     ''' Same rules as Settelment_Amt1, for CARD1AMT.
     ''' </summary>
     Function Settelment_Amt2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
-        Dim HH As String = ""
+        Dim Result As String = ""
         Dim NAME, SQL2 As String
         SQL2 = "SELECT CARD1AMT   FROM SETTLEMENT WHERE VCHCODE=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
@@ -446,10 +446,10 @@ Partial Public Class PrintFuntions
         NAME = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
-                HH = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
+                Result = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields(0).Value, 2)
             End If
         End If
-        Return HH
+        Return Result
     End Function
 
 End Class

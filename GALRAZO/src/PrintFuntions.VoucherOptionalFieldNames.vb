@@ -8,8 +8,8 @@ Partial Public Class PrintFuntions
     ''' </summary>
     Public Function Voucher_Optional_Field17(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim SSQL As String
-        Dim Str123 As String
-        Str123 = ""
+        Dim Result As String
+        Result = ""
         SSQL = "SELECT OP17 FROM VCHOTHERINFO WHERE VCHCODE=" & TMPVCHCODE & ""
         ' ADO raises an error when Open is called on a recordset that is already open. KP_DBFY_Rs
         ' is shared across these calls, so it is closed first. After this call it stays open on
@@ -21,64 +21,64 @@ Partial Public Class PrintFuntions
             ' A null value keeps the empty default and is never passed to MasterOptFldCode2Name.
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             Else
-                Str123 = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
+                Result = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
             End If
         End If
-        Voucher_Optional_Field17 = Str123
+        Voucher_Optional_Field17 = Result
     End Function
     ''' <summary>
     ''' Works like Voucher_Optional_Field17, but reads column OP18.
     ''' </summary>
     Public Function Voucher_Optional_Field18(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim SSQL As String
-        Dim Str123 As String
-        Str123 = ""
+        Dim Result As String
+        Result = ""
         SSQL = "SELECT OP18 FROM VCHOTHERINFO WHERE VCHCODE=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             Else
-                Str123 = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
+                Result = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
             End If
         End If
-        Voucher_Optional_Field18 = Str123
+        Voucher_Optional_Field18 = Result
     End Function
     ''' <summary>
     ''' Works like Voucher_Optional_Field17, but reads column OP19.
     ''' </summary>
     Public Function Voucher_Optional_Field19(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim SSQL As String
-        Dim Str123 As String
-        Str123 = ""
+        Dim Result As String
+        Result = ""
         SSQL = "SELECT OP19 FROM VCHOTHERINFO WHERE VCHCODE=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             Else
-                Str123 = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
+                Result = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
             End If
         End If
-        Voucher_Optional_Field19 = Str123
+        Voucher_Optional_Field19 = Result
     End Function
     ''' <summary>
     ''' Works like Voucher_Optional_Field17, but reads column OP20.
     ''' </summary>
     Public Function Voucher_Optional_Field20(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim SSQL As String
-        Dim Str123 As String
-        Str123 = ""
+        Dim Result As String
+        Result = ""
         SSQL = "SELECT OP20 FROM VCHOTHERINFO WHERE VCHCODE=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SSQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) Then
             Else
-                Str123 = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
+                Result = MasterOptFldCode2Name(KP_DBFY_Rs.Fields(0).Value)
             End If
         End If
-        Voucher_Optional_Field20 = Str123
+        Voucher_Optional_Field20 = Result
     End Function
 
     ''' <summary>
@@ -92,10 +92,10 @@ Partial Public Class PrintFuntions
         ' In ADO a client-side cursor is always static, so RecordCount below gives an exact count
         ' and never returns -1.
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
+        Dim SQL, Result, SQL1 As String
         ' The result is a single space, not an empty string, when the voucher has no tran1 row or
         ' the series has no caption row for this srno.
-        Str123 = " "
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -109,11 +109,11 @@ Partial Public Class PrintFuntions
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             ' If several caption rows match the series and srno, only the first one is used.
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name1 = Str123
+        Voucher_Optional_Field_Name1 = Result
     End Function
 
     ''' <summary>
@@ -122,8 +122,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -133,11 +133,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name2 = Str123
+        Voucher_Optional_Field_Name2 = Result
     End Function
 
     ''' <summary>
@@ -146,8 +146,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name3(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -157,11 +157,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name3 = Str123
+        Voucher_Optional_Field_Name3 = Result
     End Function
 
     ''' <summary>
@@ -170,8 +170,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -181,11 +181,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name4 = Str123
+        Voucher_Optional_Field_Name4 = Result
     End Function
 
     ''' <summary>
@@ -194,8 +194,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name5(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -205,11 +205,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name5 = Str123
+        Voucher_Optional_Field_Name5 = Result
     End Function
 
     ''' <summary>
@@ -218,8 +218,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name6(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -229,11 +229,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name6 = Str123
+        Voucher_Optional_Field_Name6 = Result
     End Function
 
     ''' <summary>
@@ -242,8 +242,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name7(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -253,11 +253,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name7 = Str123
+        Voucher_Optional_Field_Name7 = Result
     End Function
 
     ''' <summary>
@@ -266,8 +266,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name8(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -277,11 +277,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name8 = Str123
+        Voucher_Optional_Field_Name8 = Result
     End Function
 
     ''' <summary>
@@ -290,8 +290,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name9(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -301,11 +301,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name9 = Str123
+        Voucher_Optional_Field_Name9 = Result
     End Function
 
     ''' <summary>
@@ -314,8 +314,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name10(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -325,11 +325,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name10 = Str123
+        Voucher_Optional_Field_Name10 = Result
     End Function
 
     ''' <summary>
@@ -338,8 +338,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name11(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -349,11 +349,11 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name11 = Str123
+        Voucher_Optional_Field_Name11 = Result
     End Function
 
     ''' <summary>
@@ -362,8 +362,8 @@ Partial Public Class PrintFuntions
     Public Function Voucher_Optional_Field_Name12(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim Rs As Recordset = New Recordset
         Rs.CursorLocation = CursorLocationEnum.adUseClient
-        Dim SQL, Str123, SQL1 As String
-        Str123 = " "
+        Dim SQL, Result, SQL1 As String
+        Result = " "
         SQL = "SELECT seriescode FROM tran1 WHERE VCHCODE = " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SQL, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
@@ -373,10 +373,10 @@ Partial Public Class PrintFuntions
             If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Rs.Close()
             Rs.Open(SQL1, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
             If Rs.RecordCount > 0 AndAlso Not IsDBNull(Rs.Fields(0).Value) Then
-                Str123 = Rs.Fields(0).Value
+                Result = Rs.Fields(0).Value
             End If
             Rs.Close()
         End If
-        Voucher_Optional_Field_Name12 = Str123
+        Voucher_Optional_Field_Name12 = Result
     End Function
 End Class
