@@ -5,12 +5,12 @@ Imports ADODB
 Partial Public Class MasterService
     Public Function GetStk_BalanceBudle(ByVal ItemMasterCode As Int64, ByVal MCMasterCode As Int64, ByVal RepDate As Date, Optional ByVal CurrentVchcode As Double = 0, Optional ByVal CurrentSkt As Double = 0, Optional ByVal FreeQty As Double = 0) As udtStkBalanceBudle
 
-        Dim u As udtStkBalanceBudle
+        Dim bundleBalance As udtStkBalanceBudle
 
-        ' Any error jumps to erl1, so the caller gets whatever u held at that point, which is
-        ' zeros if the failure came early.
+        ' Any error jumps to erl1, so the caller gets whatever bundleBalance held at that point,
+        ' which is zeros if the failure came early.
         On Error GoTo erl1
-        u.StkBalance = 0
+        bundleBalance.StkBalance = 0
         Dim StkBalance As Double
         Dim StkRS As ADODB.Recordset
         Dim sQuery As String
@@ -47,10 +47,10 @@ Partial Public Class MasterService
             StkBalance = 0
             ' SUM gives NULL when no bundle row matches, so all balances stay at zero.
             If Not IsDBNull(StkRS.Fields("mq").Value) Then
-                u.StkBalance = StkRS.Fields("mq").Value
-                u.MainStkBalance = StkRS.Fields("mq").Value
-                u.AltStkBalance = StkRS.Fields("aq").Value
-                u.SubStkBalance = StkRS.Fields("sq").Value
+                bundleBalance.StkBalance = StkRS.Fields("mq").Value
+                bundleBalance.MainStkBalance = StkRS.Fields("mq").Value
+                bundleBalance.AltStkBalance = StkRS.Fields("aq").Value
+                bundleBalance.SubStkBalance = StkRS.Fields("sq").Value
             End If
         End If
         StkRS.Close()
@@ -63,15 +63,15 @@ Partial Public Class MasterService
                 ' equals sub but not alt, main and alt are shown; when main equals alt but not sub,
                 ' main and sub. A main balance of 12.5 prints as 12.50.
                 If .Fields("Mainqty").Value = .Fields("Altqty").Value And .Fields("Mainqty").Value = .Fields("SubQty").Value Then
-                    u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & ")"
+                    bundleBalance.StkBalanceString = "( Cur .Stock " & FormatNumber(bundleBalance.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & ")"
                 Else
                     If .Fields("Altqty").Value = .Fields("SubQty").Value Or .Fields("Mainqty").Value = .Fields("SubQty").Value Then
-                        u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(u.AltStkBalance, 2) & " " & .Fields("Altqty").Value & ")"
+                        bundleBalance.StkBalanceString = "( Cur .Stock " & FormatNumber(bundleBalance.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(bundleBalance.AltStkBalance, 2) & " " & .Fields("Altqty").Value & ")"
                     ElseIf .Fields("Mainqty").Value = .Fields("Altqty").Value Then
-                        u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(u.SubStkBalance, 2) & " " & .Fields("SubQty").Value & ")"
+                        bundleBalance.StkBalanceString = "( Cur .Stock " & FormatNumber(bundleBalance.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(bundleBalance.SubStkBalance, 2) & " " & .Fields("SubQty").Value & ")"
                     Else
                         If .Fields("Mainqty").Value <> .Fields("Altqty").Value And .Fields("Mainqty").Value <> .Fields("SubQty").Value Then
-                            u.StkBalanceString = "( Cur .Stock " & FormatNumber(u.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(u.AltStkBalance, 2) & " " & .Fields("Altqty").Value & " " & FormatNumber(u.SubStkBalance, 2) & " " & .Fields("SubQty").Value & ")"
+                            bundleBalance.StkBalanceString = "( Cur .Stock " & FormatNumber(bundleBalance.MainStkBalance, 2) & " " & .Fields("Mainqty").Value & " " & FormatNumber(bundleBalance.AltStkBalance, 2) & " " & .Fields("Altqty").Value & " " & FormatNumber(bundleBalance.SubStkBalance, 2) & " " & .Fields("SubQty").Value & ")"
                         End If
                     End If
                 End If
@@ -79,7 +79,7 @@ Partial Public Class MasterService
         End With
         StkRS.Close()
 erl1:
-        GetStk_BalanceBudle = u
+        GetStk_BalanceBudle = bundleBalance
     End Function
 
     Public Function GetStkBalance(ByVal ItemMasterCode As Int64, ByVal MCMasterCode As Int64, ByVal RepDate As Date, Optional ByVal CurrentAmt As Double = 0, Optional ByVal CurrentVchcode As Double = 0) As Object

@@ -11,7 +11,7 @@ Partial Public Class MasterService
 
         Dim CostMethod As Integer = 0
         Dim RsDB As ADODB.Recordset
-        Dim tm As String
+        Dim sqlText As String
         Dim rsDB1 As ADODB.Recordset
         Dim FIFO_LOOP As Double
         Dim FIFO_OPQTY As Double
@@ -33,21 +33,21 @@ Partial Public Class MasterService
 
         ' With no setting row, CostMethod stays 0. The item overrides it only when its b23 is -1.
         ' A method other than 0, 1, 2, 3 or 5 leaves Rate_Val at 0, so 0 is returned.
-        tm = "Select v1 FROM Configuration2 where masterCode = 6 and MasterType = 6"
+        sqlText = "Select v1 FROM Configuration2 where masterCode = 6 and MasterType = 6"
 
         RsDB = New ADODB.Recordset
         RsDB.CursorLocation = CursorLocationEnum.adUseClient
         If RsDB.State = ObjectStateEnum.adStateOpen Then RsDB.Close()
-        RsDB.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+        RsDB.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
         If RsDB.RecordCount > 0 Then
             CostMethod = RsDB.Fields("v1").Value
         End If
 
-        tm = "Select b23,v56 FROM master1 where code = " & ItemCode & ""
+        sqlText = "Select b23,v56 FROM master1 where code = " & ItemCode & ""
 
         If RsDB.State = ObjectStateEnum.adStateOpen Then RsDB.Close()
-        RsDB.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+        RsDB.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
         If RsDB.RecordCount > 0 Then
             If RsDB.Fields("b23").Value = -1 Then
@@ -86,29 +86,29 @@ Partial Public Class MasterService
         BCN = Replace(BCN, "'", "''")
         LotNo = Replace(LotNo, "'", "''")
 
-        tm = " select sum(MainQty) as mq from itemparameterdetails where Itemcode=" & ItemCode & " and vchtype in (9,3) and vchdate <= " & KP_DateQry(Dated, 0) & ""
+        sqlText = " select sum(MainQty) as mq from itemparameterdetails where Itemcode=" & ItemCode & " and vchtype in (9,3) and vchdate <= " & KP_DateQry(Dated, 0) & ""
 
         ' Vouchers of vchtype 9 or 2 that tran1 marks with adjrectype 25 or 8 are left out of
         ' every query except the weighted average one, which filters by series and adjrectype
         ' instead.
-        tm = tm & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
+        sqlText = sqlText & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
                         " vchtype in (" & 9 & "," & 2 & ")) "
 
         ' A filter is added only when its value is not blank after trimming; blank means all
         ' values match.
-        If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-        If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-        If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-        If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-        If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-        If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-        If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-        If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo ='" & LotNo & "'"
+        If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+        If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+        If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+        If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+        If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+        If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+        If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+        If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo ='" & LotNo & "'"
 
         rsDB1 = New ADODB.Recordset
         rsDB1.CursorLocation = CursorLocationEnum.adUseClient
         If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-        rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+        rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
         FIFO_REC_PEND_QTY = 0
         ' sum returns one row even with no matches, holding NULL, so the IsDBNull check keeps the
@@ -122,24 +122,24 @@ Partial Public Class MasterService
 
         If CostMethod = 1 Then
             ' This takes the newest vchtype 2 line up to the date; its rate is v5 over MainQty.
-            tm = " select top 1 MainQty,AltQty,SubQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and vchtype=2 and vchdate <= " & KP_DateQry(Dated, 0) & ""
+            sqlText = " select top 1 MainQty,AltQty,SubQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and vchtype=2 and vchdate <= " & KP_DateQry(Dated, 0) & ""
 
-            tm = tm & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
+            sqlText = sqlText & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
                             " vchtype in (" & 9 & "," & 2 & ")) "
 
-            If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-            If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-            If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-            If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-            If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-            If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-            If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-            If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo ='" & LotNo & "'"
+            If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+            If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+            If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+            If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+            If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+            If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+            If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+            If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo ='" & LotNo & "'"
 
-            tm = tm & " order by vchdate desc "
+            sqlText = sqlText & " order by vchdate desc "
 
             If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-            rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+            rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             If rsDB1.RecordCount > 0 Then
 
@@ -171,10 +171,10 @@ Partial Public Class MasterService
         ElseIf CostMethod = 5 Then
 
             ' The stored item rate v31 is returned as is, not multiplied by qty.
-            tm = "select v31 from master1 where code=" & ItemCode & " "
+            sqlText = "select v31 from master1 where code=" & ItemCode & " "
 
             If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-            rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+            rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             If rsDB1.RecordCount > 0 Then
                 Do While rsDB1.EOF = False
@@ -184,24 +184,24 @@ Partial Public Class MasterService
             End If
 
         ElseIf CostMethod = 2 Then
-            tm = " select top 1 MainQty,AltQty,SubQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and vchtype=9 and vchdate <= " & KP_DateQry(Dated, 0) & ""
+            sqlText = " select top 1 MainQty,AltQty,SubQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and vchtype=9 and vchdate <= " & KP_DateQry(Dated, 0) & ""
 
-            tm = tm & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
+            sqlText = sqlText & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
                     " vchtype in (" & 9 & "," & 2 & ")) "
 
-            If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-            If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-            If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-            If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-            If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-            If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-            If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-            If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo ='" & LotNo & "'"
+            If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+            If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+            If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+            If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+            If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+            If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+            If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+            If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo ='" & LotNo & "'"
 
-            tm = tm & " order by vchdate desc "
+            sqlText = sqlText & " order by vchdate desc "
 
             If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-            rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+            rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             If rsDB1.RecordCount > 0 Then
                 Do While rsDB1.EOF = False
@@ -232,25 +232,25 @@ Partial Public Class MasterService
 
             ' These are inward voucher types, taken oldest voucher code first; that order is what
             ' makes the walk first-in, first-out.
-            tm = " select ItemSrno,MainQty,AltQty,SubQty,v5,vchcode from itemparameterdetails where ItemCode=" & ItemCode & " and vchtype in (" & _
+            sqlText = " select ItemSrno,MainQty,AltQty,SubQty,v5,vchcode from itemparameterdetails where ItemCode=" & ItemCode & " and vchtype in (" & _
                3 & "," & 2 & "," & 5 & " ," & 8 & "," & 6 & "," & 4 & ",0) and vchdate <= " & KP_DateQry(Dated, 0) & ""
 
-            tm = tm & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
+            sqlText = sqlText & " and mastercode1=" & MCCode & " and  vchcode not in (select vchcode from tran1 where adjrectype in (25,8) and " & _
                                        " vchtype in (" & 9 & "," & 2 & ")) "
 
-            If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-            If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-            If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-            If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-            If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-            If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-            If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-            If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo ='" & LotNo & "'"
+            If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+            If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+            If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+            If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+            If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+            If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+            If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+            If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo ='" & LotNo & "'"
 
-            tm = tm & " order by vchcode asc "
+            sqlText = sqlText & " order by vchcode asc "
 
             If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-            rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+            rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             Dim FIFO_QTY_HALF As Double = 0
             Dim FIFO_qty_Temp As Double = 0
@@ -332,20 +332,20 @@ Partial Public Class MasterService
             Other_Track_vchtype = ""
             ' Opening stock has no date filter. A NULL sum leaves both the quantity and the value
             ' at 0.
-            tm = Other_Track_vchtype & "select sum(MainQty) as MainOpnStock,sum(v5) as OpnValue from itemparameterdetails where ItemCode=" & ItemCode & " and mastercode1=" & MCCode & " and vchtype=0  "
+            sqlText = Other_Track_vchtype & "select sum(MainQty) as MainOpnStock,sum(v5) as OpnValue from itemparameterdetails where ItemCode=" & ItemCode & " and mastercode1=" & MCCode & " and vchtype=0  "
 
 
-            If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-            If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-            If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-            If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-            If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-            If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-            If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-            If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo='" & LotNo & "'"
+            If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+            If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+            If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+            If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+            If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+            If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+            If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+            If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo='" & LotNo & "'"
 
             If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-            rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+            rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             TDQTY = 0
             Weighted_AVGCost = 0
@@ -368,43 +368,43 @@ Partial Public Class MasterService
             End If
 
 
-            tm = "select vchdate,vchcode,vchno,vchtype,itemsrno"
-            tm = tm & ",sum(MainQty) as T_Main,sum(v5) as T_Total from ("
-            tm = tm & " select vchdate,vchcode,vchno,vchtype,itemsrno"
+            sqlText = "select vchdate,vchcode,vchno,vchtype,itemsrno"
+            sqlText = sqlText & ",sum(MainQty) as T_Main,sum(v5) as T_Total from ("
+            sqlText = sqlText & " select vchdate,vchcode,vchno,vchtype,itemsrno"
             ' vchtype 0 is excluded here because opening stock was loaded above. 9 and 2 are
             ' excluded here and brought back by the second part with its adjrectype filter, so
             ' each line is counted once.
-            tm = tm & ",MainQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and mastercode1=" & MCCode & "  and vchdate <= " & KP_DateQry(Dated, 0) & " " & Other_Track_vchtype1 & " and vchcode not in (select vchcode from tran1 where seriescode in (1289,1290,1291,1374,1375,1485,1486,1487,1488,1489,1490,1491)) "
+            sqlText = sqlText & ",MainQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and mastercode1=" & MCCode & "  and vchdate <= " & KP_DateQry(Dated, 0) & " " & Other_Track_vchtype1 & " and vchcode not in (select vchcode from tran1 where seriescode in (1289,1290,1291,1374,1375,1485,1486,1487,1488,1489,1490,1491)) "
 
 
-            If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-            If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-            If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-            If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-            If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-            If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-            If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-            If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo='" & LotNo & "'"
+            If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+            If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+            If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+            If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+            If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+            If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+            If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+            If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo='" & LotNo & "'"
 
-            tm = tm & " union all "
-            tm = tm & " select vchdate,vchcode,vchno,vchtype,itemsrno"
-            tm = tm & ",MainQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and mastercode1=" & MCCode & " and vchdate <= " & KP_DateQry(Dated, 0) & " and vchtype in (9,2) and adjrectype not in (25,8) "
+            sqlText = sqlText & " union all "
+            sqlText = sqlText & " select vchdate,vchcode,vchno,vchtype,itemsrno"
+            sqlText = sqlText & ",MainQty,v5 from itemparameterdetails where ItemCode=" & ItemCode & " and mastercode1=" & MCCode & " and vchdate <= " & KP_DateQry(Dated, 0) & " and vchtype in (9,2) and adjrectype not in (25,8) "
 
-            If Len(Trim(Param1)) > 0 Then tm = tm & " and para1='" & Param1 & "' "
-            If Len(Trim(Param2)) > 0 Then tm = tm & " and Para2='" & Param2 & "' "
-            If Len(Trim(Param3)) > 0 Then tm = tm & " and Para3='" & Param3 & "' "
-            If Len(Trim(Param4)) > 0 Then tm = tm & " and Para4='" & Param4 & "' "
-            If Len(Trim(Param5)) > 0 Then tm = tm & " and Para5='" & Param5 & "' "
-            If Len(Trim(BatchNo)) > 0 Then tm = tm & " and batchno='" & BatchNo & "' "
-            If Len(Trim(BCN)) > 0 Then tm = tm & " and bcn='" & BCN & "'"
-            If Len(Trim(LotNo)) > 0 Then tm = tm & " and LotNo='" & LotNo & "'"
+            If Len(Trim(Param1)) > 0 Then sqlText = sqlText & " and para1='" & Param1 & "' "
+            If Len(Trim(Param2)) > 0 Then sqlText = sqlText & " and Para2='" & Param2 & "' "
+            If Len(Trim(Param3)) > 0 Then sqlText = sqlText & " and Para3='" & Param3 & "' "
+            If Len(Trim(Param4)) > 0 Then sqlText = sqlText & " and Para4='" & Param4 & "' "
+            If Len(Trim(Param5)) > 0 Then sqlText = sqlText & " and Para5='" & Param5 & "' "
+            If Len(Trim(BatchNo)) > 0 Then sqlText = sqlText & " and batchno='" & BatchNo & "' "
+            If Len(Trim(BCN)) > 0 Then sqlText = sqlText & " and bcn='" & BCN & "'"
+            If Len(Trim(LotNo)) > 0 Then sqlText = sqlText & " and LotNo='" & LotNo & "'"
 
             ' Grouping by voucher line and ordering by date, then voucher number, makes the
             ' running average follow posting order.
-            tm = tm & " ) as v group by vchdate,vchcode,vchno,vchtype,itemsrno order by vchdate,vchno,vchcode,itemsrno"
+            sqlText = sqlText & " ) as v group by vchdate,vchcode,vchno,vchtype,itemsrno order by vchdate,vchno,vchcode,itemsrno"
 
             If rsDB1.State = ObjectStateEnum.adStateOpen Then rsDB1.Close()
-            rsDB1.Open(tm, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+            rsDB1.Open(sqlText, GlobalConntion.KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
             Do While rsDB1.EOF = False
                 TPQTY = 0

@@ -16,15 +16,15 @@ Partial Public Class MasterService
         Else
             sql = "Select  Top 1 T1 from Tran2 Where VchType=" & VchType & " and V5=2 and len(T1)>0 Order By VchCode Desc"
         End If
-        Dim rssxs As New Recordset
+        Dim rsLastRow As New Recordset
         ' A client-side cursor is used so that RecordCount gives the real row count for the checks
         ' below.
-        rssxs.CursorLocation = adUseClient
-        If rssxs.State = adStateOpen Then rssxs.Close()
-        rssxs.Open(sql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
+        rsLastRow.CursorLocation = adUseClient
+        If rsLastRow.State = adStateOpen Then rsLastRow.Close()
+        rsLastRow.Open(sql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
         ' When no row is found, 0 is returned and becomes the string "0".
-        If rssxs.RecordCount > 0 Then GetLongNarration3 = rssxs.Fields("T1").Value Else GetLongNarration3 = 0
-        rssxs.Close()
+        If rsLastRow.RecordCount > 0 Then GetLongNarration3 = rsLastRow.Fields("T1").Value Else GetLongNarration3 = 0
+        rsLastRow.Close()
     End Function
 
     ''' <summary>
@@ -33,17 +33,17 @@ Partial Public Class MasterService
     ''' </summary>
     Public Function GetLastSavedAct(ByVal VchType As Integer, ByVal Dc As Char) As Long
         Dim sql As String = ""
-        Dim rssxs As New Recordset
-        rssxs.CursorLocation = adUseClient
+        Dim rsLastRow As New Recordset
+        rsLastRow.CursorLocation = adUseClient
         If Dc = "D" Then
             sql = "Select  Top 1 MasterCode1 from Tran2 Where VchType=" & VchType & " and V5=1 Order By VchCode Desc"
         Else
             sql = "Select  Top 1 MasterCode1 from Tran2 Where VchType=" & VchType & " and V5=2 Order By VchCode Desc"
         End If
-        If rssxs.State = adStateOpen Then rssxs.Close()
-        rssxs.Open(sql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
-        If rssxs.RecordCount > 0 Then GetLastSavedAct = rssxs.Fields(0).Value Else GetLastSavedAct = 0
-        rssxs.Close()
+        If rsLastRow.State = adStateOpen Then rsLastRow.Close()
+        rsLastRow.Open(sql, KP_DBFY_Conn, adOpenKeyset, adLockOptimistic)
+        If rsLastRow.RecordCount > 0 Then GetLastSavedAct = rsLastRow.Fields(0).Value Else GetLastSavedAct = 0
+        rsLastRow.Close()
     End Function
 
     ''' <summary>
