@@ -6,12 +6,12 @@ Partial Public Class PrintFuntions
         ' Returns the V121 discount amount of the TRAN2 sales line (TRANTYPE 1), formatted to two
         ' decimals. It returns an empty string when no line matches or the value is null.
         Discount_Amount3 = ""
-        Dim DE As String
-        DE = "SELECT V121 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim strQuery As String
+        strQuery = "SELECT V121 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         ' KP_DBFY_Rs is one shared recordset. An open one is closed first because Open fails on an
         ' open recordset, and this call discards whatever an earlier helper left in it.
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(DE, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Discount_Amount3 = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -23,10 +23,10 @@ Partial Public Class PrintFuntions
     Public Function Discount_Amount4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         ' Works like Discount_Amount3 but reads V122.
         Discount_Amount4 = ""
-        Dim DE As String
-        DE = "SELECT V122 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim strQuery As String
+        strQuery = "SELECT V122 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(DE, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Discount_Amount4 = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -39,10 +39,10 @@ Partial Public Class PrintFuntions
     Public Function Discount_Amount5(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         ' Works like Discount_Amount3 but reads V123.
         Discount_Amount5 = ""
-        Dim DE As String
-        DE = "SELECT V123 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim strQuery As String
+        strQuery = "SELECT V123 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(DE, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Discount_Amount5 = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -106,10 +106,10 @@ Partial Public Class PrintFuntions
         ' Reads the net price after discount from V21. It goes through KPPriceFormat, not the
         ' two-decimal currency formatter used by the discount helpers.
         Nett_Price_After_Discount = ""
-        Dim DE As String
-        DE = "SELECT V21 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim strQuery As String
+        strQuery = "SELECT V21 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(DE, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Nett_Price_After_Discount = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -141,10 +141,10 @@ Partial Public Class PrintFuntions
     Public Function Multiple_Markup_Basis_Item_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         'These 5 columns are similar to Multiple Discount.Item Total
         Multiple_Markup_Basis_Item_Total = ""
-        Dim DE As String
-        DE = "SELECT ( V27 + V28 + V29 + V30 + V31 ) AS MARKUP FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim strQuery As String
+        strQuery = "SELECT ( V27 + V28 + V29 + V30 + V31 ) AS MARKUP FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(DE, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Multiple_Markup_Basis_Item_Total = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then

@@ -9,18 +9,18 @@ Partial Public Class PrintFuntions
     Public Function Discount_Basis3(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim sPnt As String = ""
         Dim tDscb As String
-        Dim c1 As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
-        c1 = c1 & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
-        c1 = c1 & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
+        Dim strQuery As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
+        strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
+        strQuery = strQuery & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
         ' The checks below rely on this field order: 0 to 2 are the names and 3 is the nature.
-        c1 = c1 & "(select natureDisc from disstructure where srno=3 and mastercode =tran2.v82) as dsc from tran2 where TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & ""
+        strQuery = strQuery & "(select natureDisc from disstructure where srno=3 and mastercode =tran2.v82) as dsc from tran2 where TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & ""
         ' The recordset is shared across the class, so it is closed before it is reused. ADO
         ' raises an error when Open is called on a recordset that is already open, and whatever
         ' another caller was reading from it is lost here.
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         tDscb = ""
 
         ' Only the first matching row is read.
@@ -47,14 +47,14 @@ Partial Public Class PrintFuntions
     Public Function Discount_Basis4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim sPnt As String = ""
         Dim tDscb As String
-        Dim c1 As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
-        c1 = c1 & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
-        c1 = c1 & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
-        c1 = c1 & "(select natureDisc from disstructure where srno=4 and mastercode =tran2.v82) as dsc from tran2 where TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
+        strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
+        strQuery = strQuery & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
+        strQuery = strQuery & "(select natureDisc from disstructure where srno=4 and mastercode =tran2.v82) as dsc from tran2 where TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         tDscb = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -80,14 +80,14 @@ Partial Public Class PrintFuntions
     Public Function Discount_Basis5(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim sPnt As String = ""
         Dim tDscb As String
-        Dim c1 As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
-        c1 = c1 & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
-        c1 = c1 & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
-        c1 = c1 & "(select natureDisc from disstructure where srno=5 and mastercode =tran2.v82) as dsc from tran2 where TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
+        strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
+        strQuery = strQuery & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
+        strQuery = strQuery & "(select natureDisc from disstructure where srno=5 and mastercode =tran2.v82) as dsc from tran2 where TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         tDscb = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -122,20 +122,20 @@ Partial Public Class PrintFuntions
         ' The checks below read these columns by position only, so their order must stay. Fields 0
         ' to 4 are v22 to v26, 5 to 7 are the names for v4, v7 and v10, and 8 to 12 are the
         ' natures for discount srno 1 to 5.
-        Dim c1 As String = "  SELECT v22,v23,v24,v25,v26,"
-        c1 = c1 & "(select m.name from master1 as m where m.code = tran2.v4) as m,"
-        c1 = c1 & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
-        c1 = c1 & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
-        c1 = c1 & "(select b1.natureDisc from disstructure as b1 where b1.srno=1 and b1.mastercode =tran2.v82) as dsc1,"
-        c1 = c1 & "(select b2.natureDisc from disstructure as b2 where b2.srno=2 and b2.mastercode =tran2.v82) as dsc2,"
-        c1 = c1 & "(select b3.natureDisc from disstructure as b3 where b3.srno=3 and b3.mastercode =tran2.v82) as dsc3,"
-        c1 = c1 & "(select b4.natureDisc from disstructure as b4 where b4.srno=4 and b4.mastercode =tran2.v82) as dsc4,"
-        c1 = c1 & "(select b5.natureDisc from disstructure as b5 where b5.srno=5 and b5.mastercode =tran2.v82) as dsc5 "
-        c1 = c1 & " FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        Dim strQuery As String = "  SELECT v22,v23,v24,v25,v26,"
+        strQuery = strQuery & "(select m.name from master1 as m where m.code = tran2.v4) as m,"
+        strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
+        strQuery = strQuery & "(select s.name from master1 as s where s.code = tran2.v10) as S,"
+        strQuery = strQuery & "(select b1.natureDisc from disstructure as b1 where b1.srno=1 and b1.mastercode =tran2.v82) as dsc1,"
+        strQuery = strQuery & "(select b2.natureDisc from disstructure as b2 where b2.srno=2 and b2.mastercode =tran2.v82) as dsc2,"
+        strQuery = strQuery & "(select b3.natureDisc from disstructure as b3 where b3.srno=3 and b3.mastercode =tran2.v82) as dsc3,"
+        strQuery = strQuery & "(select b4.natureDisc from disstructure as b4 where b4.srno=4 and b4.mastercode =tran2.v82) as dsc4,"
+        strQuery = strQuery & "(select b5.natureDisc from disstructure as b5 where b5.srno=5 and b5.mastercode =tran2.v82) as dsc5 "
+        strQuery = strQuery & " FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         tDscb = ""
         tDsc = ""
         sPnt = ""
@@ -250,16 +250,16 @@ Partial Public Class PrintFuntions
     Public Function Multiple_Discount_Amount_Item_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim tReturnValue As String = ""
         Dim sReturnValue As String
-        Dim c1 As String
+        Dim strQuery As String
 
         ' In SQL, if any of V119 to V123 is null the whole sum is null, and "" is returned rather
         ' than a partial total. Example: 10, 5, 0, 0 and 0 give 15, which is then passed to
         ' KPCurrencyFormat.
-        c1 = "SELECT (V119+V120+V121+V122+V123) as Amt FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        strQuery = "SELECT (V119+V120+V121+V122+V123) as Amt FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         sReturnValue = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -278,13 +278,13 @@ Partial Public Class PrintFuntions
     Public Function Discount_Amount1(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim tReturnValue As String = ""
         Dim sReturnValue As String
-        Dim c1 As String
+        Dim strQuery As String
 
-        c1 = "SELECT V119 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        strQuery = "SELECT V119 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         sReturnValue = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -300,13 +300,13 @@ Partial Public Class PrintFuntions
     Public Function Discount_Amount2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
         Dim tReturnValue As String = ""
         Dim sReturnValue As String
-        Dim c1 As String
+        Dim strQuery As String
 
-        c1 = "SELECT V120 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
+        strQuery = "SELECT V120 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " "
         If KP_DBFY_Rs.State = ObjectStateEnum.adStateOpen Then
             KP_DBFY_Rs.Close()
         End If
-        KP_DBFY_Rs.Open(c1, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         sReturnValue = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then

@@ -10,18 +10,18 @@ Partial Public Class PrintFuntions
     Public Function Item_Sale_Price_Alt_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
+        Dim strQuery As String
         ' The subquery keeps only TRAN2 rows with TRANTYPE=1, so the same line number under
         ' another transaction type is not matched.
-        Tmp_Z = "SELECT V20 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
+        strQuery = "SELECT V20 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
         ' A negative TMPSRNO switches mode: TMPVCHCODE is then taken as the MASTER1 CODE itself
         ' and no voucher lookup is made. For example, (501, -1) reads the item whose CODE is 501.
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V20 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        If TMPSRNO < 0 Then strQuery = "SELECT V20 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         ' KP_DBFY_Rs is shared by every function here and stays open after each one returns, so it
         ' has to be closed before Open, which fails on a recordset that is already open. State 1
         ' is adStateOpen.
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         ' Only the current row after Open is read, so if the subquery yields several item codes,
         ' only one of them is used.
@@ -40,11 +40,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Purchase_Price_Main_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V22 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V22 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V22 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
+        If TMPSRNO < 0 Then strQuery = "SELECT V22 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -60,11 +60,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Purchase_Price_Sub_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V24 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V24 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V24 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
+        If TMPSRNO < 0 Then strQuery = "SELECT V24 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -80,11 +80,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Purchase_Price_Alt_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V23 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V23 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V23 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
+        If TMPSRNO < 0 Then strQuery = "SELECT V23 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -100,11 +100,11 @@ Partial Public Class PrintFuntions
     Public Function Item_MRP_Price_Main_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V25 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V25 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V25 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " ) "
+        If TMPSRNO < 0 Then strQuery = "SELECT V25 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -120,11 +120,11 @@ Partial Public Class PrintFuntions
     Public Function Item_MRP_Price_Sub_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V27 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V27 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V27 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then strQuery = "SELECT V27 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -140,11 +140,11 @@ Partial Public Class PrintFuntions
     Public Function Item_MRP_Price_Alt_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V26 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V26 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V26 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then strQuery = "SELECT V26 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -160,11 +160,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Min_Price_Main_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V28 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V28 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V28 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then strQuery = "SELECT V28 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -180,11 +180,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Min_Price_Sub_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V30 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V30 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V30 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then strQuery = "SELECT V30 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -200,11 +200,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Min_Price_Alt_Unit(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V29 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V29 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V29 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then strQuery = "SELECT V29 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -220,11 +220,11 @@ Partial Public Class PrintFuntions
     Public Function Item_Self_Val_Price_MU(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT V31 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
-        If TMPSRNO < 0 Then Tmp_Z = "SELECT V31 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
+        Dim strQuery As String
+        strQuery = "SELECT V31 FROM MASTER1 WHERE CODE IN (SELECT MASTERCODE1 FROM TRAN2 WHERE TRANTYPE=1 AND SRNO = " & TMPSRNO & " AND VCHCODE= " & TMPVCHCODE & " )"
+        If TMPSRNO < 0 Then strQuery = "SELECT V31 FROM MASTER1 WHERE CODE = " & TMPVCHCODE & "  "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -242,10 +242,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_DealerType(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT dealertype FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT dealertype FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -271,10 +271,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Name(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT partyname FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT partyname FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -289,10 +289,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Add1(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT add1 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT add1 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -307,10 +307,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Add2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT add2 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT add2 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -326,10 +326,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Add_2Line_Line1(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT add1,add2 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT add1,add2 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' Only add1 is checked for NULL, so when add1 is NULL the result is "" even if add2
@@ -346,10 +346,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Add_2Line_Line2(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT add3,add4 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT add3,add4 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -364,10 +364,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Add3(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT add3 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT add3 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
@@ -382,10 +382,10 @@ Partial Public Class PrintFuntions
     Public Function Billed_Party_Add4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Dim retval As String = ""
         Dim RS_RECORDSET As String
-        Dim Tmp_Z As String
-        Tmp_Z = "SELECT add4 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
+        Dim strQuery As String
+        strQuery = "SELECT add4 FROM billsettlement WHERE VCHCODE= " & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(Tmp_Z, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         RS_RECORDSET = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(0).Value) = False Then
