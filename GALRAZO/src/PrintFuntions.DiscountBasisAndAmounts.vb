@@ -7,7 +7,7 @@ Partial Public Class PrintFuntions
     ''' any other value.
     ''' </summary>
     Public Function Discount_Basis3(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
-        Dim sPnt As String = ""
+        Dim basisSuffix As String = ""
         Dim tDscb As String
         Dim strQuery As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
         strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
@@ -27,25 +27,25 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(3).Value) = False Then
                 If KP_DBFY_Rs.Fields(3).Value = 0 Then
-                    sPnt = "%"
+                    basisSuffix = "%"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 1 Then
-                    sPnt = "/Amt"
+                    basisSuffix = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 2 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(0).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(0).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 3 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(1).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(1).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 4 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(2).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(2).Value
                 End If
             End If
         End If
-        Return sPnt
+        Return basisSuffix
     End Function
     ''' <summary>
     ''' Same as Discount_Basis3 but for discount srno 4.
     ''' </summary>
     Public Function Discount_Basis4(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
-        Dim sPnt As String = ""
+        Dim basisSuffix As String = ""
         Dim tDscb As String
         Dim strQuery As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
         strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
@@ -60,25 +60,25 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(3).Value) = False Then
                 If KP_DBFY_Rs.Fields(3).Value = 0 Then
-                    sPnt = "%"
+                    basisSuffix = "%"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 1 Then
-                    sPnt = "/Amt"
+                    basisSuffix = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 2 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(0).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(0).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 3 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(1).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(1).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 4 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(2).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(2).Value
                 End If
             End If
         End If
-        Return sPnt
+        Return basisSuffix
     End Function
     ''' <summary>
     ''' Same as Discount_Basis3 but for discount srno 5.
     ''' </summary>
     Public Function Discount_Basis5(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
-        Dim sPnt As String = ""
+        Dim basisSuffix As String = ""
         Dim tDscb As String
         Dim strQuery As String = " select (select m.name from master1 as m where m.code = tran2.v4) as m,"
         strQuery = strQuery & "(select a.name from master1 as a where a.code = tran2.v7) as A,"
@@ -93,31 +93,31 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields(3).Value) = False Then
                 If KP_DBFY_Rs.Fields(3).Value = 0 Then
-                    sPnt = "%"
+                    basisSuffix = "%"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 1 Then
-                    sPnt = "/Amt"
+                    basisSuffix = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 2 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(0).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(0).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 3 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(1).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(1).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 4 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(2).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(2).Value
                 End If
             End If
         End If
-        Return sPnt
+        Return basisSuffix
     End Function
     ''' <summary>
     ''' Builds the full charge text for the stacked discounts of one item line, joining each part's
     ''' suffix with "+".
     ''' </summary>
     Public Function Discount_Basis_All(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long, Optional ByVal TMPDESCNO As Long = 0) As String
-        Dim tDsc As String = ""
-        Dim sPnt As String = ""
-        Dim dsePNT As String = ""
-        Dim t5dse As String = ""
-        Dim tfdse As String = ""
-        Dim tDscb As String
+        Dim suffix1 As String = ""
+        Dim suffix2 As String = ""
+        Dim suffix3 As String = ""
+        Dim suffix4 As String = ""
+        Dim suffix5 As String = ""
+        Dim allSuffixes As String
 
         ' The checks below read these columns by position only, so their order must stay. Fields 0
         ' to 4 are v22 to v26, 5 to 7 are the names for v4, v7 and v10, and 8 to 12 are the
@@ -136,12 +136,12 @@ Partial Public Class PrintFuntions
             KP_DBFY_Rs.Close()
         End If
         KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-        tDscb = ""
-        tDsc = ""
-        sPnt = ""
-        dsePNT = ""
-        tfdse = ""
-        t5dse = ""
+        allSuffixes = ""
+        suffix1 = ""
+        suffix2 = ""
+        suffix3 = ""
+        suffix5 = ""
+        suffix4 = ""
 
         If KP_DBFY_Rs.RecordCount > 0 Then
             ' Fields 8 to 12 map to suffixes the same way as in Discount_Basis3. A null or
@@ -149,98 +149,98 @@ Partial Public Class PrintFuntions
             ' nothing beside it.
             If IsDBNull(KP_DBFY_Rs.Fields(8).Value) = False Then
                 If KP_DBFY_Rs.Fields(8).Value = 0 Then
-                    tDsc = "%"
+                    suffix1 = "%"
                 ElseIf KP_DBFY_Rs.Fields(8).Value = 1 Then
-                    tDsc = "/Amt"
+                    suffix1 = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(8).Value = 2 Then
-                    tDsc = "/" & KP_DBFY_Rs.Fields(5).Value
+                    suffix1 = "/" & KP_DBFY_Rs.Fields(5).Value
                 ElseIf KP_DBFY_Rs.Fields(8).Value = 3 Then
-                    tDsc = "/" & KP_DBFY_Rs.Fields(6).Value
+                    suffix1 = "/" & KP_DBFY_Rs.Fields(6).Value
                 ElseIf KP_DBFY_Rs.Fields(8).Value = 4 Then
-                    tDsc = "/" & KP_DBFY_Rs.Fields(7).Value
+                    suffix1 = "/" & KP_DBFY_Rs.Fields(7).Value
                 End If
             End If
             If IsDBNull(KP_DBFY_Rs.Fields(9).Value) = False Then
                 If KP_DBFY_Rs.Fields(9).Value = 0 Then
-                    sPnt = "%"
+                    suffix2 = "%"
                 ElseIf KP_DBFY_Rs.Fields(9).Value = 1 Then
-                    sPnt = "/Amt"
+                    suffix2 = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(9).Value = 2 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(5).Value
+                    suffix2 = "/" & KP_DBFY_Rs.Fields(5).Value
                 ElseIf KP_DBFY_Rs.Fields(9).Value = 3 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(6).Value
+                    suffix2 = "/" & KP_DBFY_Rs.Fields(6).Value
                 ElseIf KP_DBFY_Rs.Fields(9).Value = 4 Then
-                    sPnt = "/" & KP_DBFY_Rs.Fields(7).Value
+                    suffix2 = "/" & KP_DBFY_Rs.Fields(7).Value
                 End If
             End If
             If IsDBNull(KP_DBFY_Rs.Fields(10).Value) = False Then
                 If KP_DBFY_Rs.Fields(10).Value = 0 Then
-                    dsePNT = "%"
+                    suffix3 = "%"
                 ElseIf KP_DBFY_Rs.Fields(10).Value = 1 Then
-                    dsePNT = "/Amt"
+                    suffix3 = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(10).Value = 2 Then
-                    dsePNT = "/" & KP_DBFY_Rs.Fields(5).Value
+                    suffix3 = "/" & KP_DBFY_Rs.Fields(5).Value
                 ElseIf KP_DBFY_Rs.Fields(10).Value = 3 Then
-                    dsePNT = "/" & KP_DBFY_Rs.Fields(6).Value
+                    suffix3 = "/" & KP_DBFY_Rs.Fields(6).Value
                 ElseIf KP_DBFY_Rs.Fields(10).Value = 4 Then
-                    dsePNT = "/" & KP_DBFY_Rs.Fields(7).Value
+                    suffix3 = "/" & KP_DBFY_Rs.Fields(7).Value
                 End If
             End If
             If IsDBNull(KP_DBFY_Rs.Fields(11).Value) = False Then
                 If KP_DBFY_Rs.Fields(11).Value = 0 Then
-                    t5dse = "%"
+                    suffix4 = "%"
                 ElseIf KP_DBFY_Rs.Fields(11).Value = 1 Then
-                    t5dse = "/Amt"
+                    suffix4 = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(11).Value = 2 Then
-                    t5dse = "/" & KP_DBFY_Rs.Fields(5).Value
+                    suffix4 = "/" & KP_DBFY_Rs.Fields(5).Value
                 ElseIf KP_DBFY_Rs.Fields(11).Value = 3 Then
-                    t5dse = "/" & KP_DBFY_Rs.Fields(6).Value
+                    suffix4 = "/" & KP_DBFY_Rs.Fields(6).Value
                 ElseIf KP_DBFY_Rs.Fields(11).Value = 4 Then
-                    t5dse = "/" & KP_DBFY_Rs.Fields(7).Value
+                    suffix4 = "/" & KP_DBFY_Rs.Fields(7).Value
                 End If
             End If
             If IsDBNull(KP_DBFY_Rs.Fields(12).Value) = False Then
                 If KP_DBFY_Rs.Fields(12).Value = 0 Then
-                    tfdse = "%"
+                    suffix5 = "%"
                 ElseIf KP_DBFY_Rs.Fields(12).Value = 1 Then
-                    tfdse = "/Amt"
+                    suffix5 = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(12).Value = 2 Then
-                    tfdse = "/" & KP_DBFY_Rs.Fields(5).Value
+                    suffix5 = "/" & KP_DBFY_Rs.Fields(5).Value
                 ElseIf KP_DBFY_Rs.Fields(12).Value = 3 Then
-                    tfdse = "/" & KP_DBFY_Rs.Fields(6).Value
+                    suffix5 = "/" & KP_DBFY_Rs.Fields(6).Value
                 ElseIf KP_DBFY_Rs.Fields(12).Value = 4 Then
-                    tfdse = "/" & KP_DBFY_Rs.Fields(7).Value
+                    suffix5 = "/" & KP_DBFY_Rs.Fields(7).Value
                 End If
             End If
-            ' Each later check clears tDscb and rebuilds it, so the highest-numbered nonzero
+            ' Each later check clears allSuffixes and rebuilds it, so the highest-numbered nonzero
             ' amount among v22 to v26 decides how many parts are joined. Lower parts are included
             ' even when their own amount is zero. Example: v22=5, v23=0, v24=2, v25=0 and v26=0
             ' with natures 0, 1 and 2 give "%+/Amt+/" followed by the v4 name. If all five amounts
             ' are zero the result is "".
             If KP_DBFY_Rs.Fields(0).Value <> 0 Then
-                tDscb = ""
-                tDscb = tDscb & tDsc
+                allSuffixes = ""
+                allSuffixes = allSuffixes & suffix1
 
             End If
             If KP_DBFY_Rs.Fields(1).Value <> 0 Then
-                tDscb = ""
-                tDscb = tDscb & tDsc & "+" & sPnt
+                allSuffixes = ""
+                allSuffixes = allSuffixes & suffix1 & "+" & suffix2
             End If
             If KP_DBFY_Rs.Fields(2).Value <> 0 Then
-                tDscb = ""
-                tDscb = tDscb & tDsc & "+" & sPnt & "+" & dsePNT
+                allSuffixes = ""
+                allSuffixes = allSuffixes & suffix1 & "+" & suffix2 & "+" & suffix3
             End If
             If (KP_DBFY_Rs.Fields(3).Value) <> 0 Then
-                tDscb = ""
-                tDscb = tDscb & tDsc & "+" & sPnt & "+" & dsePNT & "+" & t5dse
+                allSuffixes = ""
+                allSuffixes = allSuffixes & suffix1 & "+" & suffix2 & "+" & suffix3 & "+" & suffix4
             End If
             If KP_DBFY_Rs.Fields(4).Value <> 0 Then
-                tDscb = ""
-                tDscb = tDscb & tDsc & "+" & sPnt & "+" & dsePNT & "+" & t5dse & "+" & tfdse
+                allSuffixes = ""
+                allSuffixes = allSuffixes & suffix1 & "+" & suffix2 & "+" & suffix3 & "+" & suffix4 & "+" & suffix5
             End If
         End If
 
-        Return tDscb
+        Return allSuffixes
     End Function
     ''' <summary>
     ''' Returns the total of the five discount amounts of one item line, formatted by

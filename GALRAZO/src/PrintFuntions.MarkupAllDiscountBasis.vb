@@ -8,11 +8,11 @@ Partial Public Class PrintFuntions
     ''' with "+".
     ''' </summary>
     Function Markup_Percentage_All(TMPVCHCODE As Long, TMPSRNO As Long, Optional TMPDESCNO As Long = 0) As String
-        Dim strTaxname1 As String = ""
-        Dim strTaxname2 As String = ""
-        Dim strTaxname3 As String = ""
-        Dim strTaxname4 As String = ""
-        Dim strTaxname5 As String = ""
+        Dim suffix1 As String = ""
+        Dim suffix2 As String = ""
+        Dim suffix3 As String = ""
+        Dim suffix4 As String = ""
+        Dim suffix5 As String = ""
         Dim strAllTax_per As String = ""
         Dim str_Descrptn As String = ""
         Markup_Percentage_All = ""
@@ -38,11 +38,11 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(strQuery, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         strAllTax_per = ""
-        strTaxname1 = ""
-        strTaxname2 = ""
-        strTaxname3 = ""
-        strTaxname4 = ""
-        strTaxname5 = ""
+        suffix1 = ""
+        suffix2 = ""
+        suffix3 = ""
+        suffix4 = ""
+        suffix5 = ""
         str_Descrptn = ""
 
         ' When no line matches, the function returns an empty string.
@@ -52,67 +52,67 @@ Partial Public Class PrintFuntions
                     ' by the name looked up through v4, v7 or v10. Any other code, or a null
                     ' nature, leaves the suffix empty, so the value prints bare.
                     If KP_DBFY_Rs.Fields(8).Value = 0 Then
-                        strTaxname1 = "%"
+                        suffix1 = "%"
                     ElseIf KP_DBFY_Rs.Fields(8).Value = 1 Then
-                        strTaxname1 = "/Amt"
+                        suffix1 = "/Amt"
                     ElseIf KP_DBFY_Rs.Fields(8).Value = 2 Then
-                        strTaxname1 = "/" & KP_DBFY_Rs.Fields(5).Value
+                        suffix1 = "/" & KP_DBFY_Rs.Fields(5).Value
                     ElseIf KP_DBFY_Rs.Fields(8).Value = 3 Then
-                        strTaxname1 = "/" & KP_DBFY_Rs.Fields(6).Value
+                        suffix1 = "/" & KP_DBFY_Rs.Fields(6).Value
                     ElseIf KP_DBFY_Rs.Fields(8).Value = 4 Then
-                        strTaxname1 = "/" & KP_DBFY_Rs.Fields(7).Value
+                        suffix1 = "/" & KP_DBFY_Rs.Fields(7).Value
                     End If
                 End If
                 If Not IsDBNull(KP_DBFY_Rs.Fields(9).Value) Then
                     If KP_DBFY_Rs.Fields(9).Value = 0 Then
-                        strTaxname2 = "%"
+                        suffix2 = "%"
                     ElseIf KP_DBFY_Rs.Fields(9).Value = 1 Then
-                        strTaxname2 = "/Amt"
+                        suffix2 = "/Amt"
                     ElseIf KP_DBFY_Rs.Fields(9).Value = 2 Then
-                        strTaxname2 = "/" & KP_DBFY_Rs.Fields(5).Value
+                        suffix2 = "/" & KP_DBFY_Rs.Fields(5).Value
                     ElseIf KP_DBFY_Rs.Fields(9).Value = 3 Then
-                        strTaxname2 = "/" & KP_DBFY_Rs.Fields(6).Value
+                        suffix2 = "/" & KP_DBFY_Rs.Fields(6).Value
                     ElseIf KP_DBFY_Rs.Fields(9).Value = 4 Then
-                        strTaxname2 = "/" & KP_DBFY_Rs.Fields(7).Value
+                        suffix2 = "/" & KP_DBFY_Rs.Fields(7).Value
                     End If
                 End If
                 If Not IsDBNull(KP_DBFY_Rs.Fields(10).Value) Then
                     If KP_DBFY_Rs.Fields(10).Value = 0 Then
-                        strTaxname3 = "%"
+                        suffix3 = "%"
                     ElseIf KP_DBFY_Rs.Fields(10).Value = 1 Then
-                        strTaxname3 = "/Amt"
+                        suffix3 = "/Amt"
                     ElseIf KP_DBFY_Rs.Fields(10).Value = 2 Then
-                        strTaxname3 = "/" & KP_DBFY_Rs.Fields(5).Value
+                        suffix3 = "/" & KP_DBFY_Rs.Fields(5).Value
                     ElseIf KP_DBFY_Rs.Fields(10).Value = 3 Then
-                        strTaxname3 = "/" & KP_DBFY_Rs.Fields(6).Value
+                        suffix3 = "/" & KP_DBFY_Rs.Fields(6).Value
                     ElseIf KP_DBFY_Rs.Fields(10).Value = 4 Then
-                        strTaxname3 = "/" & KP_DBFY_Rs.Fields(7).Value
+                        suffix3 = "/" & KP_DBFY_Rs.Fields(7).Value
                     End If
                 End If
                 If Not IsDBNull(KP_DBFY_Rs.Fields(11).Value) Then
                     If KP_DBFY_Rs.Fields(11).Value = 0 Then
-                        strTaxname4 = "%"
+                        suffix4 = "%"
                     ElseIf KP_DBFY_Rs.Fields(11).Value = 1 Then
-                        strTaxname4 = "/Amt"
+                        suffix4 = "/Amt"
                     ElseIf KP_DBFY_Rs.Fields(11).Value = 2 Then
-                        strTaxname4 = "/" & KP_DBFY_Rs.Fields(5).Value
+                        suffix4 = "/" & KP_DBFY_Rs.Fields(5).Value
                     ElseIf KP_DBFY_Rs.Fields(11).Value = 3 Then
-                        strTaxname4 = "/" & KP_DBFY_Rs.Fields(6).Value
+                        suffix4 = "/" & KP_DBFY_Rs.Fields(6).Value
                     ElseIf KP_DBFY_Rs.Fields(11).Value = 4 Then
-                        strTaxname4 = "/" & KP_DBFY_Rs.Fields(7).Value
+                        suffix4 = "/" & KP_DBFY_Rs.Fields(7).Value
                     End If
                 End If
                 If Not IsDBNull(KP_DBFY_Rs.Fields(12).Value) Then
                     If KP_DBFY_Rs.Fields(12).Value = 0 Then
-                        strTaxname5 = "%"
+                        suffix5 = "%"
                     ElseIf KP_DBFY_Rs.Fields(12).Value = 1 Then
-                        strTaxname5 = "/Amt"
+                        suffix5 = "/Amt"
                     ElseIf KP_DBFY_Rs.Fields(12).Value = 2 Then
-                        strTaxname5 = "/" & KP_DBFY_Rs.Fields(5).Value
+                        suffix5 = "/" & KP_DBFY_Rs.Fields(5).Value
                     ElseIf KP_DBFY_Rs.Fields(12).Value = 3 Then
-                        strTaxname5 = "/" & KP_DBFY_Rs.Fields(6).Value
+                        suffix5 = "/" & KP_DBFY_Rs.Fields(6).Value
                     ElseIf KP_DBFY_Rs.Fields(12).Value = 4 Then
-                        strTaxname5 = "/" & KP_DBFY_Rs.Fields(7).Value
+                        suffix5 = "/" & KP_DBFY_Rs.Fields(7).Value
                     End If
                 End If
                 ' Each later non-zero slot rebuilds the whole text from slot one. The last
@@ -121,24 +121,24 @@ Partial Public Class PrintFuntions
                 ' value is zero, the result stays empty.
                 If KP_DBFY_Rs.Fields(0).Value <> 0 Then
                     str_Descrptn = ""
-                    str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & strTaxname1
+                    str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & suffix1
                 End If
 
                 If KP_DBFY_Rs.Fields(1).Value <> 0 Then
                     str_Descrptn = ""
-                    str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & strTaxname1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & strTaxname2
+                    str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & suffix1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & suffix2
                 End If
                 If KP_DBFY_Rs.Fields(2).Value <> 0 Then
                     str_Descrptn = ""
-                    str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & strTaxname1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & strTaxname2 & "+" & KP_DBFY_Rs.Fields(2).Value & "" & strTaxname3
+                    str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & suffix1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & suffix2 & "+" & KP_DBFY_Rs.Fields(2).Value & "" & suffix3
                 End If
             If KP_DBFY_Rs.Fields(3).Value <> 0 Then
                 str_Descrptn = ""
-                str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & strTaxname1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & strTaxname2 & "+" & KP_DBFY_Rs.Fields(2).Value & "" & strTaxname3 & "+" & KP_DBFY_Rs.Fields(3).Value & "" & strTaxname4
+                str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & suffix1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & suffix2 & "+" & KP_DBFY_Rs.Fields(2).Value & "" & suffix3 & "+" & KP_DBFY_Rs.Fields(3).Value & "" & suffix4
             End If
             If KP_DBFY_Rs.Fields(4).Value <> 0 Then
                 str_Descrptn = ""
-                str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & strTaxname1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & strTaxname2 & "+" & KP_DBFY_Rs.Fields(2).Value & "" & strTaxname3 & "+" & KP_DBFY_Rs.Fields(3).Value & "" & strTaxname4 & "+" & KP_DBFY_Rs.Fields(4).Value & "" & strTaxname5
+                str_Descrptn = str_Descrptn & KP_DBFY_Rs.Fields(0).Value & "" & suffix1 & "+" & KP_DBFY_Rs.Fields(1).Value & "" & suffix2 & "+" & KP_DBFY_Rs.Fields(2).Value & "" & suffix3 & "+" & KP_DBFY_Rs.Fields(3).Value & "" & suffix4 & "+" & KP_DBFY_Rs.Fields(4).Value & "" & suffix5
             End If
 
         End If
@@ -150,7 +150,7 @@ Partial Public Class PrintFuntions
     ''' rather than the v83 structure the markup uses.
     ''' </summary>
     Function Discount_Basis1(TMPVCHCODE As Long, TMPSRNO As Long, Optional TMPDESCNO As Long = 0) As String
-        Dim strTaxname1 As String = ""
+        Dim basisSuffix As String = ""
         Dim strQuery As String
         Dim strAllDisc1 As String
 
@@ -169,19 +169,19 @@ Partial Public Class PrintFuntions
             ' A missing row, a null nature or a code outside 0 to 4 all return an empty string.
             If Not IsDBNull(KP_DBFY_Rs.Fields(3).Value) Then
                 If KP_DBFY_Rs.Fields(3).Value = 0 Then
-                    strTaxname1 = "%"
+                    basisSuffix = "%"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 1 Then
-                    strTaxname1 = "/Amt"
+                    basisSuffix = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 2 Then
-                    strTaxname1 = "/" & KP_DBFY_Rs.Fields(0).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(0).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 3 Then
-                    strTaxname1 = "/" & KP_DBFY_Rs.Fields(1).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(1).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 4 Then
-                    strTaxname1 = "/" & KP_DBFY_Rs.Fields(2).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(2).Value
                 End If
             End If
         End If
-        Discount_Basis1 = strTaxname1
+        Discount_Basis1 = basisSuffix
     End Function
 
     ''' <summary>
@@ -189,7 +189,7 @@ Partial Public Class PrintFuntions
     ''' srno filter.
     ''' </summary>
     Function Discount_Basis2(TMPVCHCODE As Long, TMPSRNO As Long, Optional TMPDESCNO As Long = 0) As String
-        Dim strTaxname1 As String = ""
+        Dim basisSuffix As String = ""
         Dim strQuery As String
         Dim strAllDisc1 As String
 
@@ -206,19 +206,19 @@ Partial Public Class PrintFuntions
         If KP_DBFY_Rs.RecordCount > 0 Then
             If Not IsDBNull(KP_DBFY_Rs.Fields(3).Value) Then
                 If KP_DBFY_Rs.Fields(3).Value = 0 Then
-                    strTaxname1 = "%"
+                    basisSuffix = "%"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 1 Then
-                    strTaxname1 = "/Amt"
+                    basisSuffix = "/Amt"
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 2 Then
-                    strTaxname1 = "/" & KP_DBFY_Rs.Fields(0).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(0).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 3 Then
-                    strTaxname1 = "/" & KP_DBFY_Rs.Fields(1).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(1).Value
                 ElseIf KP_DBFY_Rs.Fields(3).Value = 4 Then
-                    strTaxname1 = "/" & KP_DBFY_Rs.Fields(2).Value
+                    basisSuffix = "/" & KP_DBFY_Rs.Fields(2).Value
                 End If
             End If
         End If
-        Discount_Basis2 = strTaxname1
+        Discount_Basis2 = basisSuffix
     End Function
 
 End Class
