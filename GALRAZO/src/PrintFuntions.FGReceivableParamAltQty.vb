@@ -71,18 +71,18 @@ Partial Public Class PrintFuntions
         Dim TMPPar3_Name As String = ""
         Dim TMPPar4_Name As String = ""
         Dim TMPPar5_Name As String = ""
-        Dim TmpStr80 As String = ""
+        Dim TMPTotalStr As String = ""
         ' Value v25 of this row sets how many parameter columns print, from 1 to 5. If no row is
-        ' found, AltUnitMultiple stays 0. Then 0, or any value outside 1 to 5, prints no parameter
+        ' found, ParamColumnCount stays 0. Then 0, or any value outside 1 to 5, prints no parameter
         ' columns in the header, the rows or the totals.
         TmpStr = "Select v25 FROM Configuration2 where masterCode = 6 and MasterType = 6"
-        Dim AltUnitMultiple As Double
+        Dim ParamColumnCount As Double
         Dim RsName As New ADODB.Recordset
         ' The shared recordset is closed before each reuse, because ADO raises an error when Open
         ' is called on a recordset that is already open.
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TmpStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        If KP_DBFY_Rs.RecordCount > 0 Then AltUnitMultiple = KP_DBFY_Rs.Fields!v25.Value
+        If KP_DBFY_Rs.RecordCount > 0 Then ParamColumnCount = KP_DBFY_Rs.Fields!v25.Value
 
         ' These are minimum widths, so a short column still fits its header text. Parameter widths
         ' start at 0 and grow only from the header name and the values.
@@ -224,21 +224,21 @@ Partial Public Class PrintFuntions
 
                 ' The parameter cells here must follow the same branches as the header at 228 and
                 ' the totals row at 270. Otherwise a row would have a different number of columns.
-                If AltUnitMultiple = 1 Then
+                If ParamColumnCount = 1 Then
                     Tag = Tag & "{TEXT," & TMPPar1_Name & "," & TMPPar1_With & ",L}"
-                ElseIf AltUnitMultiple = 2 Then
+                ElseIf ParamColumnCount = 2 Then
                     Tag = Tag & "{TEXT," & TMPPar1_Name & "," & TMPPar1_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar2_Name & "," & TMPPar2_With & ",L}"
-                ElseIf AltUnitMultiple = 3 Then
+                ElseIf ParamColumnCount = 3 Then
                     Tag = Tag & "{TEXT," & TMPPar1_Name & "," & TMPPar1_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar2_Name & "," & TMPPar2_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar3_Name & "," & TMPPar3_With & ",L}"
-                ElseIf AltUnitMultiple = 4 Then
+                ElseIf ParamColumnCount = 4 Then
                     Tag = Tag & "{TEXT," & TMPPar1_Name & "," & TMPPar1_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar2_Name & "," & TMPPar2_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar3_Name & "," & TMPPar3_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar4_Name & "," & TMPPar4_With & ",L}"
-                ElseIf AltUnitMultiple = 5 Then
+                ElseIf ParamColumnCount = 5 Then
                     Tag = Tag & "{TEXT," & TMPPar1_Name & "," & TMPPar1_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar2_Name & "," & TMPPar2_With & ",L}"
                     Tag = Tag & "{TEXT," & TMPPar3_Name & "," & TMPPar3_With & ",L}"
@@ -261,23 +261,23 @@ Partial Public Class PrintFuntions
         TmpStr8 = TmpStr8 & "{TEXT,Tracking ID," & TMPTrackingNo_with & ",L}"
         TmpStr8 = TmpStr8 & "{TEXT,Process Name," & TMPProcess_Width & ",L}"
         TmpStr8 = TmpStr8 & "{TEXT,Item Name," & TMPItemName_With & ",L}"
-        If AltUnitMultiple = 1 Then
+        If ParamColumnCount = 1 Then
             ' Header names come from parameterconfig where itemgrpcode is -1. They are the same
             ' for every item on the voucher.
             TmpStr8 = TmpStr8 & "{TEXT," & Par1HeaderName & "," & TMPPar1_With & ",L}"
-        ElseIf AltUnitMultiple = 2 Then
+        ElseIf ParamColumnCount = 2 Then
             TmpStr8 = TmpStr8 & "{TEXT," & Par1HeaderName & "," & TMPPar1_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par2HeaderName & "," & TMPPar2_With & ",L}"
-        ElseIf AltUnitMultiple = 3 Then
+        ElseIf ParamColumnCount = 3 Then
             TmpStr8 = TmpStr8 & "{TEXT," & Par1HeaderName & "," & TMPPar1_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par2HeaderName & "," & TMPPar2_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par3HeaderName & "," & TMPPar3_With & ",L}"
-        ElseIf AltUnitMultiple = 4 Then
+        ElseIf ParamColumnCount = 4 Then
             TmpStr8 = TmpStr8 & "{TEXT," & Par1HeaderName & "," & TMPPar1_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par2HeaderName & "," & TMPPar2_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par3HeaderName & "," & TMPPar3_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par4HeaderName & "," & TMPPar4_With & ",L}"
-        ElseIf AltUnitMultiple = 5 Then
+        ElseIf ParamColumnCount = 5 Then
             TmpStr8 = TmpStr8 & "{TEXT," & Par1HeaderName & "," & TMPPar1_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par2HeaderName & "," & TMPPar2_With & ",L}"
             TmpStr8 = TmpStr8 & "{TEXT," & Par3HeaderName & "," & TMPPar3_With & ",L}"
@@ -305,42 +305,42 @@ Partial Public Class PrintFuntions
 
         ' The total row has a rule above it and a rule below it. Empty cells keep it aligned with
         ' the row columns.
-        TmpStr80 = TmpStr80 & "{BOLD_OFF}{HORIZ_LINE_FULL}" & vbCrLf
-        TmpStr80 = TmpStr80 & "{TEXT,Total," & TMPTrackingNo_with & ",L}"
-        TmpStr80 = TmpStr80 & "{TEXT,," & TMPProcess_Width & ",L}"
-        TmpStr80 = TmpStr80 & "{TEXT,," & TMPItemName_With & ",L}"
+        TMPTotalStr = TMPTotalStr & "{BOLD_OFF}{HORIZ_LINE_FULL}" & vbCrLf
+        TMPTotalStr = TMPTotalStr & "{TEXT,Total," & TMPTrackingNo_with & ",L}"
+        TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPProcess_Width & ",L}"
+        TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPItemName_With & ",L}"
 
-        If AltUnitMultiple = 1 Then
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar1_With & ",L}"
-        ElseIf AltUnitMultiple = 2 Then
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar1_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar2_With & ",L}"
-        ElseIf AltUnitMultiple = 3 Then
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar1_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar2_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar3_With & ",L}"
-        ElseIf AltUnitMultiple = 4 Then
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar1_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar2_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar3_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar4_With & ",L}"
-        ElseIf AltUnitMultiple = 5 Then
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar1_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar2_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar3_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar4_With & ",L}"
-            TmpStr80 = TmpStr80 & "{TEXT,," & TMPPar5_With & ",L}"
+        If ParamColumnCount = 1 Then
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar1_With & ",L}"
+        ElseIf ParamColumnCount = 2 Then
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar1_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar2_With & ",L}"
+        ElseIf ParamColumnCount = 3 Then
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar1_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar2_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar3_With & ",L}"
+        ElseIf ParamColumnCount = 4 Then
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar1_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar2_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar3_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar4_With & ",L}"
+        ElseIf ParamColumnCount = 5 Then
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar1_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar2_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar3_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar4_With & ",L}"
+            TMPTotalStr = TMPTotalStr & "{TEXT,," & TMPPar5_With & ",L}"
         End If
 
         ' The total is right-aligned in the Alt. Qty column so it lines up under the row
         ' quantities.
-        TmpStr80 = TmpStr80 & "{TEXT," & TMPtotalAltQty & "," & TMPAltQty_Width & ",R}"
+        TMPTotalStr = TMPTotalStr & "{TEXT," & TMPtotalAltQty & "," & TMPAltQty_Width & ",R}"
 
-        TmpStr80 = TmpStr80 & "{TEXT,,15,C}"
-        TmpStr80 = TmpStr80 & "{BOLD_OFF}{HORIZ_LINE_FULL}" & vbCrLf
+        TMPTotalStr = TMPTotalStr & "{TEXT,,15,C}"
+        TMPTotalStr = TMPTotalStr & "{BOLD_OFF}{HORIZ_LINE_FULL}" & vbCrLf
 
         ' The parts join in this order: header, rows, then totals.
-        FG_Items_Receivable_With_Process_Parameter_Alt_Qty = TmpStr8 & "" & Tag & "" & TmpStr80
+        FG_Items_Receivable_With_Process_Parameter_Alt_Qty = TmpStr8 & "" & Tag & "" & TMPTotalStr
     End Function
 
 End Class

@@ -42,7 +42,7 @@ Partial Public Class PrintFuntions
         Dim LotLen As Double
         Dim MainLen As Double
 
-        Dim Config5 As Double
+        Dim ParamColumnCount As Double
         ' v25 sets how many parameter columns (1 to 5) appear. Any other value, including 0 when
         ' no configuration row exists, prints no parameter columns. The header, item rows, detail
         ' rows and totals all branch on this same value, so their column counts stay aligned.
@@ -53,7 +53,7 @@ Partial Public Class PrintFuntions
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQL, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
         If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then
-            Config5 = GlobalConntion.KP_DBFY_Rs.Fields("v25").Value
+            ParamColumnCount = GlobalConntion.KP_DBFY_Rs.Fields("v25").Value
         End If
 
         MainLen = 10
@@ -220,21 +220,21 @@ Partial Public Class PrintFuntions
                 ItemPrint = ItemPrint & "{TEXT," & ProcessName & "," & LotLen & ",L}"
                 ItemPrint = ItemPrint & "{TEXT," & Itemname & "," & ItLen & ",L}"
                 ItemPrint = ItemPrint & "{TEXT," & "," & DueLen & ",L}"
-                If Config5 = 1 Then
+                If ParamColumnCount = 1 Then
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen1 & ",L}"
-                ElseIf Config5 = 2 Then
+                ElseIf ParamColumnCount = 2 Then
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen1 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen2 & ",L}"
-                ElseIf Config5 = 3 Then
+                ElseIf ParamColumnCount = 3 Then
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen1 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen2 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen3 & ",L}"
-                ElseIf Config5 = 4 Then
+                ElseIf ParamColumnCount = 4 Then
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen1 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen2 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen3 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen4 & ",L}"
-                ElseIf Config5 = 5 Then
+                ElseIf ParamColumnCount = 5 Then
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen1 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen2 & ",L}"
                     ItemPrint = ItemPrint & "{TEXT," & "," & ParaLen3 & ",L}"
@@ -298,21 +298,21 @@ Partial Public Class PrintFuntions
                         ItemPrint = ItemPrint & "{TEXT," & "," & LotLen & ",L}"
                         ItemPrint = ItemPrint & "{TEXT," & "," & ItLen & ",L}"
                         ItemPrint = ItemPrint & "{TEXT," & BatchNo & "," & DueLen & ",L}"
-                        If Config5 = 1 Then
+                        If ParamColumnCount = 1 Then
                             ItemPrint = ItemPrint & "{TEXT," & P1Head & "," & ParaLen1 & ",L}"
-                        ElseIf Config5 = 2 Then
+                        ElseIf ParamColumnCount = 2 Then
                             ItemPrint = ItemPrint & "{TEXT," & P1Head & "," & ParaLen1 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P2head & "," & ParaLen2 & ",L}"
-                        ElseIf Config5 = 3 Then
+                        ElseIf ParamColumnCount = 3 Then
                             ItemPrint = ItemPrint & "{TEXT," & P1Head & "," & ParaLen1 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P2head & "," & ParaLen2 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P3head & "," & ParaLen3 & ",L}"
-                        ElseIf Config5 = 4 Then
+                        ElseIf ParamColumnCount = 4 Then
                             ItemPrint = ItemPrint & "{TEXT," & P1Head & "," & ParaLen1 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P2head & "," & ParaLen2 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P3head & "," & ParaLen3 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P4head & "," & ParaLen4 & ",L}"
-                        ElseIf Config5 = 5 Then
+                        ElseIf ParamColumnCount = 5 Then
                             ItemPrint = ItemPrint & "{TEXT," & P1Head & "," & ParaLen1 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P2head & "," & ParaLen2 & ",L}"
                             ItemPrint = ItemPrint & "{TEXT," & P3head & "," & ParaLen3 & ",L}"
@@ -340,21 +340,21 @@ Partial Public Class PrintFuntions
         Header1 = Header1 & "{TEXT,Process Name," & LotLen & ",L}"
         Header1 = Header1 & "{TEXT,Item Name," & ItLen & ",L}"
         Header1 = Header1 & "{TEXT,Tracking ID," & DueLen & ",L}"
-        If Config5 = 1 Then
+        If ParamColumnCount = 1 Then
             Header1 = Header1 & "{TEXT," & P1Title & "," & ParaLen1 & ",L}"
-        ElseIf Config5 = 2 Then
+        ElseIf ParamColumnCount = 2 Then
             Header1 = Header1 & "{TEXT," & P1Title & "," & ParaLen1 & ",L}"
             Header1 = Header1 & "{TEXT," & P2Title & "," & ParaLen2 & ",L}"
-        ElseIf Config5 = 3 Then
+        ElseIf ParamColumnCount = 3 Then
             Header1 = Header1 & "{TEXT," & P1Title & "," & ParaLen1 & ",L}"
             Header1 = Header1 & "{TEXT," & P2Title & "," & ParaLen2 & ",L}"
             Header1 = Header1 & "{TEXT," & P3Title & "," & ParaLen3 & ",L}"
-        ElseIf Config5 = 4 Then
+        ElseIf ParamColumnCount = 4 Then
             Header1 = Header1 & "{TEXT," & P1Title & "," & ParaLen1 & ",L}"
             Header1 = Header1 & "{TEXT," & P2Title & "," & ParaLen2 & ",L}"
             Header1 = Header1 & "{TEXT," & P3Title & "," & ParaLen3 & ",L}"
             Header1 = Header1 & "{TEXT," & P4Title & "," & ParaLen4 & ",L}"
-        ElseIf Config5 = 5 Then
+        ElseIf ParamColumnCount = 5 Then
             Header1 = Header1 & "{TEXT," & P1Title & "," & ParaLen1 & ",L}"
             Header1 = Header1 & "{TEXT," & P2Title & "," & ParaLen2 & ",L}"
             Header1 = Header1 & "{TEXT," & P3Title & "," & ParaLen3 & ",L}"
@@ -390,21 +390,21 @@ Partial Public Class PrintFuntions
         Totalstr = Totalstr & "{TEXT,," & LotLen & ",L}"
         Totalstr = Totalstr & "{TEXT,," & ItLen & ",L}"
 
-        If Config5 = 1 Then
+        If ParamColumnCount = 1 Then
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen1 & ",L}"
-        ElseIf Config5 = 2 Then
+        ElseIf ParamColumnCount = 2 Then
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen1 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen2 & ",L}"
-        ElseIf Config5 = 3 Then
+        ElseIf ParamColumnCount = 3 Then
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen1 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen2 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen3 & ",L}"
-        ElseIf Config5 = 4 Then
+        ElseIf ParamColumnCount = 4 Then
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen1 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen2 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen3 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen4 & ",L}"
-        ElseIf Config5 = 5 Then
+        ElseIf ParamColumnCount = 5 Then
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen1 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen2 & ",L}"
             Totalstr = Totalstr & "{TEXT," & "," & ParaLen3 & ",L}"

@@ -36,18 +36,18 @@ Partial Public Class PrintFuntions
         TmpP5 = ""
         TmpItemName = ""
 
-        Dim TMPSTR123 As String
+        Dim SqlText As String
         ' v25 sets how many parameter columns (1 to 5) are printed. With no configuration row, or
         ' any value outside 1..5, no parameter column is printed in any row.
-        TMPSTR123 = "Select v25 FROM Configuration2 where masterCode = 6 and MasterType = 6"
-        Dim TmpGRrs123 As Double
+        SqlText = "Select v25 FROM Configuration2 where masterCode = 6 and MasterType = 6"
+        Dim ParamColumnCount As Double
         Dim TMPRS9 As New ADODB.Recordset
         ' The recordset is shared and reopened for each query, so it is closed first when still
         ' open. ADO will not open a recordset that is already open.
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(TMPSTR123, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(SqlText, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
-            TmpGRrs123 = KP_DBFY_Rs.Fields("v25").Value
+            ParamColumnCount = KP_DBFY_Rs.Fields("v25").Value
         End If
 
         ' These starting values are the minimum widths for the fixed columns. Parameter columns
@@ -70,9 +70,9 @@ Partial Public Class PrintFuntions
         TmpPar5 = ""
         ' The parameter captions for the header come from the itemgrpcode=-1 row. When that row is
         ' missing, the captions stay empty.
-        TMPSTR123 = "select p1,p2,p3,p4,p5 from parameterconfig where itemgrpcode=-1 "
+        SqlText = "select p1,p2,p3,p4,p5 from parameterconfig where itemgrpcode=-1 "
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(TMPSTR123, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(SqlText, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             If IsDBNull(KP_DBFY_Rs.Fields("p1").Value) = False Then TmpPar1 = KP_DBFY_Rs.Fields("p1").Value
             If IsDBNull(KP_DBFY_Rs.Fields("p2").Value) = False Then TmpPar2 = KP_DBFY_Rs.Fields("p2").Value
@@ -89,12 +89,12 @@ Partial Public Class PrintFuntions
         If ColWidth7 <= Len(TmpPar4) Then ColWidth7 = Len(TmpPar4)
         If ColWidth8 <= Len(TmpPar5) Then ColWidth8 = Len(TmpPar5)
 
-        TMPSTR123 = "select DueDated,(select name from master1 where code=trackfinishgoods.itemcode) as ItemName,"
-        TMPSTR123 = TMPSTR123 & "(select name from master1 where code=trackfinishgoods.Processcode) as ProcessName,"
-        TMPSTR123 = TMPSTR123 & "(select T1 from VchItemRef where RefCode=trackfinishgoods.RefCode and Method=1) as TrackingNo,"
-        TMPSTR123 = TMPSTR123 + "v1,v2,v3,par1,par2,par3,par4,par5 from trackfinishgoods where vchcode=" + CStr(TMPVCHCODE) + " order by srno"
+        SqlText = "select DueDated,(select name from master1 where code=trackfinishgoods.itemcode) as ItemName,"
+        SqlText = SqlText & "(select name from master1 where code=trackfinishgoods.Processcode) as ProcessName,"
+        SqlText = SqlText & "(select T1 from VchItemRef where RefCode=trackfinishgoods.RefCode and Method=1) as TrackingNo,"
+        SqlText = SqlText + "v1,v2,v3,par1,par2,par3,par4,par5 from trackfinishgoods where vchcode=" + CStr(TMPVCHCODE) + " order by srno"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(TMPSTR123, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(SqlText, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         ' First pass: this pass only measures the widest value in each column. Nothing is written
         ' to the output here.
         If KP_DBFY_Rs.RecordCount > 0 Then
@@ -139,10 +139,10 @@ Partial Public Class PrintFuntions
         ColWidth8 = ColWidth8 + 2
         ColWidth10 = ColWidth10 + 2
 
-        ' Second pass: TMPSTR123 still holds the line query from the first pass. Assigning it
+        ' Second pass: SqlText still holds the line query from the first pass. Assigning it
         ' anywhere between the two opens would make this pass read a different result set.
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(TMPSTR123, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(SqlText, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         TmpItemWaresHouseName = ""
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While KP_DBFY_Rs.EOF = False
@@ -178,7 +178,7 @@ Partial Public Class PrintFuntions
                 TMPReceiveStr = TMPReceiveStr + "{TEXT," + TmpItemName + "," + CStr(ColWidth6) + ",L}"
                 ' The cases are cumulative: case N prints parameters 1..N. This block must stay in
                 ' step with the header and total blocks below.
-                Select Case TmpGRrs123
+                Select Case ParamColumnCount
                     Case 1
                         TMPReceiveStr = TMPReceiveStr + "{TEXT," + TmpP1 + "," + CStr(ColWidth1) + ",L}"
 
@@ -223,7 +223,7 @@ Partial Public Class PrintFuntions
         TMPReceiveStr1 = TMPReceiveStr1 + "{TEXT,Item Name," + CStr(ColWidth6) + ",L}"
         ' The header captions use TmpPar1..5 from parameterconfig, not the per-line values, with
         ' the same widths and case split as the data rows.
-        Select Case TmpGRrs123
+        Select Case ParamColumnCount
             Case 1
                 TMPReceiveStr1 = TMPReceiveStr1 + "{TEXT," + TmpPar1 + "," + CStr(ColWidth1) + ",L}"
 
@@ -259,9 +259,9 @@ Partial Public Class PrintFuntions
         TmpMTTotal = 0
         ' The total is summed in SQL over all lines of the voucher, using the stored signed v3
         ' values.
-        TMPSTR123 = "select sum(v3) as MT " & " from trackfinishgoods where vchcode=" & CStr(TMPVCHCODE) & ""
+        SqlText = "select sum(v3) as MT " & " from trackfinishgoods where vchcode=" & CStr(TMPVCHCODE) & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
-        KP_DBFY_Rs.Open(TMPSTR123, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        KP_DBFY_Rs.Open(SqlText, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then
             Do While KP_DBFY_Rs.EOF = False
                 TmpMTTotal = NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields("MT").Value, 2)
@@ -275,7 +275,7 @@ Partial Public Class PrintFuntions
         TMPTotalStr = TMPTotalStr + "{TEXT,," + CStr(ColWidth6) + ",L}"
         ' The number of empty parameter cells must match the number printed in the header and line
         ' rows for this v25 setting.
-        Select Case TmpGRrs123
+        Select Case ParamColumnCount
             Case 1
                 TMPTotalStr = TMPTotalStr + "{TEXT,," + CStr(ColWidth1) + ",L}"
 

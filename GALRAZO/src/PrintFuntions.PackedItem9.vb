@@ -3,7 +3,7 @@ Imports ADODB
 
 Partial Public Class PrintFuntions
 
-#Region "Sales Order"
+#Region "Packed item 9"
 
     ''' <summary>
     ''' Sales order packed lines are the tran2 rows with srno=9 and trantype=8 for the voucher, and
@@ -225,7 +225,7 @@ Partial Public Class PrintFuntions
 
 
 #End Region
-#Region "Quotation"
+#Region "Packed item 10"
 
     ''' <summary>
     ''' Quotation packed lines use srno=10, with the same trantype=8 and v153 link as sales orders.

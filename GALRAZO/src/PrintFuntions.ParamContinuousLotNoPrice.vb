@@ -11,7 +11,7 @@ Partial Public Class PrintFuntions
 
         Dim QRy As String
         Dim ParamNumber As Integer
-        Dim salePriceRevutils As Integer
+        Dim SalePriceCount As Integer
         Dim SubQty As Boolean
         Dim LotMrp As Boolean
         Dim CostPrice As Boolean
@@ -39,7 +39,7 @@ Partial Public Class PrintFuntions
         ' SubQty stay False. Parameters, sale prices and the alternate and sub quantities are then
         ' left out.
         If KP_DBFY_Rs.RecordCount > 0 Then
-            salePriceRevutils = KP_DBFY_Rs.Fields("V26").Value
+            SalePriceCount = KP_DBFY_Rs.Fields("V26").Value
             ParamNumber = KP_DBFY_Rs.Fields("V25").Value
             AltQty = CBool(KP_DBFY_Rs.Fields("b57").Value)
             SubQty = KP_DBFY_Rs.Fields("b58").Value
@@ -177,13 +177,13 @@ Partial Public Class PrintFuntions
                     ' V26 decides how many sale prices print: 1 prints SalePrice1, 2 prints
                     ' SalePrice1 and SalePrice2, and 3 prints all three. Any other value prints
                     ' none, even when CostPrice is set.
-                    If salePriceRevutils = 1 Then
+                    If SalePriceCount = 1 Then
                         If Not IsDBNull(KP_DBFY_Rs.Fields("SalePrice1").Value) Then
                             If KP_DBFY_Rs.Fields("SalePrice1").Value <> 0 Then
                                 TMPTxt = TMPTxt & " , " & NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields("SalePrice1").Value, 2)    'SalePrice1
                             End If
                         End If
-                    ElseIf salePriceRevutils = 2 Then
+                    ElseIf SalePriceCount = 2 Then
                         If Not IsDBNull(KP_DBFY_Rs.Fields("SalePrice1").Value) Then
                             If KP_DBFY_Rs.Fields("SalePrice1").Value <> 0 Then
                                 TMPTxt = TMPTxt & " , " & NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields("SalePrice1").Value, 2)
@@ -195,7 +195,7 @@ Partial Public Class PrintFuntions
                                 TMPTxt = TMPTxt & " , " & NumToWords.KPCurrencyFormat(KP_DBFY_Rs.Fields("SalePrice2").Value, 2)    'SalePrice
                             End If
                         End If
-                    ElseIf salePriceRevutils = 3 Then
+                    ElseIf SalePriceCount = 3 Then
                         If Not IsDBNull(KP_DBFY_Rs.Fields("SalePrice1").Value) Then
                             If KP_DBFY_Rs.Fields("SalePrice1").Value <> 0 Then
 
