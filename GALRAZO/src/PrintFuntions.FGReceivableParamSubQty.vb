@@ -259,7 +259,7 @@ Partial Public Class PrintFuntions
         TmpMTTotal = 0
         ' The total is summed in SQL over all lines of the voucher, using the stored signed v3
         ' values.
-        SqlText = "select sum(v3) as MT " & " from trackfinishgoods where vchcode=" & CStr(TMPVCHCODE) & ""
+        SqlText = "select sum(v3) as MT " & " from trackfinishgoods where vchcode=" & TMPVCHCODE & ""
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlText, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         If KP_DBFY_Rs.RecordCount > 0 Then

@@ -101,7 +101,7 @@ Partial Public Class PrintFuntions
 
         Dim TmpSQLStr As String = "", ParamCode1Str As String = ""
         Dim RsStr As String = ""
-        TmpSQLStr = "select top 1  para5 from vchitemref where vchcode=" & TMPVCHCODE & "  and itemsrno=" & CStr(TMPItmSRNO) & "   and method=2 and V6=2 order by srno"
+        TmpSQLStr = "select top 1  para5 from vchitemref where vchcode=" & TMPVCHCODE & "  and itemsrno=" & TMPItmSRNO & "   and method=2 and V6=2 order by srno"
 
         If KP_DBFY_Rs.State = adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TmpSQLStr, KP_DBFY_Conn, adOpenDynamic, adLockOptimistic)
@@ -145,7 +145,7 @@ Partial Public Class PrintFuntions
         Dim TmpSQLStr As String = "", RsStr As String = ""
         Reference_AltQty = ""
 
-        TmpSQLStr = "select  top 1 AltQty from vchitemref where vchcode=" & CStr(TMPVCHCODE) & "  and itemsrno=" & CStr(TMPItmSRNO) & "   and method=2 and V6=2 order by srno"
+        TmpSQLStr = "select  top 1 AltQty from vchitemref where vchcode=" & TMPVCHCODE & "  and itemsrno=" & TMPItmSRNO & "   and method=2 and V6=2 order by srno"
 
         If KP_DBFY_Rs.State = adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TmpSQLStr, KP_DBFY_Conn, adOpenDynamic, adLockOptimistic)
@@ -166,7 +166,7 @@ Partial Public Class PrintFuntions
         Dim TmpSQLStr As String = "", RsStr As String = ""
         Reference_SubQty = ""
 
-        TmpSQLStr = "select top 1  SubQty from vchitemref where vchcode=" & CStr(TMPVCHCODE) & "  and itemsrno=" & CStr(TMPItmSRNO) & "   and method=2 and V6=2 order by srno"
+        TmpSQLStr = "select top 1  SubQty from vchitemref where vchcode=" & TMPVCHCODE & "  and itemsrno=" & TMPItmSRNO & "   and method=2 and V6=2 order by srno"
 
         If KP_DBFY_Rs.State = adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(TmpSQLStr, KP_DBFY_Conn, adOpenDynamic, adLockOptimistic)
