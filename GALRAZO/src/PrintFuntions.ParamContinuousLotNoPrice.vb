@@ -7,7 +7,7 @@ Partial Public Class PrintFuntions
     ''' item serial number, ending each with CRLF. Returns an empty string when there are no rows or
     ''' every row produces blank text.
     ''' </summary>
-    Function Param_Continuous_With_LotNo_Price(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String '---R5
+    Function Param_Continuous_With_LotNo_Price(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
 
         Dim QRy As String
         Dim ParamNumber As Integer
