@@ -8,19 +8,19 @@ Partial Public Class CreateCompDB
         Dim BaseDirectory As String = Registry.GetValue("HKEY_CURRENT_USER\DollarERP\", "SetDataDir", Nothing)
 
 
-        xyz = 1
-        tmpRestoreCode = "COMP" & Format(xyz, "0000")
-        Dim i As String
+        companyNumber = 1
+        tmpRestoreCode = "COMP" & Format(companyNumber, "0000")
+        Dim companyDir As String
         Dim dirs() As String = System.IO.Directory.GetDirectories(BaseDirectory, "COMP*")
         Array.Sort(dirs, StringComparer.OrdinalIgnoreCase)
-        For Each i In dirs
+        For Each companyDir In dirs
             ' Counts up while each listed folder matches the next code in turn; the first mismatch
             ' ends the search, so COMP0001, COMP0002, COMP0004 gives COMP0003.
-            If System.IO.Path.GetFileName(i) = "COMP" & Format(xyz, "0000") Then
-                xyz = xyz + 1
-                tmpRestoreCode = "COMP" & Format(xyz, "0000")
+            If System.IO.Path.GetFileName(companyDir) = "COMP" & Format(companyNumber, "0000") Then
+                companyNumber = companyNumber + 1
+                tmpRestoreCode = "COMP" & Format(companyNumber, "0000")
             Else
-                tmpRestoreCode = "COMP" & Format(xyz, "0000")
+                tmpRestoreCode = "COMP" & Format(companyNumber, "0000")
                 Exit For
             End If
         Next

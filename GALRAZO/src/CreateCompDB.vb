@@ -5,7 +5,7 @@ Partial Public Class CreateCompDB
     Private tmpBackDir As String
     Private tmpSetDataDir As String
     Private tmpRestoreCode As String
-    Private xyz As Integer
+    Private companyNumber As Integer
     Public CompanyDatabase_path As String
     Public CompanyCode As String
     Public Sub ShellandWait(ByVal ProcessPath As String)
@@ -43,10 +43,10 @@ Partial Public Class CreateCompDB
         SetSQLUser = CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\DollarERP\", "SetUser", Nothing), String)
         SetSQLServer = CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\DollarERP\", "SetServer", Nothing), String)
 
-        xyz = 1
+        companyNumber = 1
         ' Format pads to four digits, e.g. 7 becomes "0007"; numbers above 9999 produce five
         ' digits.
-        Me.tmpRestoreCode = "DollarCOMP" & Format(xyz, "0000") & "_db"
+        Me.tmpRestoreCode = "DollarCOMP" & Format(companyNumber, "0000") & "_db"
         ' From here on, errors do not raise; execution moves on to the next statement.
         On Error Resume Next
 
@@ -73,15 +73,15 @@ Partial Public Class CreateCompDB
         ' DollarCOMP0001_db.
         Do While rs.EOF = False
 
-            If rs.Fields(0).Value = "DollarCOMP" & Format(xyz, "0000") & "_db" Then
+            If rs.Fields(0).Value = "DollarCOMP" & Format(companyNumber, "0000") & "_db" Then
 
-                xyz += 1
+                companyNumber += 1
 
-                Me.tmpRestoreCode = "DollarCOMP" & Format(xyz, "0000") & "_db"
+                Me.tmpRestoreCode = "DollarCOMP" & Format(companyNumber, "0000") & "_db"
 
             Else
 
-                Me.tmpRestoreCode = "DollarCOMP" & Format(xyz, "0000") & "_db"
+                Me.tmpRestoreCode = "DollarCOMP" & Format(companyNumber, "0000") & "_db"
 
                 Exit Do
 

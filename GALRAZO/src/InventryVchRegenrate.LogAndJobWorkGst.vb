@@ -9,11 +9,11 @@ Partial Public Class InventryVchRegenrate
         Dim st As Long
         Dim fname As String
         fname = My.Application.Info.DirectoryPath & "\RegenrateError.txt"
-        Dim r As StreamWriter
+        Dim logWriter As StreamWriter
         ' True appends, so the file keeps every earlier entry.
-        r = New StreamWriter(fname, True)
-        r.WriteLine(sss)
-        r.Close()
+        logWriter = New StreamWriter(fname, True)
+        logWriter.WriteLine(sss)
+        logWriter.Close()
         Threading.Thread.Sleep(1)
         ' Processes pending window messages so the form stays responsive while many entries are
         ' written.

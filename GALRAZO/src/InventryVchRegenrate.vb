@@ -17,41 +17,41 @@ Partial Public Class InventryVchRegenrate
         LoadSalesMan.AliasName = ""
         LoadSalesMan.PrintName = ""
 
-        Dim dataSet1 As ADODB.Recordset
-        dataSet1 = New ADODB.Recordset
-        dataSet1.CursorLocation = 3
-        dataSet1 = C_EQ.RunSqlQueryReturn("SELECT * FROM Master1 where Code = " & Master_Code & " ", 1)
+        Dim rsMaster As ADODB.Recordset
+        rsMaster = New ADODB.Recordset
+        rsMaster.CursorLocation = 3
+        rsMaster = C_EQ.RunSqlQueryReturn("SELECT * FROM Master1 where Code = " & Master_Code & " ", 1)
 
         ' Every matching row overwrites the fields, so the last row read wins. With no row, the
         ' names stay empty and other fields keep their defaults.
-        Do While dataSet1.EOF = False
+        Do While rsMaster.EOF = False
 
-            LoadSalesMan.Name = dataSet1.Fields("Name").Value
-            LoadSalesMan.AliasName = dataSet1.Fields("Alias").Value
-            LoadSalesMan.PrintName = dataSet1.Fields("Printname").Value
-            LoadSalesMan.MasterCode = dataSet1.Fields("Code").Value
-            LoadSalesMan.Add1 = dataSet1.Fields("T1").Value
-            LoadSalesMan.Add2 = dataSet1.Fields("T2").Value
-            LoadSalesMan.Add3 = dataSet1.Fields("T3").Value
-            LoadSalesMan.Add4 = dataSet1.Fields("T4").Value
-            LoadSalesMan.Email = dataSet1.Fields("T5").Value
-            LoadSalesMan.MobNo = dataSet1.Fields("T6").Value
-            LoadSalesMan.CommDetails = dataSet1.Fields("B1").Value
-            LoadSalesMan.CommFrz = dataSet1.Fields("B2").Value
-            LoadSalesMan.Commision = dataSet1.Fields("V1").Value
-            LoadSalesMan.CommMode = dataSet1.Fields("V2").Value
-            LoadSalesMan.SalesManCreditAcc = dataSet1.Fields("V3").Value
-            LoadSalesMan.SalesManDebitPurAcc = dataSet1.Fields("V4").Value
-            LoadSalesMan.SalesManDebitPurAmt = dataSet1.Fields("V5").Value
-            LoadSalesMan.SalesManDebitSaleAcc = dataSet1.Fields("V6").Value
-            LoadSalesMan.SalesManDebitSaleAmt = dataSet1.Fields("V7").Value
-            LoadSalesMan.SalesManType = dataSet1.Fields("V8").Value
-            LoadSalesMan.SalesManAppliedOn = dataSet1.Fields("V9").Value
-            LoadSalesMan.SalesManDebitReceiptMode = dataSet1.Fields("v10").Value
-            LoadSalesMan.SalesManDebitReceiptAcc = dataSet1.Fields("v11").Value
-            LoadSalesMan.SalesManDebitPaymentMode = dataSet1.Fields("v12").Value
-            LoadSalesMan.SalesManDebitPaymentAcc = dataSet1.Fields("v13").Value
-            dataSet1.MoveNext()
+            LoadSalesMan.Name = rsMaster.Fields("Name").Value
+            LoadSalesMan.AliasName = rsMaster.Fields("Alias").Value
+            LoadSalesMan.PrintName = rsMaster.Fields("Printname").Value
+            LoadSalesMan.MasterCode = rsMaster.Fields("Code").Value
+            LoadSalesMan.Add1 = rsMaster.Fields("T1").Value
+            LoadSalesMan.Add2 = rsMaster.Fields("T2").Value
+            LoadSalesMan.Add3 = rsMaster.Fields("T3").Value
+            LoadSalesMan.Add4 = rsMaster.Fields("T4").Value
+            LoadSalesMan.Email = rsMaster.Fields("T5").Value
+            LoadSalesMan.MobNo = rsMaster.Fields("T6").Value
+            LoadSalesMan.CommDetails = rsMaster.Fields("B1").Value
+            LoadSalesMan.CommFrz = rsMaster.Fields("B2").Value
+            LoadSalesMan.Commision = rsMaster.Fields("V1").Value
+            LoadSalesMan.CommMode = rsMaster.Fields("V2").Value
+            LoadSalesMan.SalesManCreditAcc = rsMaster.Fields("V3").Value
+            LoadSalesMan.SalesManDebitPurAcc = rsMaster.Fields("V4").Value
+            LoadSalesMan.SalesManDebitPurAmt = rsMaster.Fields("V5").Value
+            LoadSalesMan.SalesManDebitSaleAcc = rsMaster.Fields("V6").Value
+            LoadSalesMan.SalesManDebitSaleAmt = rsMaster.Fields("V7").Value
+            LoadSalesMan.SalesManType = rsMaster.Fields("V8").Value
+            LoadSalesMan.SalesManAppliedOn = rsMaster.Fields("V9").Value
+            LoadSalesMan.SalesManDebitReceiptMode = rsMaster.Fields("v10").Value
+            LoadSalesMan.SalesManDebitReceiptAcc = rsMaster.Fields("v11").Value
+            LoadSalesMan.SalesManDebitPaymentMode = rsMaster.Fields("v12").Value
+            LoadSalesMan.SalesManDebitPaymentAcc = rsMaster.Fields("v13").Value
+            rsMaster.MoveNext()
 
         Loop
 
@@ -60,21 +60,21 @@ Partial Public Class InventryVchRegenrate
         ' commission is kept.
         If ConfAcctVij.udtAccountSalesManConfigDet.SMDefCommPick = 1 And FromConfigSetting = True Then
             ' The first recordset is closed before the variable is pointed at the party query.
-            If dataSet1.State = 1 Then dataSet1.Close()
-            dataSet1 = C_EQ.RunSqlQueryReturn("SELECT * FROM Master1 where Code = " & PartyMaster & " ", 1)
-            Do While dataSet1.EOF = False
+            If rsMaster.State = 1 Then rsMaster.Close()
+            rsMaster = C_EQ.RunSqlQueryReturn("SELECT * FROM Master1 where Code = " & PartyMaster & " ", 1)
+            Do While rsMaster.EOF = False
                 ' With pick 1 the party's V40 replaces the salesman's commission.
-                LoadSalesMan.Commision = dataSet1.Fields("V40").Value
-                dataSet1.MoveNext()
+                LoadSalesMan.Commision = rsMaster.Fields("V40").Value
+                rsMaster.MoveNext()
             Loop
         ElseIf ConfAcctVij.udtAccountSalesManConfigDet.SMDefCommPick = 2 And FromConfigSetting = True Then
-            If dataSet1.State = 1 Then dataSet1.Close()
-            dataSet1 = C_EQ.RunSqlQueryReturn("SELECT * FROM Master1 where Code = " & PartyMaster & " ", 1)
-            Do While dataSet1.EOF = False
+            If rsMaster.State = 1 Then rsMaster.Close()
+            rsMaster = C_EQ.RunSqlQueryReturn("SELECT * FROM Master1 where Code = " & PartyMaster & " ", 1)
+            Do While rsMaster.EOF = False
                 ' Val turns the party's t79 text into a number; text that does not start with a
                 ' number gives 0.
-                LoadSalesMan.Commision = Val(dataSet1.Fields("t79").Value)
-                dataSet1.MoveNext()
+                LoadSalesMan.Commision = Val(rsMaster.Fields("t79").Value)
+                rsMaster.MoveNext()
             Loop
         ElseIf ConfAcctVij.udtAccountSalesManConfigDet.SMDefCommPick = 3 And FromConfigSetting = True Then '## Global
             ' Pick 3 uses the global rate and mode, and also writes that mode into all three modes
@@ -85,34 +85,34 @@ Partial Public Class InventryVchRegenrate
             udtVchSalemanDetail.Mode2 = ConfAcctVij.udtAccountSalesManConfigDet.SMComMode
             udtVchSalemanDetail.Mode3 = ConfAcctVij.udtAccountSalesManConfigDet.SMComMode
         End If
-        If dataSet1.State = 1 Then dataSet1.Close()
+        If rsMaster.State = 1 Then rsMaster.Close()
         On Error GoTo 0
     End Function
 
     Public Sub ReCalulateItemTax(ByRef Vchcode As Long, Optional ByRef SeriesCode As Long = 0, Optional ByRef FromInventryVch_Form As Boolean = False, Optional ByRef lblRegen As Object = Nothing, _
                                  Optional FormID As String = "", Optional ByVal CheckList_FromVch As Boolean = False)
 
-        Dim dataSet1 As ADODB.Recordset
-        dataSet1 = New ADODB.Recordset
+        Dim rsTran1 As ADODB.Recordset
+        rsTran1 = New ADODB.Recordset
 
         ' sales
         If SeriesCode > 0 Then
-            dataSet1 = C_EQ.RunSqlQueryReturn("select * from tran1 where  VchCode = " & Vchcode & " and SeriesCode  = " & SeriesCode, 1)
+            rsTran1 = C_EQ.RunSqlQueryReturn("select * from tran1 where  VchCode = " & Vchcode & " and SeriesCode  = " & SeriesCode, 1)
         Else
-            dataSet1 = C_EQ.RunSqlQueryReturn("select * from tran1 where  VchCode = " & Vchcode & " ", 1)
+            rsTran1 = C_EQ.RunSqlQueryReturn("select * from tran1 where  VchCode = " & Vchcode & " ", 1)
         End If
         CompanyInfoVij = C_CI.LoadCompanyInfo("")
-        Do While dataSet1.EOF = False
+        Do While rsTran1.EOF = False
 
             ' Each row's sale type is looked up from its v3 value, and the voucher's GST summary is
             ' rebuilt with it.
-            Dim SalesTypeID As MasterConfig.udtMasterSalePurchaseType = InventryVoucherUDT.LoadSaleTypeMaster(dataSet1.Fields("v3").Value, 0)
-            RegenrateErrorString = Trim(dataSet1.Fields("VchNo").Value)
+            Dim SalesTypeID As MasterConfig.udtMasterSalePurchaseType = InventryVoucherUDT.LoadSaleTypeMaster(rsTran1.Fields("v3").Value, 0)
+            RegenrateErrorString = Trim(rsTran1.Fields("VchNo").Value)
             RegenrateGSTSummary(Vchcode, SalesTypeID, FormID, CompanyInfoVij.State)
 
-            dataSet1.MoveNext()
+            rsTran1.MoveNext()
         Loop
-        If dataSet1.State = 1 Then dataSet1.Close()
+        If rsTran1.State = 1 Then rsTran1.Close()
 
     End Sub
 
