@@ -9,10 +9,7 @@ Partial Public Class AccountingVoucherUDT
         Dim maxCode As Long = 0
         rs = New ADODB.Recordset
         rs.CursorLocation = ADODB.CursorLocationEnum.adUseServer
-        Dim eq As ExecuteQuery = GlobalConstant.C_EQ
-        Dim sql As String = "Select Max(Vchcode) from Tran1 "
-        Dim mode As Integer = 1
-        rs = eq.RunSqlQueryReturn(sql, mode)
+        rs = GlobalConstant.C_EQ.RunSqlQueryReturn("Select Max(Vchcode) from Tran1 ", 1)
         ' When RecordCount is not positive, the function returns 0, not 1. Callers can get 0 as
         ' well as a real next code.
         If rs.RecordCount > 0 Then
@@ -36,10 +33,7 @@ Partial Public Class AccountingVoucherUDT
         Dim maxRef As Long = 1
         rs = New ADODB.Recordset
         rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-        Dim eq As ExecuteQuery = GlobalConstant.C_EQ
-        Dim sql As String = "SELECT max(RefCode) as mxRef FROM MasterOpening "
-        Dim mode As Integer = 1
-        rs = eq.RunSqlQueryReturn(sql, mode)
+        rs = GlobalConstant.C_EQ.RunSqlQueryReturn("SELECT max(RefCode) as mxRef FROM MasterOpening ", 1)
         ' The aggregate returns a single row. The loop reads it without relying on RecordCount. An
         ' empty MasterOpening gives NULL, which leaves the starting value of 1.
         Do While Not rs.EOF
