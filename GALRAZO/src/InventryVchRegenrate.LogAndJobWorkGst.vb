@@ -30,7 +30,7 @@ err_Renamed:
         ' Both branches run the same updates. Acc_Model uses the multi-table UPDATE syntax, and
         ' the other uses UPDATE with a FROM join.
         If KP_Model = "Acc_Model" Then
-            If PartyState <> C_MS.MasterName2Code(CompStateName, 56, 0) Then
+            If PartyState <> C_MS.MasterName2Code(CompStateName, GlobalConstant.Masters.Locality, 0) Then
 
                 ' Only tran2 rows with trantype 1 for this voucher are touched. With TaxAmt 1000
                 ' and v129 18, IGSTAmt is 180.
@@ -41,7 +41,7 @@ err_Renamed:
 
             End If
         Else
-            If PartyState <> C_MS.MasterName2Code(CompStateName, 56, 0) Then
+            If PartyState <> C_MS.MasterName2Code(CompStateName, GlobalConstant.Masters.Locality, 0) Then
 
                 C_EQ.RunSqlQueryExecute("UPDATE g SET LocalInterstate = 1 ,ZeroTaxType = 4 , PartyState = " & PartyState & " , taxrate = t.v129, IGSTPer = t.v129, IGSTAmt = (TaxAmt * t.v129)/100 ,CGSTAmt =0,SGSTAmt=0, TaxationType = 2  FROM GSTSummaryOtherVch g INNER JOIN tran2 t ON g.srno = t.srno and g.vchcode = t.vchcode where t.trantype = 1 and t.vchcode = " & Vchcode & " ", 1, 0, "")
 
