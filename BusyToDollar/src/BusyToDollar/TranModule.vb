@@ -437,105 +437,100 @@ Module TranModule
                 vchmode.newRectypeID = RecTypeID_JobCard_FixMode
                 vchmode.AdjRectypeID = RecTypeID_JobCard_FixMode
                 'GATEPASS IN
-            Case CStr(28) & "Fixed ModeDirect"
-                ' The literals 28, 29, 40, 41, 36, 42, 35 and 39 in the keys below equal
-                ' GATE_PASS_IN, GATE_PASS_OUT, INTERNAL_CHALLAN_OUT, INTERNAL_CHALLAN_IN,
-                ' PSTK_VERIFICATION, Job_Card_No, PACKING_LIST and JOB_WORK_TRANSFER. They are not
-                ' tied to those constants, so renumbering one leaves its cases matching the old
-                ' number.
+            Case CStr(GATE_PASS_IN) & "Fixed ModeDirect"
                 vchmode.newRectypeID = RecTypeID_GatePassIN
                 vchmode.AdjRectypeID = RecTypeID_GatePassIN
-            Case CStr(28) & "Fixed ModeAgainst Order"
+            Case CStr(GATE_PASS_IN) & "Fixed ModeAgainst Order"
                 vchmode.newRectypeID = RecTypeID_GatePassIN
                 vchmode.AdjRectypeID = RecTypeID_PurOrd_FixMode
                 'GATEPASS OUT 
-            Case CStr(29) & "Fixed ModeDirect"
+            Case CStr(GATE_PASS_OUT) & "Fixed ModeDirect"
                 vchmode.newRectypeID = RecTypeID_GatePassOUT
                 vchmode.AdjRectypeID = RecTypeID_GatePassOUT
-            Case CStr(29) & "Fixed ModeSales"
+            Case CStr(GATE_PASS_OUT) & "Fixed ModeSales"
                 ' For gate pass out, Type names the linked document directly ("Sales", "Delivery
                 ' Note", "Purchase Return") with no "Against" prefix. "Delivery Note" adjusts
                 ' against the returnable issue code 6 only.
                 vchmode.newRectypeID = RecTypeID_GatePassOUT
                 vchmode.AdjRectypeID = RecTypeID_Sales_FixMode
-            Case CStr(29) & "Fixed ModeDelivery Note"
+            Case CStr(GATE_PASS_OUT) & "Fixed ModeDelivery Note"
                 vchmode.newRectypeID = RecTypeID_GatePassOUT
                 vchmode.AdjRectypeID = RecTypeID_Del_RGP
-            Case CStr(29) & "Fixed ModePurchase Return"
+            Case CStr(GATE_PASS_OUT) & "Fixed ModePurchase Return"
                 vchmode.newRectypeID = RecTypeID_GatePassOUT
                 vchmode.AdjRectypeID = RecTypeID_PurReturn_FixMode
 
                 'INTERNAL CHALLAN OUT
-            Case CStr(40) & "Fixed ModeDirect"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Fixed ModeDirect"
                 ' Internal challan out splits by Mode and Type: "Fixed Mode" gives 44 (stock
                 ' transfer), "Job Issue" gives 45 (process), and Type "Consumption" under Fixed
                 ' Mode gives 48.
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_StkTransfer
                 vchmode.AdjRectypeID = RecTypeID_IntChallanOut_StkTransfer
-            Case CStr(40) & "Job IssueDirect"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Job IssueDirect"
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_Process
                 vchmode.AdjRectypeID = RecTypeID_IntChallanOut_Process
 
-            Case CStr(40) & "Fixed ModeConsumption"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Fixed ModeConsumption"
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_Consumption
                 vchmode.AdjRectypeID = RecTypeID_IntChallanOut_Consumption
 
-            Case CStr(40) & "Fixed ModeAgainst Open Work Order"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Fixed ModeAgainst Open Work Order"
                 vchmode.AdjRectypeID = RecTypeID_StkTransfer_JobIssueDirect
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_StkTransfer
-            Case CStr(40) & "Job IssueAgainst Open Work Order"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Job IssueAgainst Open Work Order"
                 vchmode.AdjRectypeID = RecTypeID_StkTransfer_JobIssueDirect
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_Process
-            Case CStr(40) & "Fixed ModeAgainst Indent"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Fixed ModeAgainst Indent"
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_StkTransfer
                 vchmode.AdjRectypeID = RecTypeID_Indent_InHouseRequisitions
-            Case CStr(40) & "Job IssueAgainst Indent"
+            Case CStr(INTERNAL_CHALLAN_OUT) & "Job IssueAgainst Indent"
                 vchmode.newRectypeID = RecTypeID_IntChallanOut_Process
                 vchmode.AdjRectypeID = RecTypeID_Indent_InHouseRequisitions
                 'INTERNAL CHALLAN IN
-            Case CStr(41) & "Fixed ModeAgainst Stock Transfer"
+            Case CStr(INTERNAL_CHALLAN_IN) & "Fixed ModeAgainst Stock Transfer"
                 vchmode.newRectypeID = RecTypeID_IntChallanIN_StkTransfer
                 ' An inbound internal challan adjusts against its outbound counterpart: 46 against
                 ' 44, and 47 against 45. Only these two keys exist for 41, so other modes or types
                 ' return 0 for both codes.
                 vchmode.AdjRectypeID = RecTypeID_IntChallanOut_StkTransfer
-            Case CStr(41) & "Fixed ModeAgainst Process Transfer"
+            Case CStr(INTERNAL_CHALLAN_IN) & "Fixed ModeAgainst Process Transfer"
                 vchmode.newRectypeID = RecTypeID_IntChallanIN_Process
                 vchmode.AdjRectypeID = RecTypeID_IntChallanOut_Process
-            Case CStr(36) & "Fixed ModeDirect"
+            Case CStr(PSTK_VERIFICATION) & "Fixed ModeDirect"
                 vchmode.newRectypeID = RecTypeID_PSTK_VERIFICATION
                 vchmode.AdjRectypeID = RecTypeID_PSTK_VERIFICATION
-            Case CStr(42) & "Fixed ModeDirect"
+            Case CStr(Job_Card_No) & "Fixed ModeDirect"
                 ' Every key for type 42 creates code 53. Only the adjusted code varies with what
                 ' the voucher is against.
                 vchmode.newRectypeID = RecTypeID_JobCardDirect
                 vchmode.AdjRectypeID = RecTypeID_JobCardDirect
 
-            Case CStr(42) & "Fixed ModeAgainst Order"
+            Case CStr(Job_Card_No) & "Fixed ModeAgainst Order"
                 vchmode.newRectypeID = RecTypeID_JobCardDirect
                 vchmode.AdjRectypeID = RecTypeID_SaleOrd_FixMode
-            Case CStr(42) & "Fixed ModeAgainst Job Order"
+            Case CStr(Job_Card_No) & "Fixed ModeAgainst Job Order"
                 vchmode.newRectypeID = RecTypeID_JobCardDirect
                 vchmode.AdjRectypeID = RecTypeID_SaleOrd_JobOrder
-            Case CStr(42) & "Fixed ModeAgainst Job Work In"
+            Case CStr(Job_Card_No) & "Fixed ModeAgainst Job Work In"
                 vchmode.newRectypeID = RecTypeID_JobCardDirect
                 vchmode.AdjRectypeID = RecTypeID_MRN_RecForJobWork
-            Case CStr(35) & "Fixed ModeDirect"
+            Case CStr(PACKING_LIST) & "Fixed ModeDirect"
                 ' Packing lists always create code 55. The adjusted code is another packing-list
                 ' code (56, 57 or 58) chosen by Type, not the challan, sales or work order code
                 ' itself.
                 vchmode.newRectypeID = RecTypeID_PackList_FixedModeDirect
                 vchmode.AdjRectypeID = RecTypeID_PackList_FixedModeDirect
-            Case CStr(35) & "Fixed ModeAgainst Challan"
+            Case CStr(PACKING_LIST) & "Fixed ModeAgainst Challan"
                 vchmode.newRectypeID = RecTypeID_PackList_FixedModeDirect
                 vchmode.AdjRectypeID = RecTypeID_PackList_FixedModeAgainstChallan
-            Case CStr(35) & "Fixed ModeAgainst Sales"
+            Case CStr(PACKING_LIST) & "Fixed ModeAgainst Sales"
                 vchmode.newRectypeID = RecTypeID_PackList_FixedModeDirect
                 vchmode.AdjRectypeID = RecTypeID_PackList_FixedModeAgainstSales
-            Case CStr(35) & "Fixed ModeAgainst Open Work Order"
+            Case CStr(PACKING_LIST) & "Fixed ModeAgainst Open Work Order"
                 vchmode.newRectypeID = RecTypeID_PackList_FixedModeDirect
                 vchmode.AdjRectypeID = RecTypeID_PackList_FixedModeAgainstOpenWorkOrder
-            Case CStr(39) & "Fixed ModeAgainst Job Work"
+            Case CStr(JOB_WORK_TRANSFER) & "Fixed ModeAgainst Job Work"
                 ' This key covers type 39 against Job Work. The new code is 59, apart from the job work transfer
                 ' code 40, and it adjusts against 29.
                 vchmode.AdjRectypeID = RecTypeID_MRN_RecAfterJobWork
