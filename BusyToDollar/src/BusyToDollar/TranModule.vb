@@ -167,9 +167,7 @@ Module TranModule
                 vchmode.newRectypeID = RecTypeID_Pur_FixMode
             Case CStr(PURCHASE) & "Fixed ModeAgainst Open Quote"
                 vchmode.AdjRectypeID = RecTypeID_PurQuo_OpenMode
-                ' 32 is the value of RecTypeID_Pur_FixMode, the new code the other purchase cases
-                ' use. A change to that constant does not reach this literal.
-                vchmode.newRectypeID = 32
+                vchmode.newRectypeID = RecTypeID_Pur_FixMode
             Case CStr(PURCHASE) & "Fixed ModeAgainst Order"
                 vchmode.AdjRectypeID = RecTypeID_PurOrd_FixMode
                 vchmode.newRectypeID = RecTypeID_Pur_FixMode
@@ -183,13 +181,10 @@ Module TranModule
                 vchmode.AdjRectypeID = RecTypeID_MRN_PurChallan
                 vchmode.newRectypeID = RecTypeID_Pur_FixMode
             Case CStr(PURCHASE) & "Fixed ModeAgainst Job Work"
-                ' 29 is the value of RecTypeID_MRN_RecAfterJobWork. The same literal appears in
-                ' the next case and in the receipt-after-job-work case under MATERIAL RECEIPT, and
-                ' a change to the constant does not reach any of them.
-                vchmode.AdjRectypeID = 29 'MRN After Job Issue
+                vchmode.AdjRectypeID = RecTypeID_MRN_RecAfterJobWork 'MRN After Job Issue
                 vchmode.newRectypeID = RecTypeID_Pur_FixMode
             Case CStr(PURCHASE) & "Received after Job WorkAgainst Job Work"
-                vchmode.AdjRectypeID = 29 'MRN After Job Issue
+                vchmode.AdjRectypeID = RecTypeID_MRN_RecAfterJobWork 'MRN After Job Issue
                 vchmode.newRectypeID = RecTypeID_Pur_FixMode
                 'MATERIAL ISSUE(RGP)
             Case CStr(MATERIAL_ISSUE) & "RGP - Returnable GoodsDirect"
@@ -272,7 +267,7 @@ Module TranModule
                 vchmode.newRectypeID = RecTypeID_MRN_NRGP
             Case CStr(MATERIAL_RECEIPT) & "Received after Job WorkAgainst Work Order"
                 vchmode.AdjRectypeID = RecTypeID_JobCard_FixMode
-                vchmode.newRectypeID = 29 'MRN After Job Issue
+                vchmode.newRectypeID = RecTypeID_MRN_RecAfterJobWork 'MRN After Job Issue
             Case CStr(MATERIAL_RECEIPT) & "Purchase ChallanDirect"
                 vchmode.AdjRectypeID = RecTypeID_MRN_PurChallan
                 vchmode.newRectypeID = RecTypeID_MRN_PurChallan
