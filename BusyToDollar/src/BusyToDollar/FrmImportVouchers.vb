@@ -166,11 +166,11 @@ Partial Public Class FrmImportVouchers
     End Function
     Private Sub txtKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         On Error Resume Next
-        ' Enter, Up (38) and Down (40) normalise the date and then move focus, with Up going
+        ' Enter, Up and Down normalise the date and then move focus, with Up going
         ' backwards. IsFocused tells the next box's GotFocus to put the caret at the start.
-        If e.KeyValue = 13 Then CType(sender, TextBox).Text = getDefDate(CType(sender, TextBox).Tag, CType(sender, TextBox).Text) : IsFocused = True : SendKeys.Send("{TAB}") : Exit Sub
-        If e.KeyValue = 38 Then CType(sender, TextBox).Text = getDefDate(CType(sender, TextBox).Tag, CType(sender, TextBox).Text) : IsFocused = True : SendKeys.Send("+{TAB}") : Exit Sub
-        If e.KeyValue = 40 Then CType(sender, TextBox).Text = getDefDate(CType(sender, TextBox).Tag, CType(sender, TextBox).Text) : IsFocused = True : SendKeys.Send("{TAB}") : Exit Sub
+        If e.KeyValue = Keys.Enter Then CType(sender, TextBox).Text = getDefDate(CType(sender, TextBox).Tag, CType(sender, TextBox).Text) : IsFocused = True : SendKeys.Send("{TAB}") : Exit Sub
+        If e.KeyValue = Keys.Up Then CType(sender, TextBox).Text = getDefDate(CType(sender, TextBox).Tag, CType(sender, TextBox).Text) : IsFocused = True : SendKeys.Send("+{TAB}") : Exit Sub
+        If e.KeyValue = Keys.Down Then CType(sender, TextBox).Text = getDefDate(CType(sender, TextBox).Tag, CType(sender, TextBox).Text) : IsFocused = True : SendKeys.Send("{TAB}") : Exit Sub
         ' Navigation and modifier keys leave the text alone.
         If e.KeyValue = Keys.ShiftKey Then Exit Sub
         If e.KeyValue = Keys.Menu Then Exit Sub

@@ -37,8 +37,8 @@ Public Class FrmLoadCompany
             End If
         End If
 
-        ' Key code 113 is F2, which works the same as the Select button.
-        If e.KeyCode = 113 Then CmdSelect_Click(sender, e)
+        ' F2 works the same as the Select button.
+        If e.KeyCode = Keys.F2 Then CmdSelect_Click(sender, e)
     End Sub
 
     Private Sub FrmLoadCompany_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
