@@ -57,9 +57,9 @@ Namespace BusyToDollar
 
                 ' This is the master type used for the Sale/Purc type lookup and auto-creation: 13
                 ' for voucher types 9, 11 and 3, and 14 for every other type.
-                Dim TmpMatView As Integer = 14
+                Dim SalePurMasterType As Integer = 14
                 If VchType = 9 Or VchType = 11 Or VchType = 3 Then
-                    TmpMatView = 13
+                    SalePurMasterType = 13
                 End If
 
 
@@ -80,20 +80,20 @@ Namespace BusyToDollar
                 TrnVchHead.Party = C_MS.MasterName2Code(TrnVchHead.PartyName, 2, 0)
 
                 TrnVchHead.MatCent = C_MS.MasterName2Code(TrnVchHead.MatCentName, 11, 0)
-                TrnVchHead.SalePurType = C_MS.MasterName2Code(BusyMasterCode2Name(RS.Fields("Cm1").Value.ToString()), TmpMatView, 0)
+                TrnVchHead.SalePurType = C_MS.MasterName2Code(BusyMasterCode2Name(RS.Fields("Cm1").Value.ToString()), SalePurMasterType, 0)
 
-                Dim RS1 As ADODB.Recordset
-                RS1 = New ADODB.Recordset
-                OpenRSList.Add(RS1)
-                RS1.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-                RS1.Open("Select * From Tran2  Where RecType In (2,7) and VchCode=" & CLng(RS.Fields("VchCode").Value) & " Order by Srno", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                Dim RSTran2 As ADODB.Recordset
+                RSTran2 = New ADODB.Recordset
+                OpenRSList.Add(RSTran2)
+                RSTran2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                RSTran2.Open("Select * From Tran2  Where RecType In (2,7) and VchCode=" & CLng(RS.Fields("VchCode").Value) & " Order by Srno", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
 
                 ' With item-level material centres, the header takes the material centre of the
                 ' first item line. A voucher with no item lines hits EOF here, and the Catch logs
                 ' the exception.
                 If UdtInvConfig.udtInvMultiGodownDet.EnableItemLevelMC = True Then
-                    TrnVchHead.MatCentName = BusyMasterCode2Name(RS1.Fields("MasterCode2").Value.ToString())
-                    TrnVchHead.MatCent = CreateMasterAuto(CLng(RS1.Fields("MasterCode2").Value.ToString()), 11)
+                    TrnVchHead.MatCentName = BusyMasterCode2Name(RSTran2.Fields("MasterCode2").Value.ToString())
+                    TrnVchHead.MatCent = CreateMasterAuto(CLng(RSTran2.Fields("MasterCode2").Value.ToString()), 11)
                 End If
 
                 ' Series, material centre, party and Sale/Purc type masters are created
@@ -107,7 +107,7 @@ Namespace BusyToDollar
                 End If
 
                 If TrnVchHead.SalePurType = 0 And P_ImportType = enum_ImportType.Data = True Then
-                    TrnVchHead.SalePurType = CreateMasterAuto(CLng(RS.Fields("Cm1").Value.ToString()), TmpMatView)
+                    TrnVchHead.SalePurType = CreateMasterAuto(CLng(RS.Fields("Cm1").Value.ToString()), SalePurMasterType)
                 End If
 
 
@@ -257,66 +257,66 @@ Namespace BusyToDollar
                 TrnVchHead.GridBSInfo = Nothing
                 ReDim Preserve TrnVchHead.GridBSInfo(999)
 
-                Dim RS978 As ADODB.Recordset
-                RS978 = New ADODB.Recordset
-                OpenRSList.Add(RS978)
-                Dim TmpPad As Integer = 0
+                Dim RSVchOtherInfo As ADODB.Recordset
+                RSVchOtherInfo = New ADODB.Recordset
+                OpenRSList.Add(RSVchOtherInfo)
+                Dim OFIndex As Integer = 0
                 '''''''''''''''''''''''''''
-                RS978.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-                RS978.Open("Select * From VchOtherInfo  Where VchCode=" & CLng(RS.Fields("VchCode").Value), BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                RSVchOtherInfo.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                RSVchOtherInfo.Open("Select * From VchOtherInfo  Where VchCode=" & CLng(RS.Fields("VchCode").Value), BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
                 ' Without a VchOtherInfo row, the optional fields, purchase bill, transport and
                 ' narrations are left unset.
-                If RS978.RecordCount > 0 Then
-                    TmpPad = 0
+                If RSVchOtherInfo.RecordCount > 0 Then
+                    OFIndex = 0
                     ' Source columns OF1 to OF20 fill slots 0 to 19. Slot 20 stays Nothing.
-                    Do While TmpPad <= 19
-                        OFLDARR(TmpPad) = RS978.Fields("OF" & TmpPad + 1).Value
-                        TmpPad = TmpPad + 1
+                    Do While OFIndex <= 19
+                        OFLDARR(OFIndex) = RSVchOtherInfo.Fields("OF" & OFIndex + 1).Value
+                        OFIndex = OFIndex + 1
                     Loop
                     TrnVchHead.OFld = OFLDARR
-                    TrnVchHead.udtVchPurchaseGst.PurchaseBillNo = RS978.Fields("PurchaseBillNo").Value.ToString()
-                    TrnVchHead.udtVchPurchaseGst.Dated = ConvertStrToDate(RS978.Fields("PurchaseBillDate").Value.ToString())
+                    TrnVchHead.udtVchPurchaseGst.PurchaseBillNo = RSVchOtherInfo.Fields("PurchaseBillNo").Value.ToString()
+                    TrnVchHead.udtVchPurchaseGst.Dated = ConvertStrToDate(RSVchOtherInfo.Fields("PurchaseBillDate").Value.ToString())
                     TrnVchHead.udtTranport.EnableTransport = True
-                    TrnVchHead.udtTranport.TransportName = RS978.Fields("Transport").Value.ToString()
-                    TrnVchHead.udtTranport.Vechile = RS978.Fields("VehicleNo").Value.ToString()
-                    TrnVchHead.udtTranport.GrNo = RS978.Fields("GrNO").Value.ToString()
-                    TrnVchHead.udtTranport.PinNo = RS978.Fields("PinCode").Value.ToString()
-                    TrnVchHead.udtTranport.EWayBillDate = ConvertStrToDate(RS978.Fields("EWayBillDate").Value.ToString())
+                    TrnVchHead.udtTranport.TransportName = RSVchOtherInfo.Fields("Transport").Value.ToString()
+                    TrnVchHead.udtTranport.Vechile = RSVchOtherInfo.Fields("VehicleNo").Value.ToString()
+                    TrnVchHead.udtTranport.GrNo = RSVchOtherInfo.Fields("GrNO").Value.ToString()
+                    TrnVchHead.udtTranport.PinNo = RSVchOtherInfo.Fields("PinCode").Value.ToString()
+                    TrnVchHead.udtTranport.EWayBillDate = ConvertStrToDate(RSVchOtherInfo.Fields("EWayBillDate").Value.ToString())
 
                     ' Narrations are cut to 80 characters.
-                    TrnVchHead.Narr1 = Strings.Left(CStr(RS978.Fields("Narration1").Value.ToString()), 80)
-                    TrnVchHead.Narr2 = Strings.Left(CStr(RS978.Fields("Narration2").Value.ToString()), 80)
+                    TrnVchHead.Narr1 = Strings.Left(CStr(RSVchOtherInfo.Fields("Narration1").Value.ToString()), 80)
+                    TrnVchHead.Narr2 = Strings.Left(CStr(RSVchOtherInfo.Fields("Narration2").Value.ToString()), 80)
 
                     ' The transport name is also created as a type 70 master.
-                    CreateMasterGeneralAuto(RS978.Fields("Transport").Value, 70)
+                    CreateMasterGeneralAuto(RSVchOtherInfo.Fields("Transport").Value, 70)
                 End If
 
-                Dim RS12 As ADODB.Recordset
-                RS12 = New ADODB.Recordset
-                OpenRSList.Add(RS12)
-                RS12.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-                RS12.Open("Select * From BillingDet Where  VchCode=" & CLng(RS.Fields("VchCode").Value), BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                If RS12.RecordCount > 0 Then
+                Dim RSBillingDet As ADODB.Recordset
+                RSBillingDet = New ADODB.Recordset
+                OpenRSList.Add(RSBillingDet)
+                RSBillingDet.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                RSBillingDet.Open("Select * From BillingDet Where  VchCode=" & CLng(RS.Fields("VchCode").Value), BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                If RSBillingDet.RecordCount > 0 Then
                     TrnVchHead.EnableBillingDetail = True
-                    TrnVchHead.udtBillingDetail.TypeDealer = RS12.Fields("TypeOfDealer").Value.ToString()
+                    TrnVchHead.udtBillingDetail.TypeDealer = RSBillingDet.Fields("TypeOfDealer").Value.ToString()
                     ' Dealer types above 3 are capped at 3.
                     If TrnVchHead.udtBillingDetail.TypeDealer > 3 Then TrnVchHead.udtBillingDetail.TypeDealer = 3
-                    TrnVchHead.udtBillingDetail.PartyName = RS12.Fields("PartyName").Value.ToString()
-                    TrnVchHead.udtBillingDetail.Add1 = RS12.Fields("Address1").Value.ToString()
-                    TrnVchHead.udtBillingDetail.Add2 = RS12.Fields("Address2").Value.ToString()
-                    TrnVchHead.udtBillingDetail.Add3 = RS12.Fields("Address3").Value.ToString()
-                    TrnVchHead.udtBillingDetail.Add4 = RS12.Fields("Address4").Value.ToString()
-                    TrnVchHead.udtBillingDetail.StateName = C_MS.MasterName2Code(BusyMasterCode2Name(RS12.Fields("StateCode").Value), 56, 0)
+                    TrnVchHead.udtBillingDetail.PartyName = RSBillingDet.Fields("PartyName").Value.ToString()
+                    TrnVchHead.udtBillingDetail.Add1 = RSBillingDet.Fields("Address1").Value.ToString()
+                    TrnVchHead.udtBillingDetail.Add2 = RSBillingDet.Fields("Address2").Value.ToString()
+                    TrnVchHead.udtBillingDetail.Add3 = RSBillingDet.Fields("Address3").Value.ToString()
+                    TrnVchHead.udtBillingDetail.Add4 = RSBillingDet.Fields("Address4").Value.ToString()
+                    TrnVchHead.udtBillingDetail.StateName = C_MS.MasterName2Code(BusyMasterCode2Name(RSBillingDet.Fields("StateCode").Value), 56, 0)
                     ' When the billing state is not found, the state named "Delhi" is used
                     ' instead.
                     If TrnVchHead.udtBillingDetail.StateName = 0 Then
                         TrnVchHead.udtBillingDetail.StateName = C_MS.MasterName2Code("Delhi", 56, 0)
                     End If
-                    TrnVchHead.udtBillingDetail.MobileNo = RS12.Fields("MobileNo").Value.ToString()
-                    TrnVchHead.udtBillingDetail.EmailName = RS12.Fields("Email").Value.ToString()
-                    TrnVchHead.udtBillingDetail.ITPan = RS12.Fields("ITPan").Value.ToString()
-                    TrnVchHead.udtBillingDetail.GSTTin = RS12.Fields("GSTNo").Value.ToString()
-                    TrnVchHead.udtBillingDetail.AadharNo = RS12.Fields("AdharNo").Value.ToString()
+                    TrnVchHead.udtBillingDetail.MobileNo = RSBillingDet.Fields("MobileNo").Value.ToString()
+                    TrnVchHead.udtBillingDetail.EmailName = RSBillingDet.Fields("Email").Value.ToString()
+                    TrnVchHead.udtBillingDetail.ITPan = RSBillingDet.Fields("ITPan").Value.ToString()
+                    TrnVchHead.udtBillingDetail.GSTTin = RSBillingDet.Fields("GSTNo").Value.ToString()
+                    TrnVchHead.udtBillingDetail.AadharNo = RSBillingDet.Fields("AdharNo").Value.ToString()
 
                 End If
 
@@ -330,7 +330,7 @@ Namespace BusyToDollar
 
 
                 VchGrid = 0
-                While Not RS1.EOF
+                While Not RSTran2.EOF
 
                     ' A quit returns before anything is saved or logged for this voucher.
                     If M_Quit = True Then
@@ -342,16 +342,16 @@ Namespace BusyToDollar
 
                     ' Grid serial numbers are one-based.
                     TrnVchHead.GridInfo(VchGrid).SrNo = VchGrid + 1
-                    TrnVchHead.GridInfo(VchGrid).ItemCode = C_MS.MasterName2Code(BusyMasterCode2Name(RS1.Fields("MasterCode1").Value.ToString()), 6, 0)
+                    TrnVchHead.GridInfo(VchGrid).ItemCode = C_MS.MasterName2Code(BusyMasterCode2Name(RSTran2.Fields("MasterCode1").Value.ToString()), 6, 0)
                     ' The label shows progress as "(n/total)". DoEvents keeps the form responsive,
                     ' which is what lets the quit flag be set during an import.
-                    lblVchDetails.Text = lblVchDetails.Tag & "( " & VchGrid + 1 & "/" & RS1.RecordCount & ")"
+                    lblVchDetails.Text = lblVchDetails.Tag & "( " & VchGrid + 1 & "/" & RSTran2.RecordCount & ")"
                     Application.DoEvents()
                     If TrnVchHead.GridInfo(VchGrid).ItemCode = 0 And P_ImportType = enum_ImportType.Data = True Then
-                        TrnVchHead.GridInfo(VchGrid).ItemCode = CreateMasterAuto(CLng(RS1.Fields("MasterCode1").Value.ToString()), 6)
+                        TrnVchHead.GridInfo(VchGrid).ItemCode = CreateMasterAuto(CLng(RSTran2.Fields("MasterCode1").Value.ToString()), 6)
                     End If
                     If TrnVchHead.GridInfo(VchGrid).ItemCode = 0 Then
-                        errorStr = "Item Master Not Found At SrNo " & (VchGrid + 1) & " (Name : " & BusyMasterCode2Name(RS1.Fields("MasterCode1").Value.ToString()) & ")"
+                        errorStr = "Item Master Not Found At SrNo " & (VchGrid + 1) & " (Name : " & BusyMasterCode2Name(RSTran2.Fields("MasterCode1").Value.ToString()) & ")"
                         GoTo err_Path2
                     End If
                     TrnVchHead.GridInfo(VchGrid).VchType = TrnVchHead.VchType
@@ -362,7 +362,7 @@ Namespace BusyToDollar
                     ' With item-level material centres, each line uses its own MasterCode2,
                     ' created if missing. Otherwise the line uses the header material centre.
                     If UdtInvConfig.udtInvMultiGodownDet.EnableItemLevelMC = True Then
-                        TrnVchHead.GridInfo(VchGrid).MatCentCode = CreateMasterAuto(CLng(RS1.Fields("MasterCode2").Value.ToString()), 11)
+                        TrnVchHead.GridInfo(VchGrid).MatCentCode = CreateMasterAuto(CLng(RSTran2.Fields("MasterCode2").Value.ToString()), 11)
                     End If
                     TrnVchHead.GridInfo(VchGrid).PartyCode = TrnVchHead.Party
 
@@ -378,7 +378,7 @@ Namespace BusyToDollar
                     TrnVchHead.GridInfo(VchGrid).MatCentName = TrnVchHead.MatCentName
                     TrnVchHead.GridInfo(VchGrid).PerUnitSelectionName = udtNewGO.MainUnit
                     ' The line unit (CM3) is created as master type 8 whatever P_ImportType is.
-                    TrnVchHead.GridInfo(VchGrid).GrdTag_UnitName = CreateMasterAuto(CLng(RS1.Fields("CM3").Value.ToString()), 8)
+                    TrnVchHead.GridInfo(VchGrid).GrdTag_UnitName = CreateMasterAuto(CLng(RSTran2.Fields("CM3").Value.ToString()), 8)
                     TrnVchHead.GridInfo(VchGrid).PerUnitSelection = TrnVchHead.GridInfo(VchGrid).GrdTag_UnitName
                     TrnVchHead.GridInfo(VchGrid).ConFTypeAU = udtNewGO.AltConType
                     TrnVchHead.GridInfo(VchGrid).ConFSU = udtNewGO.SubConFact
@@ -391,11 +391,11 @@ Namespace BusyToDollar
                     ' sign (-5) while the line itself holds the positive figure. Keep these two
                     ' type lists identical.
                     If VchType = 9 Or VchType = 10 Or VchType = 11 Then
-                        TrnVchHead.GridInfo(VchGrid).MainQty = RS1.Fields("Value1").Value.ToString() * -1
-                        TrnVchHead.GridInfo(VchGrid).AltQty = RS1.Fields("Value2").Value.ToString() * -1
+                        TrnVchHead.GridInfo(VchGrid).MainQty = RSTran2.Fields("Value1").Value.ToString() * -1
+                        TrnVchHead.GridInfo(VchGrid).AltQty = RSTran2.Fields("Value2").Value.ToString() * -1
                     Else
-                        TrnVchHead.GridInfo(VchGrid).MainQty = RS1.Fields("Value1").Value.ToString()
-                        TrnVchHead.GridInfo(VchGrid).AltQty = RS1.Fields("Value2").Value.ToString()
+                        TrnVchHead.GridInfo(VchGrid).MainQty = RSTran2.Fields("Value1").Value.ToString()
+                        TrnVchHead.GridInfo(VchGrid).AltQty = RSTran2.Fields("Value2").Value.ToString()
                     End If
 
 
@@ -411,54 +411,54 @@ Namespace BusyToDollar
                     TrnVchHead.GridInfo(VchGrid).BillSubQty = TrnVchHead.GridInfo(VchGrid).SubQty
 
                     'Per Unit Price
-                    TrnVchHead.GridInfo(VchGrid).ListPrice = RS1.Fields("D4").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).ListPrice = RSTran2.Fields("D4").Value.ToString()
                     TrnVchHead.GridInfo(VchGrid).ListPriceMU = TrnVchHead.GridInfo(VchGrid).ListPrice
-                    TrnVchHead.GridInfo(VchGrid).ListPriceAU = RS1.Fields("D3").Value.ToString()
-                    TrnVchHead.GridInfo(VchGrid).ListPriceSU = RS1.Fields("D3").Value.ToString()
-                    TrnVchHead.GridInfo(VchGrid).RatePerUnit = RS1.Fields("D4").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).ListPriceAU = RSTran2.Fields("D3").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).ListPriceSU = RSTran2.Fields("D3").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).RatePerUnit = RSTran2.Fields("D4").Value.ToString()
                     TrnVchHead.GridInfo(VchGrid).ListPriceAllUnit = TrnVchHead.GridInfo(VchGrid).RatePerUnit
 
                     'NetAmount
-                    TrnVchHead.GridInfo(VchGrid).Price = RS1.Fields("D2").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).Price = RSTran2.Fields("D2").Value.ToString()
                     TrnVchHead.GridInfo(VchGrid).NetPriceMU = TrnVchHead.GridInfo(VchGrid).Price
-                    TrnVchHead.GridInfo(VchGrid).NetPriceAU = RS1.Fields("D3").Value.ToString()
-                    TrnVchHead.GridInfo(VchGrid).NetPriceSU = RS1.Fields("D3").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).NetPriceAU = RSTran2.Fields("D3").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).NetPriceSU = RSTran2.Fields("D3").Value.ToString()
                     TrnVchHead.GridInfo(VchGrid).NetPriceAllUnit = TrnVchHead.GridInfo(VchGrid).Price
                     '-------------------------------------------------------------------------
-                    TrnVchHead.GridInfo(VchGrid).Amount = RS1.Fields("D5").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).Amount = RSTran2.Fields("D5").Value.ToString()
                     '------------------------------------------------------------------------
-                    TrnVchHead.GridInfo(VchGrid).AmtBeforeTax = RS1.Fields("D5").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).AmtBeforeTax = RSTran2.Fields("D5").Value.ToString()
                     TrnVchHead.GridInfo(VchGrid).ItemCostPriceBSundryAdjustment = TrnVchHead.GridInfo(VchGrid).AmtBeforeTax
-                    TrnVchHead.GridInfo(VchGrid).NetAmt = RS1.Fields("D5").Value.ToString()
+                    TrnVchHead.GridInfo(VchGrid).NetAmt = RSTran2.Fields("D5").Value.ToString()
                     TrnVchHead.GridInfo(VchGrid).NetAmt_MultiCurr = TrnVchHead.GridInfo(VchGrid).NetAmt
 
                     'GST VALUES CODE
-                    Dim RS23 As ADODB.Recordset
-                    RS23 = New ADODB.Recordset
-                    OpenRSList.Add(RS23)
-                    If RS23.State = 1 Then RS23.Close()
-                    RS23.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-                    RS23.Open("Select   * From VchGStSumItemWise Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and ItemSrNo=" & VchGrid + 1, BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                    If RS23.RecordCount > 0 Then
+                    Dim RSItemGST As ADODB.Recordset
+                    RSItemGST = New ADODB.Recordset
+                    OpenRSList.Add(RSItemGST)
+                    If RSItemGST.State = 1 Then RSItemGST.Close()
+                    RSItemGST.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                    RSItemGST.Open("Select   * From VchGStSumItemWise Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and ItemSrNo=" & VchGrid + 1, BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                    If RSItemGST.RecordCount > 0 Then
                         ' When a GST summary row exists, the pre-tax amount is replaced by the
                         ' line's Value3. ItemCostPriceBSundryAdjustment was assigned before this
                         ' point, so it keeps the D5 amount.
-                        TrnVchHead.GridInfo(VchGrid).AmtBeforeTax = RS1.Fields("Value3").Value.ToString()
+                        TrnVchHead.GridInfo(VchGrid).AmtBeforeTax = RSTran2.Fields("Value3").Value.ToString()
                         TrnVchHead.GridInfo(VchGrid).AmtBeforTax_MultiCurr = TrnVchHead.GridInfo(VchGrid).AmtBeforeTax
 
                         ' LocType "1" fills only the IGST rate and amount. Any other value fills
                         ' CGST and SGST from TaxRate/TaxRate1 and D14/D34. The same D14 column
                         ' therefore lands in IGST or in CGST depending on the location type.
-                        If RS23.Fields("LocType").Value.ToString() = "1" Then
-                            TrnVchHead.GridInfo(VchGrid).IGSTPer = RS23.Fields("TaxRate").Value.ToString()
-                            TrnVchHead.GridInfo(VchGrid).GSTIGST_AMT = RS1.Fields("D14").Value.ToString()
+                        If RSItemGST.Fields("LocType").Value.ToString() = "1" Then
+                            TrnVchHead.GridInfo(VchGrid).IGSTPer = RSItemGST.Fields("TaxRate").Value.ToString()
+                            TrnVchHead.GridInfo(VchGrid).GSTIGST_AMT = RSTran2.Fields("D14").Value.ToString()
 
                         Else
-                            TrnVchHead.GridInfo(VchGrid).CGSTPer = RS23.Fields("TaxRate").Value.ToString()
-                            TrnVchHead.GridInfo(VchGrid).SGSTPer = RS23.Fields("TaxRate1").Value.ToString()
+                            TrnVchHead.GridInfo(VchGrid).CGSTPer = RSItemGST.Fields("TaxRate").Value.ToString()
+                            TrnVchHead.GridInfo(VchGrid).SGSTPer = RSItemGST.Fields("TaxRate1").Value.ToString()
 
-                            TrnVchHead.GridInfo(VchGrid).GSTCGST_AMT = RS1.Fields("D14").Value.ToString()
-                            TrnVchHead.GridInfo(VchGrid).GSTSGST_AMT = RS1.Fields("D34").Value.ToString()
+                            TrnVchHead.GridInfo(VchGrid).GSTCGST_AMT = RSTran2.Fields("D14").Value.ToString()
+                            TrnVchHead.GridInfo(VchGrid).GSTSGST_AMT = RSTran2.Fields("D34").Value.ToString()
                         End If
 
                         TrnVchHead.GridInfo(VchGrid).IGSTAmt_MultiCurr = TrnVchHead.GridInfo(VchGrid).GSTIGST_AMT
@@ -479,27 +479,27 @@ Namespace BusyToDollar
                     TrnVchHead.GridInfo(VchGrid).CurrencyCode = TrnVchHead.CurrencyCode
                     TrnVchHead.GridInfo(VchGrid).CurrencyRate = TrnVchHead.CurrencyRate
 
-                    Dim RS16 As ADODB.Recordset
-                    RS16 = New ADODB.Recordset
-                    OpenRSList.Add(RS16)
-                    If RS16.State = 1 Then RS16.Close()
-                    RS16.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                    Dim RSItemDesc As ADODB.Recordset
+                    RSItemDesc = New ADODB.Recordset
+                    OpenRSList.Add(RSItemDesc)
+                    If RSItemDesc.State = 1 Then RSItemDesc.Close()
+                    RSItemDesc.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                     ' The item descriptions are matched on SrNo, which equals the line's one-based
                     ' grid position.
-                    RS16.Open("Select * From ItemDesc  Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and SrNo=" & VchGrid + 1, BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                    RSItemDesc.Open("Select * From ItemDesc  Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and SrNo=" & VchGrid + 1, BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
 
-                    If RS16.RecordCount > 0 Then
-                        TrnVchHead.GridInfo(VchGrid).Desc1 = RS16.Fields("Desc1").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc2 = RS16.Fields("Desc2").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc3 = RS16.Fields("Desc3").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc4 = RS16.Fields("Desc4").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc5 = RS16.Fields("Desc5").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc6 = RS16.Fields("Desc6").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc7 = RS16.Fields("Desc7").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc8 = RS16.Fields("Desc8").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc9 = RS16.Fields("Desc9").Value
-                        TrnVchHead.GridInfo(VchGrid).Desc10 = RS16.Fields("Desc10").Value
+                    If RSItemDesc.RecordCount > 0 Then
+                        TrnVchHead.GridInfo(VchGrid).Desc1 = RSItemDesc.Fields("Desc1").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc2 = RSItemDesc.Fields("Desc2").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc3 = RSItemDesc.Fields("Desc3").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc4 = RSItemDesc.Fields("Desc4").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc5 = RSItemDesc.Fields("Desc5").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc6 = RSItemDesc.Fields("Desc6").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc7 = RSItemDesc.Fields("Desc7").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc8 = RSItemDesc.Fields("Desc8").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc9 = RSItemDesc.Fields("Desc9").Value
+                        TrnVchHead.GridInfo(VchGrid).Desc10 = RSItemDesc.Fields("Desc10").Value
                     End If
 
                     Dim MCCount As Integer = 0
@@ -519,7 +519,7 @@ A:
 
                     If TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).TargetBin = 0 And MCEx = False Then
                         MCEx = True
-                        TrnVchHead.GridInfo(VchGrid).MatCentCode = CreateMasterAuto(CLng(RS1.Fields("MasterCode2").Value.ToString()), 11)
+                        TrnVchHead.GridInfo(VchGrid).MatCentCode = CreateMasterAuto(CLng(RSTran2.Fields("MasterCode2").Value.ToString()), 11)
                         ' This pauses the UI thread for three seconds before the bin is read
                         ' again. Because it runs at most once per line, ten such lines can add
                         ' about thirty seconds to one voucher.
@@ -554,23 +554,23 @@ A:
                     TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItmParameterRef = Nothing
                     ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItmParameterRef(0)
 
-                    Dim RS180 As ADODB.Recordset
-                    RS180 = New ADODB.Recordset
-                    OpenRSList.Add(RS180)
-                    If RS180.State = 1 Then RS180.Close()
-                    RS180.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                    Dim RSItemParam As ADODB.Recordset
+                    RSItemParam = New ADODB.Recordset
+                    OpenRSList.Add(RSItemParam)
+                    If RSItemParam.State = 1 Then RSItemParam.Close()
+                    RSItemParam.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Parameter rows belong to this line through VchItemSn, which equals the
                     ' line's SrNo.
-                    RS180.Open("Select   * From  ItemParamDet Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and VchItemSn=" & TrnVchHead.GridInfo(VchGrid).SrNo & " Order By SrNo", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                    If RS180.RecordCount > 0 Then
-                        ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItmParameterRef(RS180.RecordCount)
+                    RSItemParam.Open("Select   * From  ItemParamDet Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and VchItemSn=" & TrnVchHead.GridInfo(VchGrid).SrNo & " Order By SrNo", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                    If RSItemParam.RecordCount > 0 Then
+                        ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItmParameterRef(RSItemParam.RecordCount)
                         Dim ParamCount As Integer = 0
-                        Do Until RS180.EOF
+                        Do Until RSItemParam.EOF
                             With TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItmParameterRef(ParamCount)
                                 .ItemSrno = VchGrid + 1
                                 .Srno = ParamCount + 1
-                                .MainQty = RS180.Fields("Value1").Value
-                                .AltQty = RS180.Fields("Value2").Value
+                                .MainQty = RSItemParam.Fields("Value1").Value
+                                .AltQty = RSItemParam.Fields("Value2").Value
                                 ' Parameter quantities are always stored as positive, whatever the
                                 ' voucher type.
                                 If .MainQty < 0 Then .MainQty = .MainQty * -1
@@ -585,19 +585,19 @@ A:
                                 .BinCode = TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).Bin
                                 .TargetBinCode = TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).TargetBin
 
-                                .Para1 = RS180.Fields("C1").Value
-                                .Para2 = RS180.Fields("C2").Value
-                                .Para3 = RS180.Fields("C3").Value
+                                .Para1 = RSItemParam.Fields("C1").Value
+                                .Para2 = RSItemParam.Fields("C2").Value
+                                .Para3 = RSItemParam.Fields("C3").Value
 
-                                .BCN = RS180.Fields("BCN").Value
+                                .BCN = RSItemParam.Fields("BCN").Value
                                 ' The lot number is the trimmed source voucher number. The
                                 ' tracking ID and number both reuse the BCN.
                                 .LotNo = RS.Fields("VchNo").Value.ToString().Trim
                                 .TrackingID = .BCN
                                 .TrackingNo = .BCN
                                 'Accounting
-                                .MainPrice = RS180.Fields("D1").Value
-                                .AltPrice = RS180.Fields("D2").Value
+                                .MainPrice = RSItemParam.Fields("D1").Value
+                                .AltPrice = RSItemParam.Fields("D2").Value
                                 .SubPrice = .AltPrice
                                 .ListPrice = .MainPrice
                                 .Amount = .MainQty * .MainPrice
@@ -605,56 +605,56 @@ A:
                                 .V3 = .AltQty * .AltPrice
                                 .V4 = .MainPrice
                                 .V5 = .SubQty * .SubPrice
-                                .MRP = RS180.Fields("D3").Value
-                                .SalePrice1 = RS180.Fields("D4").Value
+                                .MRP = RSItemParam.Fields("D3").Value
+                                .SalePrice1 = RSItemParam.Fields("D4").Value
                                 ' The stored Amount is the source D5. The quantity-times-price
                                 ' product survives only in V1. For example, a quantity of 2 at 50
                                 ' gives V1 = 100 whatever D5 holds.
-                                .Amount = RS180.Fields("D5").Value
+                                .Amount = RSItemParam.Fields("D5").Value
                                 .VchNo = TrnVchHead.Vchno.Trim()
 
                             End With
 
                             ParamCount = ParamCount + 1
-                            RS180.MoveNext()
+                            RSItemParam.MoveNext()
                         Loop
                     End If
 
                     TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemBatchRef = Nothing
                     ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemBatchRef(0)
-                    Dim RS7755 As ADODB.Recordset
-                    RS7755 = New ADODB.Recordset
-                    OpenRSList.Add(RS7755)
-                    If RS7755.State = 1 Then RS7755.Close()
-                    RS7755.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                    Dim RSItemBatch As ADODB.Recordset
+                    RSItemBatch = New ADODB.Recordset
+                    OpenRSList.Add(RSItemBatch)
+                    If RSItemBatch.State = 1 Then RSItemBatch.Close()
+                    RSItemBatch.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Tran3 RecType 2 rows are the batches of this line, matched on ItemSrNo.
-                    RS7755.Open("Select   * From  Tran3  Where RecType=2 and  VchCode=" & CLng(RS.Fields("VchCode").Value) & " and ItemSrNo=" & TrnVchHead.GridInfo(VchGrid).SrNo & " Order By SrNo", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                    If RS7755.RecordCount > 0 Then
-                        ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemBatchRef(RS7755.RecordCount)
+                    RSItemBatch.Open("Select   * From  Tran3  Where RecType=2 and  VchCode=" & CLng(RS.Fields("VchCode").Value) & " and ItemSrNo=" & TrnVchHead.GridInfo(VchGrid).SrNo & " Order By SrNo", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                    If RSItemBatch.RecordCount > 0 Then
+                        ReDim Preserve TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemBatchRef(RSItemBatch.RecordCount)
                         Dim ParamCount As Integer = 0
-                        Do Until RS7755.EOF
+                        Do Until RSItemBatch.EOF
                             With TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemBatchRef(ParamCount)
                                 .ItemSrno = VchGrid + 1
                                 .Srno = ParamCount + 1
                                 .Vchtype = VchType
 
                                 .VchNo = TrnVchHead.Vchno
-                                .AltPrice = RS7755.Fields("Balance2").Value
-                                .AltQty = RS7755.Fields("Value2").Value
-                                .SubPrice = RS7755.Fields("Balance2").Value
-                                .SubQty = RS7755.Fields("Value2").Value
+                                .AltPrice = RSItemBatch.Fields("Balance2").Value
+                                .AltQty = RSItemBatch.Fields("Value2").Value
+                                .SubPrice = RSItemBatch.Fields("Balance2").Value
+                                .SubQty = RSItemBatch.Fields("Value2").Value
 
                                 .AutoNumber = 0
-                                .BatchNo = RS7755.Fields("No").Value.ToString().Trim()
+                                .BatchNo = RSItemBatch.Fields("No").Value.ToString().Trim()
                                 .BinCode = TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).Bin
-                                .Dated = RS7755.Fields("date").Value
+                                .Dated = RSItemBatch.Fields("date").Value
                                 .Discount = 0
                                 .DrugLic1 = ""
                                 .DrugLic2 = ""
-                                .ExpDated = RS7755.Fields("Duedate").Value
-                                .MainQty = RS7755.Fields("Value1").Value
-                                .MainPrice = RS7755.Fields("Balance2").Value
-                                .ListPrice = RS7755.Fields("Balance2").Value
+                                .ExpDated = RSItemBatch.Fields("Duedate").Value
+                                .MainQty = RSItemBatch.Fields("Value1").Value
+                                .MainPrice = RSItemBatch.Fields("Balance2").Value
+                                .ListPrice = RSItemBatch.Fields("Balance2").Value
                                 ' The batch amount is quantity times price rounded to three
                                 ' decimals. For example, 7 × 1.2345678 gives 8.642. V1 and V3 to
                                 ' V5 repeat this rounded figure.
@@ -666,21 +666,21 @@ A:
                                 .MasterCode1 = TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).MCCode
                                 ' Status 1, 2 and 3 map to new, adjusted and appended batches. Any
                                 ' other status leaves Method unset.
-                                If RS7755.Fields("Status").Value = 1 Then
+                                If RSItemBatch.Fields("Status").Value = 1 Then
                                     .Method = "New Batch"
-                                ElseIf RS7755.Fields("Status").Value = 2 Then
+                                ElseIf RSItemBatch.Fields("Status").Value = 2 Then
                                     .Method = "Adj. Batch"
-                                ElseIf RS7755.Fields("Status").Value = 3 Then
+                                ElseIf RSItemBatch.Fields("Status").Value = 3 Then
                                     .Method = "Append Batch"
                                 End If
 
-                                .MfgDated = RS7755.Fields("Mfgdate").Value
-                                .MRP = RS7755.Fields("Balance3").Value
-                                .SalePrice1 = RS7755.Fields("Balance2").Value
-                                .Narration = RS7755.Fields("Narration").Value
+                                .MfgDated = RSItemBatch.Fields("Mfgdate").Value
+                                .MRP = RSItemBatch.Fields("Balance3").Value
+                                .SalePrice1 = RSItemBatch.Fields("Balance2").Value
+                                .Narration = RSItemBatch.Fields("Narration").Value
                                 ' This replaces the running Srno set above with the source SrNo of
                                 ' the batch row.
-                                .Srno = RS7755.Fields("SrNo").Value
+                                .Srno = RSItemBatch.Fields("SrNo").Value
                                 .SupplierName = 0
                                 .V1 = .GrdAmount
                                 .V2 = .SalePrice1
@@ -690,23 +690,23 @@ A:
                                 .VchNo = TrnVchHead.Vchno.Trim()
                             End With
                             ParamCount = ParamCount + 1
-                            RS7755.MoveNext()
+                            RSItemBatch.MoveNext()
                         Loop
 
                     End If
 
                     TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef = Nothing
 
-                    Dim RS56 As ADODB.Recordset
-                    RS56 = New ADODB.Recordset
-                    OpenRSList.Add(RS56)
-                    If RS56.State = 1 Then RS56.Close()
-                    RS56.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                    Dim RSItemSerial As ADODB.Recordset
+                    RSItemSerial = New ADODB.Recordset
+                    OpenRSList.Add(RSItemSerial)
+                    If RSItemSerial.State = 1 Then RSItemSerial.Close()
+                    RSItemSerial.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     ' Serial numbers for this line are read in GridSN order.
-                    RS56.Open("Select   * From  ItemSerialNo Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and VchItemSN=" & TrnVchHead.GridInfo(VchGrid).SrNo & " Order By GridSN", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                    ReDim TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(RS56.RecordCount)
+                    RSItemSerial.Open("Select   * From  ItemSerialNo Where VchCode=" & CLng(RS.Fields("VchCode").Value) & " and VchItemSN=" & TrnVchHead.GridInfo(VchGrid).SrNo & " Order By GridSN", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                    ReDim TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(RSItemSerial.RecordCount)
                     SrNo = 0
-                    Do Until RS56.EOF
+                    Do Until RSItemSerial.EOF
 
                         ' The voucher fields of each serial row are blanked first. VchNo is filled
                         ' again with the trimmed number below.
@@ -714,37 +714,37 @@ A:
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).VchType = 0
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).VchNo = ""
 
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).Dated = RS56.Fields("date").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).Dated = RSItemSerial.Fields("date").Value
 
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).ItemCode = TrnVchHead.GridInfo(VchGrid).ItemCode
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MCCode = TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).MCCode
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).BINCode = TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).Bin
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).VchItemSN = RS56.Fields("VchItemSN").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).GridSN = RS56.Fields("GridSN").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MRP = RS56.Fields("D3").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).VchItemSN = RSItemSerial.Fields("VchItemSN").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).GridSN = RSItemSerial.Fields("GridSN").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MRP = RSItemSerial.Fields("D3").Value
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainAfterDiscount = 0
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainAmount = RS56.Fields("D1").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).SerialNum = RS56.Fields("SerialNo").Value.ToString().Trim
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainAmount = RSItemSerial.Fields("D1").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).SerialNum = RSItemSerial.Fields("SerialNo").Value.ToString().Trim
 
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainUnit = RS56.Fields("Value1").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).AltUnit = RS56.Fields("Value2").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).SubUnit = RS56.Fields("Value2").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainUnit = RSItemSerial.Fields("Value1").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).AltUnit = RSItemSerial.Fields("Value2").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).SubUnit = RSItemSerial.Fields("Value2").Value
 
                         'Accounting
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainPrice = RS56.Fields("D1").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).AltPrice = RS56.Fields("D2").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).SubPrice = RS56.Fields("D2").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).v1 = RS56.Fields("D1").Value
-                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).v5 = RS56.Fields("D1").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).MainPrice = RSItemSerial.Fields("D1").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).AltPrice = RSItemSerial.Fields("D2").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).SubPrice = RSItemSerial.Fields("D2").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).v1 = RSItemSerial.Fields("D1").Value
+                        TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).v5 = RSItemSerial.Fields("D1").Value
 
                         TrnVchHead.GridInfo(VchGrid).udtVchItemMCBinRef(MCCount).udtItemSRNoRef(SrNo).VchNo = TrnVchHead.Vchno.Trim()
 
                         SrNo = SrNo + 1
-                        RS56.MoveNext()
+                        RSItemSerial.MoveNext()
                     Loop
-                    RS23.Close() : RS16.Close() : RS180.Close() : RS7755.Close() : RS56.Close()
+                    RSItemGST.Close() : RSItemDesc.Close() : RSItemParam.Close() : RSItemBatch.Close() : RSItemSerial.Close()
                     VchGrid = VchGrid + 1
-                    RS1.MoveNext()
+                    RSTran2.MoveNext()
                 End While
 
                 ' GridBSLast is True only when the voucher had no item lines. In that case the
@@ -752,16 +752,16 @@ A:
                 Dim GridBSLast As Boolean = False
                 If VchGrid = 0 Then GridBSLast = True
 
-                If RS1.State = 1 Then RS1.Close()
+                If RSTran2.State = 1 Then RSTran2.Close()
                 ' RecType 3 rows in Tran2 are the bill sundries. A bill sundry master is never
                 ' auto-created, so an unknown one stops the voucher with an error.
-                RS1.Open("Select * From Tran2  Where RecType In (3) and VchCode=" & CLng(RS.Fields("VchCode").Value) & " Order by Srno", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                RSTran2.Open("Select * From Tran2  Where RecType In (3) and VchCode=" & CLng(RS.Fields("VchCode").Value) & " Order by Srno", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
                 VchGrid = 0
-                While Not RS1.EOF
+                While Not RSTran2.EOF
                     TrnVchHead.GridBSInfo(VchGrid).SrNo = VchGrid + 1
-                    TrnVchHead.GridBSInfo(VchGrid).BSundryName = BusyMasterCode2Name(RS1.Fields("MasterCode1").Value.ToString())
+                    TrnVchHead.GridBSInfo(VchGrid).BSundryName = BusyMasterCode2Name(RSTran2.Fields("MasterCode1").Value.ToString())
                     TrnVchHead.GridBSInfo(VchGrid).BSCode = C_MS.MasterName2Code(TrnVchHead.GridBSInfo(VchGrid).BSundryName, 9, 0)
-                    TrnVchHead.GridBSInfo(VchGrid).Amount = RS1.Fields("Value3").Value.ToString()
+                    TrnVchHead.GridBSInfo(VchGrid).Amount = RSTran2.Fields("Value3").Value.ToString()
                     TrnVchHead.GridBSInfo(VchGrid).V1 = TrnVchHead.GridBSInfo(VchGrid).Amount
                     TrnVchHead.GridBSInfo(VchGrid).V2 = 0
                     TrnVchHead.GridBSInfo(VchGrid).BS_MultiCurrency = TrnVchHead.GridBSInfo(VchGrid).Amount
@@ -769,7 +769,7 @@ A:
                     TrnVchHead.GridBSInfo(VchGrid).BS_CurrRate = TrnVchHead.CurrencyRate
 
                     If TrnVchHead.GridBSInfo(VchGrid).BSCode = 0 Then
-                        errorStr = "Bill Sundry Master Not Found At SrNo " & (VchGrid + 1) & " (Name : " & BusyMasterCode2Name(RS1.Fields("MasterCode1").Value.ToString()) & ")"
+                        errorStr = "Bill Sundry Master Not Found At SrNo " & (VchGrid + 1) & " (Name : " & BusyMasterCode2Name(RSTran2.Fields("MasterCode1").Value.ToString()) & ")"
                         GoTo err_Path2
                     End If
                     MstAddonInfo = C_Addon.LoadBSundryMaster(TrnVchHead.GridBSInfo(VchGrid).BSCode)
@@ -809,8 +809,8 @@ A:
 
                     ' Column mapping: Value1 is the percentage, Value2 the calculate basis, and
                     ' Value3 the amount read above.
-                    TrnVchHead.GridBSInfo(VchGrid).Calculate = RS1.Fields("Value2").Value.ToString()
-                    TrnVchHead.GridBSInfo(VchGrid).Percentage = RS1.Fields("Value1").Value.ToString()
+                    TrnVchHead.GridBSInfo(VchGrid).Calculate = RSTran2.Fields("Value2").Value.ToString()
+                    TrnVchHead.GridBSInfo(VchGrid).Percentage = RSTran2.Fields("Value1").Value.ToString()
                     TrnVchHead.GridBSInfo(VchGrid).BSType = MstAddonInfo.Type
 
                     TrnVchHead.GridBSInfo(VchGrid).BSPerRs = MstAddonInfo.BSFedAs
@@ -819,65 +819,65 @@ A:
                     TrnVchHead.GridBSInfo(VchGrid).BS_NonAffectiveNature = 1 '1 For Effective
 
                     VchGrid = VchGrid + 1
-                    RS1.MoveNext()
+                    RSTran2.MoveNext()
                 End While
 
 
-                Dim RS5682 As ADODB.Recordset
-                RS5682 = New ADODB.Recordset
-                OpenRSList.Add(RS5682)
-                RS5682.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                Dim RSPosDet As ADODB.Recordset
+                RSPosDet = New ADODB.Recordset
+                OpenRSList.Add(RSPosDet)
+                RSPosDet.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 ' A PosDet row turns on settlement; without one, settlement is off. CDbl on a null
                 ' amount throws, and the Catch logs it.
-                RS5682.Open("Select   * From PosDet Where VchCode=" & CLng(RS.Fields("VchCode").Value) & "   ", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                If RS5682.RecordCount > 0 Then
+                RSPosDet.Open("Select   * From PosDet Where VchCode=" & CLng(RS.Fields("VchCode").Value) & "   ", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                If RSPosDet.RecordCount > 0 Then
                     TrnVchHead.EnableSettlement = True
-                    TrnVchHead.udtVchSettlementDet.AccountCash = C_MS.MasterName2Code(BusyMasterCode2Name(RS5682.Fields("CashAccCode").Value), 2, 0)
-                    TrnVchHead.udtVchSettlementDet.AccountCard1 = C_MS.MasterName2Code(BusyMasterCode2Name(RS5682.Fields("CCAccCode1").Value), 2, 0)
-                    TrnVchHead.udtVchSettlementDet.AccountCard2 = C_MS.MasterName2Code(BusyMasterCode2Name(RS5682.Fields("CCAccCode2").Value), 2, 0)
-                    TrnVchHead.udtVchSettlementDet.AccountCard3 = C_MS.MasterName2Code(BusyMasterCode2Name(RS5682.Fields("CCAccCode3").Value), 2, 0)
-                    TrnVchHead.udtVchSettlementDet.AccountCheque = C_MS.MasterName2Code(BusyMasterCode2Name(RS5682.Fields("ChequeAccCode").Value), 2, 0)
-                    TrnVchHead.udtVchSettlementDet.AccountParty = C_MS.MasterName2Code(BusyMasterCode2Name(RS5682.Fields("CashAccCode").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountCash = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CashAccCode").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountCard1 = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CCAccCode1").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountCard2 = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CCAccCode2").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountCard3 = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CCAccCode3").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountCheque = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("ChequeAccCode").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountParty = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CashAccCode").Value), 2, 0)
 
-                    TrnVchHead.udtVchSettlementDet.AmtCash = CDbl(RS5682.Fields("CashAmt").Value)
-                    TrnVchHead.udtVchSettlementDet.AmtCard1 = CDbl(RS5682.Fields("CCAmt1").Value)
-                    TrnVchHead.udtVchSettlementDet.AmtCard2 = CDbl(RS5682.Fields("CCAmt2").Value)
-                    TrnVchHead.udtVchSettlementDet.AmtCard3 = CDbl(RS5682.Fields("CCAmt3").Value)
-                    TrnVchHead.udtVchSettlementDet.AmtCheque = CDbl(RS5682.Fields("ChequeAmt").Value)
-                    TrnVchHead.udtVchSettlementDet.AmtParty = CDbl(RS5682.Fields("ChequeAmt").Value)
+                    TrnVchHead.udtVchSettlementDet.AmtCash = CDbl(RSPosDet.Fields("CashAmt").Value)
+                    TrnVchHead.udtVchSettlementDet.AmtCard1 = CDbl(RSPosDet.Fields("CCAmt1").Value)
+                    TrnVchHead.udtVchSettlementDet.AmtCard2 = CDbl(RSPosDet.Fields("CCAmt2").Value)
+                    TrnVchHead.udtVchSettlementDet.AmtCard3 = CDbl(RSPosDet.Fields("CCAmt3").Value)
+                    TrnVchHead.udtVchSettlementDet.AmtCheque = CDbl(RSPosDet.Fields("ChequeAmt").Value)
+                    TrnVchHead.udtVchSettlementDet.AmtParty = CDbl(RSPosDet.Fields("ChequeAmt").Value)
 
-                    TrnVchHead.udtVchSettlementDet.NarrCash = CStr(RS5682.Fields("Cashnarr").Value)
-                    TrnVchHead.udtVchSettlementDet.NarrCard1 = CStr(RS5682.Fields("CCnarr1").Value)
-                    TrnVchHead.udtVchSettlementDet.NarrCard2 = CStr(RS5682.Fields("CCnarr2").Value)
-                    TrnVchHead.udtVchSettlementDet.NarrCard3 = CStr(RS5682.Fields("CCnarr3").Value)
-                    TrnVchHead.udtVchSettlementDet.NarrCheque = CStr(RS5682.Fields("Chequenarr").Value)
+                    TrnVchHead.udtVchSettlementDet.NarrCash = CStr(RSPosDet.Fields("Cashnarr").Value)
+                    TrnVchHead.udtVchSettlementDet.NarrCard1 = CStr(RSPosDet.Fields("CCnarr1").Value)
+                    TrnVchHead.udtVchSettlementDet.NarrCard2 = CStr(RSPosDet.Fields("CCnarr2").Value)
+                    TrnVchHead.udtVchSettlementDet.NarrCard3 = CStr(RSPosDet.Fields("CCnarr3").Value)
+                    TrnVchHead.udtVchSettlementDet.NarrCheque = CStr(RSPosDet.Fields("Chequenarr").Value)
                     TrnVchHead.udtVchSettlementDet.NarrParty = ""
                 Else
                     TrnVchHead.EnableSettlement = False
                 End If
 
-                Dim RS2698 As ADODB.Recordset
-                RS2698 = New ADODB.Recordset
-                OpenRSList.Add(RS2698)
-                Dim RS582 As ADODB.Recordset
-                RS582 = New ADODB.Recordset
-                OpenRSList.Add(RS582)
+                Dim RSPartyRefTotals As ADODB.Recordset
+                RSPartyRefTotals = New ADODB.Recordset
+                OpenRSList.Add(RSPartyRefTotals)
+                Dim RSPartyRefs As ADODB.Recordset
+                RSPartyRefs = New ADODB.Recordset
+                OpenRSList.Add(RSPartyRefs)
                 Dim VchAcc As Integer = 0
                 Dim VchBillByAcc As Integer = 0
-                RS2698.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                RSPartyRefTotals.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 ' Tran3 RecType 1 rows are the party references. Summing Value1 per MasterCode1
                 ' gives one account row per party. A negative sum goes to the V1/V6 side and a
                 ' positive one to the V2/V7 side. Examples: a sum of -500 gives V1 500, V3 -500,
                 ' V6 500, V8 -500; a sum of 300 gives V2 300, V3 300, V7 300, V8 300.
-                RS2698.Open("Select MasterCode1,Sum(Value1) as Amt From Tran3 Where RecType=1  and   VchCode=" & CLng(RS.Fields("VchCode").Value) & "  Group BY MasterCode1   ", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                RSPartyRefTotals.Open("Select MasterCode1,Sum(Value1) as Amt From Tran3 Where RecType=1  and   VchCode=" & CLng(RS.Fields("VchCode").Value) & "  Group BY MasterCode1   ", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
                 ' This starts GridAccInfo as an empty array. A voucher whose parties are not
                 ' bill-by-bill is therefore saved with no account rows.
                 ReDim Preserve TrnVchHead.GridAccInfo(-1)
-                Do Until RS2698.EOF
+                Do Until RSPartyRefTotals.EOF
 
                     ' The party is created automatically here whatever P_ImportType is, unlike the
                     ' header masters.
-                    Dim PartyM = CreateMasterAuto(CLng(RS2698.Fields("MasterCode1").Value.ToString()), 2)
+                    Dim PartyM = CreateMasterAuto(CLng(RSPartyRefTotals.Fields("MasterCode1").Value.ToString()), 2)
                     If PartyM > 0 Then
                         If IsBillByBillEnable(PartyM) = True Then
 
@@ -893,51 +893,51 @@ A:
                             TrnVchHead.GridAccInfo(VchAcc).Vchno = TrnVchHead.Vchno
                             TrnVchHead.GridAccInfo(VchAcc).Mastercode1 = PartyM
 
-                            If RS2698.Fields("amt").Value < 0 Then
-                                TrnVchHead.GridAccInfo(VchAcc).V1 = RS2698.Fields("amt").Value * -1
+                            If RSPartyRefTotals.Fields("amt").Value < 0 Then
+                                TrnVchHead.GridAccInfo(VchAcc).V1 = RSPartyRefTotals.Fields("amt").Value * -1
                                 TrnVchHead.GridAccInfo(VchAcc).V2 = 0
-                                TrnVchHead.GridAccInfo(VchAcc).V3 = RS2698.Fields("amt").Value
+                                TrnVchHead.GridAccInfo(VchAcc).V3 = RSPartyRefTotals.Fields("amt").Value
                                 TrnVchHead.GridAccInfo(VchAcc).V5 = 1
-                                TrnVchHead.GridAccInfo(VchAcc).V6 = RS2698.Fields("amt").Value * -1
+                                TrnVchHead.GridAccInfo(VchAcc).V6 = RSPartyRefTotals.Fields("amt").Value * -1
                                 TrnVchHead.GridAccInfo(VchAcc).V7 = 0
-                                TrnVchHead.GridAccInfo(VchAcc).V8 = RS2698.Fields("amt").Value
+                                TrnVchHead.GridAccInfo(VchAcc).V8 = RSPartyRefTotals.Fields("amt").Value
 
                             Else
                                 TrnVchHead.GridAccInfo(VchAcc).V1 = 0
-                                TrnVchHead.GridAccInfo(VchAcc).V2 = RS2698.Fields("amt").Value
-                                TrnVchHead.GridAccInfo(VchAcc).V3 = RS2698.Fields("amt").Value
+                                TrnVchHead.GridAccInfo(VchAcc).V2 = RSPartyRefTotals.Fields("amt").Value
+                                TrnVchHead.GridAccInfo(VchAcc).V3 = RSPartyRefTotals.Fields("amt").Value
                                 TrnVchHead.GridAccInfo(VchAcc).V5 = 1
                                 TrnVchHead.GridAccInfo(VchAcc).V6 = 0
-                                TrnVchHead.GridAccInfo(VchAcc).V7 = RS2698.Fields("amt").Value
-                                TrnVchHead.GridAccInfo(VchAcc).V8 = RS2698.Fields("amt").Value
+                                TrnVchHead.GridAccInfo(VchAcc).V7 = RSPartyRefTotals.Fields("amt").Value
+                                TrnVchHead.GridAccInfo(VchAcc).V8 = RSPartyRefTotals.Fields("amt").Value
                             End If
                             '*****************************************'
                             'Referencing Using Tran3 By Modulation'
                             '*****************************************'
                             ReDim TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(-1)
 
-                            If RS582.State = 1 Then RS582.Close()
-                            RS582.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                            If RSPartyRefs.State = 1 Then RSPartyRefs.Close()
+                            RSPartyRefs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                             ' Each party's individual references are read in ItemSrNo, SrNo order
                             ' and become numbered reference rows 1 to n.
-                            RS582.Open("Select *,(Select Top 1 Master1.CM3 From Master1 Where Master1.Code=Tran3.MasterCode1) as BrkCode From Tran3 Where RecType=1  and   VchCode=" & CLng(RS.Fields("VchCode").Value) & "  and   MasterCode1=" & CLng(RS2698.Fields("MasterCode1").Value) & "  Order BY ItemSrNo,SrNo   ", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
-                            If RS582.RecordCount > 0 Then
-                                ReDim TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(RS582.RecordCount - 1)
+                            RSPartyRefs.Open("Select *,(Select Top 1 Master1.CM3 From Master1 Where Master1.Code=Tran3.MasterCode1) as BrkCode From Tran3 Where RecType=1  and   VchCode=" & CLng(RS.Fields("VchCode").Value) & "  and   MasterCode1=" & CLng(RSPartyRefTotals.Fields("MasterCode1").Value) & "  Order BY ItemSrNo,SrNo   ", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic, -1)
+                            If RSPartyRefs.RecordCount > 0 Then
+                                ReDim TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(RSPartyRefs.RecordCount - 1)
                                 VchBillByAcc = 0
-                                Do Until RS582.EOF
+                                Do Until RSPartyRefs.EOF
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).SrNo = VchBillByAcc + 1
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).MasterCode = PartyM
 
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefNo = RS582.Fields("No").Value.ToString().Trim
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefNo = RSPartyRefs.Fields("No").Value.ToString().Trim
 
                                     ' Method 1 means a new reference and 2 an adjustment. Any
                                     ' other value is treated as an append reference, including an
                                     ' empty field, because Val("") is 0.
-                                    If Val(RS582.Fields("Method").Value.ToString()) = 1 Then
+                                    If Val(RSPartyRefs.Fields("Method").Value.ToString()) = 1 Then
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Method = "New Ref."
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefCode = 0
-                                    ElseIf Val(RS582.Fields("Method").Value.ToString()) = 2 Then
+                                    ElseIf Val(RSPartyRefs.Fields("Method").Value.ToString()) = 2 Then
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Method = "Adj. Ref."
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefCode = 0
                                     Else
@@ -945,13 +945,13 @@ A:
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefCode = 0
                                     End If
 
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Dated = RS582.Fields("Date").Value
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Dated = RSPartyRefs.Fields("Date").Value
                                     ' The reference amount is the negated source Value1. For
                                     ' example, Value1 -200 gives Amount 200, which is debit nature
                                     ' 1 with DebitAmt 200. Value1 150 gives Amount -150, which is
                                     ' credit nature 2 with CreditAmt 150. A zero amount falls into
                                     ' the credit branch with CreditAmt 0.
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Amount = RS582.Fields("Value1").Value * -1
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Amount = RSPartyRefs.Fields("Value1").Value * -1
                                     If TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Amount > 0 Then
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DC_Nature = 1
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DebitAmt = TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Amount
@@ -964,7 +964,7 @@ A:
                                     ' the source gives 0, it takes the debit or credit amount of
                                     ' this row instead. For example, NewrefAmount 0 with DebitAmt
                                     ' 200 gives 200.
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt = RS582.Fields("NewrefAmount").Value
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt = RSPartyRefs.Fields("NewrefAmount").Value
                                     If TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt < 0 Then
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt = TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt * -1
                                     End If
@@ -975,20 +975,20 @@ A:
                                     If TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt = 0 And TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).CreditAmt > 0 Then
                                         TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).OrgnalBillAmt = TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).CreditAmt
                                     End If
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DueDate = RS582.Fields("DueDate").Value
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DueDate = RSPartyRefs.Fields("DueDate").Value
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).MultiCur = 0
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).MiltiCurrAmt = 0
                                     ' Every reference row goes into the reference group named
                                     ' "Default".
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RefGrp = C_MS.MasterName2Code("Default", 115, 0)
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Narration = RS582.Fields("Narration").Value.ToString()
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).Narration = RSPartyRefs.Fields("Narration").Value.ToString()
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).AccountRow = 0
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).MultiCurrSrno = 0
                                     ' Unlike Amount, these two keep the sign of the source Value1.
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DefaultAmtRS = RS582.Fields("Value1").Value
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DefaultAmtRS = RSPartyRefs.Fields("Value1").Value
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).CurrencyCode = TrnVchHead.CurrencyCode
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).CurrencyRate = TrnVchHead.CurrencyRate
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DefCurrencyAmt = CDbl(RS582.Fields("Value1").Value)
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).DefCurrencyAmt = CDbl(RSPartyRefs.Fields("Value1").Value)
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).SaleMan1 = TrnVchHead.udtSalesman.SalesmanName1
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).SaleMan2 = 0
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).SaleMan3 = 0
@@ -1001,12 +1001,12 @@ A:
 
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).NepaliDate = ""
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).NepaliFY = ""
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).NepaliDate = SetRomanDate_2_NepaliDate(RS582.Fields("Date").Value)
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).NepaliDate = SetRomanDate_2_NepaliDate(RSPartyRefs.Fields("Date").Value)
                                     TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).NepaliFY = Year(CompInfo.FYBegin) & "-" & (Year(CompInfo.FYBegin) + 1)
-                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RomanDated = RS582.Fields("Date").Value
+                                    TrnVchHead.GridAccInfo(VchAcc).udtAccountRef_New(VchBillByAcc).RomanDated = RSPartyRefs.Fields("Date").Value
 
                                     VchBillByAcc = VchBillByAcc + 1
-                                    RS582.MoveNext()
+                                    RSPartyRefs.MoveNext()
                                 Loop
                             End If
                             '*****************************************'
@@ -1015,7 +1015,7 @@ A:
                         '*****************************************'
                     End If
 NXTCode:
-                    RS2698.MoveNext()
+                    RSPartyRefTotals.MoveNext()
                 Loop
                 Dim tmpbookdate As Date
 
