@@ -193,7 +193,7 @@ Partial Public Class FrmImportVouchers
         If e.Control = True Then Exit Sub
         ' With the caret at the start, the first real keystroke wipes the box, so a typed date
         ' replaces the old one instead of being inserted before it.
-        If CType(sender, TextBox).SelectionStart = 0 And CType(sender, TextBox).Text.ToString.Length > 0 Then CType(sender, TextBox).Text = ""
+        If CType(sender, TextBox).SelectionStart = 0 And CType(sender, TextBox).Text.Length > 0 Then CType(sender, TextBox).Text = ""
     End Sub
     Private Sub txt_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
         On Error Resume Next

@@ -235,7 +235,7 @@ err1:
             Exit Sub
         ElseIf e.KeyValue = Keys.NumLock Then
             Exit Sub
-        ElseIf CType(sender, TextBox).SelectionStart = 0 And Not CType(sender, TextBox).Text.ToString.Length <= 0 Then
+        ElseIf CType(sender, TextBox).SelectionStart = 0 And Not CType(sender, TextBox).Text.Length <= 0 Then
             CType(sender, TextBox).Text = ""
         End If
     End Sub
