@@ -284,8 +284,8 @@ Namespace BusyToDollar
                     TrnVchHead.udtTranport.EWayBillDate = ConvertStrToDate(RSVchOtherInfo.Fields("EWayBillDate").Value.ToString())
 
                     ' Narrations are cut to 80 characters.
-                    TrnVchHead.Narr1 = Strings.Left(CStr(RSVchOtherInfo.Fields("Narration1").Value.ToString()), 80)
-                    TrnVchHead.Narr2 = Strings.Left(CStr(RSVchOtherInfo.Fields("Narration2").Value.ToString()), 80)
+                    TrnVchHead.Narr1 = Strings.Left(RSVchOtherInfo.Fields("Narration1").Value.ToString(), 80)
+                    TrnVchHead.Narr2 = Strings.Left(RSVchOtherInfo.Fields("Narration2").Value.ToString(), 80)
 
                     ' The transport name is also created as a type 70 master.
                     CreateMasterGeneralAuto(RSVchOtherInfo.Fields("Transport").Value, 70)
