@@ -165,29 +165,29 @@ Public Class FrmErrorList
         ' "5".
         If P_Total = "" Then P_Total = Val(P_Success) + Val(P_Failed)
 
-        Dim C1, C21, C22, C23 As String
+        Dim NameCol, TotalCol, SuccessCol, FailedCol As String
         ' LSet pads or cuts to a fixed width, and the name is padded but kept whole. With the Courier New font this keeps the " | "
         ' columns lined up.
-        C1 = P_MastName.PadRight(40)
-        C21 = LSet(P_Total, 20)
-        C22 = LSet(P_Success, 20)
-        C23 = LSet(P_Failed, 20)
+        NameCol = P_MastName.PadRight(40)
+        TotalCol = LSet(P_Total, 20)
+        SuccessCol = LSet(P_Success, 20)
+        FailedCol = LSet(P_Failed, 20)
 
-        Me.ListBox1.Items.Add(C1 & " | " & C21 & " | " & C22 & " | " & C23)
+        Me.ListBox1.Items.Add(NameCol & " | " & TotalCol & " | " & SuccessCol & " | " & FailedCol)
 
     End Sub
     Private Sub AddList11(P_MastName As String, P_Status As String)
         On Error Resume Next
-        Dim C1 As String
-        C1 = LSet(P_MastName, 40)
-        Me.ListBox1.Items.Add(C1 & " | " & P_Status)
+        Dim NameCol As String
+        NameCol = LSet(P_MastName, 40)
+        Me.ListBox1.Items.Add(NameCol & " | " & P_Status)
     End Sub
     Private Sub AddList21(P_Date As String, P_VchNo As String, P_Status As String)
         On Error Resume Next
-        Dim C1, C21 As String
-        C1 = LSet(P_Date, 40)
-        C21 = LSet(P_VchNo, 20)
-        Me.ListBox1.Items.Add(C1 & " | " & C21 & " | " & P_Status)
+        Dim DateCol, VchNoCol As String
+        DateCol = LSet(P_Date, 40)
+        VchNoCol = LSet(P_VchNo, 20)
+        Me.ListBox1.Items.Add(DateCol & " | " & VchNoCol & " | " & P_Status)
     End Sub
     Private Sub CmdQuit_Click(sender As Object, e As EventArgs) Handles CmdQuit.Click
         Me.Close() : Me.Dispose()
@@ -201,19 +201,19 @@ Public Class FrmErrorList
             ' dashed line, so only data rows drill down. The three-line "No Record Found" list
             ' never qualifies.
             If P_Type = 1 And Me.ListBox1.SelectedIndex > 1 And Me.ListBox1.SelectedIndex < (Me.ListBox1.Items.Count - 1) Then
-                Dim FC4 As New FrmErrorList
-                FC4.P_AdditionalText = Me.ListBox1.SelectedItem.ToString
-                FC4.P_Type = 11
+                Dim DetailList As New FrmErrorList
+                DetailList.P_AdditionalText = Me.ListBox1.SelectedItem.ToString
+                DetailList.P_Type = 11
                 ' The detail list opens as a modal dialog, so this list waits until it is closed.
-                FC4.ShowDialog()
+                DetailList.ShowDialog()
             End If
 
 
             If P_Type = 2 And Me.ListBox1.SelectedIndex > 1 And Me.ListBox1.SelectedIndex < (Me.ListBox1.Items.Count - 1) Then
-                Dim FC4 As New FrmErrorList
-                FC4.P_AdditionalText = Me.ListBox1.SelectedItem.ToString
-                FC4.P_Type = 21
-                FC4.ShowDialog()
+                Dim DetailList As New FrmErrorList
+                DetailList.P_AdditionalText = Me.ListBox1.SelectedItem.ToString
+                DetailList.P_Type = 21
+                DetailList.ShowDialog()
             End If
 
         End If
