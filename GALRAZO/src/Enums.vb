@@ -3,8 +3,9 @@ Option Explicit On
 
 ' Voucher type codes as stored in Tran1/Tran2.VchType (see the constants in GlobalConstant).
 ' VoucherType, VchType and Cls_iVchType hold the codes of the literal stock queries their callers
-' mirror (MasterService.28, .15 and .6): each list gives the same set of codes, a name that matches
-' a GlobalConstant code takes that code, the others go in list order.
+' mirror (MasterService.BinStockAndGroupBalance, .ParamAndBinStockBalance and .ItemSerialNoCosting):
+' each list gives the same set of codes, a name that matches a GlobalConstant code takes that code,
+' the others go in list order.
 
 Public Enum BarcodePriority
     ItemCode
