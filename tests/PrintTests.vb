@@ -63,7 +63,8 @@ Public Class PrintTests
     End Sub
 
     ' An item's minimum prices print from their own unit's column, an invoice's removal date and time
-    ' from the two columns after its preparation's, and a line without alternate or sub quantity a zero price.
+    ' from the two columns after its preparation's, a line without alternate or sub quantity a zero price,
+    ' and a packed item's sub unit from the sub-unit column.
     <Fact> Public Sub UnitPricesAndRemovalTimeReadTheirOwnColumns()
         KP_DBFY_Conn.Execute("UPDATE Master1 SET V28 = 50, V29 = 600, V30 = 5 WHERE Code = " & Item)
         Assert.Equal(("50.00", "600.00", "5.00"), (P.Item_Min_Price_Main_Unit(Item, -1), P.Item_Min_Price_Alt_Unit(Item, -1), P.Item_Min_Price_Sub_Unit(Item, -1)))
@@ -71,6 +72,8 @@ Public Class PrintTests
         Assert.Equal(("20-05-2024 10:00", "21-05-2024 18:30"), (P.Invoice_Prepration_Date_Time(701, 1), P.Invoice_Removal_Date_Time(701, 1)))
         KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V5, V8, V151) VALUES (701, 1, 1, 0, 0, 600)")
         Assert.Equal(("0.00", "0.00"), (P.Nett_Price_Alt_Unit(701, 1), P.Nett_Price_Sub_Unit(701, 1)))
+        KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V153, MasterCode1, V10) VALUES (701, 8, 4, 1, " & Item & ", " & Unit & ")")
+        Assert.Equal("Pcs", P.Packed_SubUnit_4(701, 1))
     End Sub
 
     ' A series' caption or a voucher's text optional field left Null prints a space.

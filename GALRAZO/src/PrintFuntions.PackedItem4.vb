@@ -109,7 +109,7 @@ Partial Public Class PrintFuntions
     End Function
     Public Function Packed_SubUnit_4(ByVal TMPVCHCODE As Long, ByVal ItemSrno As Long) As String
         Dim RetStr As String = ""
-        Dim SqlStr As String = "SELECT NAME FROM MASTER1 WHERE CODE IN (select mastercode1 from tran2 where vchcode=" & TMPVCHCODE & " and srno=4 and v153=" & ItemSrno & " and trantype=8)"
+        Dim SqlStr As String = "SELECT NAME FROM MASTER1 WHERE CODE IN (select V10 from tran2 where vchcode=" & TMPVCHCODE & " and srno=4 and v153=" & ItemSrno & " and trantype=8)"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
         Packed_SubUnit_4 = ""
