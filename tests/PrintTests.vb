@@ -53,13 +53,14 @@ Public Class PrintTests
     End Sub
 
     ' The finished-goods reports total the quantity column they print, and a row without a process
-    ' prints none.
+    ' prints none; a line's process name is its process's, not its item's.
     <Fact> Public Sub FinishedGoodsTotalsFollowTheirColumn()
         KP_DBFY_Conn.Execute("INSERT INTO TrackFinishGoods (Srno, vchcode, ItemCode, ProcessCode, v1, v2, v3) VALUES (1, 601, " & Item & ", " & Store & ", 2, 4, 6)")
         KP_DBFY_Conn.Execute("INSERT INTO TrackFinishGoods (Srno, vchcode, ItemCode, v1, v2, v3) VALUES (2, 601, " & Item & ", 3, 5, 7)")
         Assert.Contains("{TEXT,,30,L}{TEXT,,30,L}{TEXT,Widget,30,L}{TEXT,5,16,R}", P.FG_Items_Receivable_With_Process_Alt_Qty(601, 1))
         Assert.EndsWith("{TEXT,9,16,R}{TEXT,,15,C}{BOLD_OFF}{HLINE,10,2000}" & vbCrLf, P.FG_Items_Receivable_With_Process_Alt_Qty(601, 1))
         Assert.EndsWith("{TEXT,13,16,R}{TEXT,,15,C}{BOLD_OFF}{HLINE,10,2000}" & vbCrLf, P.FG_Items_Receivable_With_Process_Sub_Qty(601, 1))
+        Assert.Equal(("Main Store", ""), (P.FG_Process_Name(601, 1), P.FG_Process_Name(601, 2)))
     End Sub
 
     ' An item's minimum prices print from their own unit's column, an invoice's removal date and time

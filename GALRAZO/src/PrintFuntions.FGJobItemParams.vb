@@ -126,7 +126,7 @@ Partial Public Class PrintFuntions
         Dim SqlStr As String, RsTmp1 As ADODB.Recordset
         FG_Process_Name = ""
 
-        SqlStr = "select Name from master1 where code in (select ItemCode from trackfinishgoods where srno=" & TMPSRNO & " and vchcode=" & TMPVCHCODE & ")"
+        SqlStr = "select Name from master1 where code in (select ProcessCode from trackfinishgoods where srno=" & TMPSRNO & " and vchcode=" & TMPVCHCODE & ")"
 
         If KP_DBFY_Rs.State = ADODB.ObjectStateEnum.adStateOpen Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(SqlStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
