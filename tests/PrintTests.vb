@@ -89,7 +89,8 @@ Public Class PrintTests
     End Sub
 
     ' A line's markup basis total adds its five markup values, as the discount item total does; a
-    ' null markup value neither aborts the markup texts nor empties the line's markup amount total.
+    ' null markup value neither aborts the markup texts nor empties the line's markup amount total;
+    ' the markup grand total adds the column the sub total adds.
     <Fact> Public Sub MarkupFieldsOfALineAddUp()
         For Each r In {(1, 0), (2, 1), (3, 0)}
             KP_DBFY_Conn.Execute("INSERT INTO DisStructure (Srno, MasterCode, NatureDisc) VALUES (" & r.Item1 & ", 901, " & r.Item2 & ")")
@@ -98,6 +99,8 @@ Public Class PrintTests
         KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V27, V28, V29, V38, V39, V40, V83, V124, V125, V126) VALUES (701, 1, 2, 2, NULL, 1.5, 2, 0, 3, 901, 10, NULL, 5.5)")
         Assert.Equal("3.50", P.Multiple_Markup_Basis_Item_Total(701, 1))
         Assert.Equal(("%+/Amt+%", "2+0+3", "15.50"), (P.Markup_Basis_All(701, 2), P.Markup_Amount_All(701, 2), P.Multiple_Markup_Amount_Item_Total(701, 2)))
+        KP_DBFY_Conn.Execute("UPDATE Tran2 SET V44 = SrNo * 4 WHERE VchCode = 701")
+        Assert.Equal(("12.00", "12.00"), (P.Markup_Sub_Total(701, 2), P.Markup_Grand_Total(701, 1)))
     End Sub
 
     ' A voucher whose tax rows are only in the other-voucher summary prints its running and grand tax

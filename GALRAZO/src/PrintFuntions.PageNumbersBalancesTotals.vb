@@ -22,7 +22,6 @@ Partial Public Class PrintFuntions
 
     Public Function Multiple_Markup_Amt_Grand_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Multiple_Markup_Amt_Grand_Total = ""
-        ' This runs the same query as Markup_Grand_Total, so both return the same figure.
         Dim SQLstr As String = "SELECT  sum(V124),sum(V125),sum(V126),sum(V127),sum(V128)  FROM TRAN2 WHERE TRANTYPE=1 AND  VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
@@ -32,11 +31,11 @@ Partial Public Class PrintFuntions
 
     Public Function Markup_Grand_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
         Markup_Grand_Total = ""
-        Dim SQLstr As String = "SELECT  sum(V124),sum(V125),sum(V126),sum(V127),sum(V128)  FROM TRAN2 WHERE TRANTYPE=1 AND  VCHCODE= " & TMPVCHCODE & " "
+        Dim SQLstr As String = "SELECT SUM(V44)  FROM TRAN2 WHERE TRANTYPE=1 AND VCHCODE= " & TMPVCHCODE & " "
         If GlobalConntion.KP_DBFY_Rs.State = 1 Then GlobalConntion.KP_DBFY_Rs.Close()
         GlobalConntion.KP_DBFY_Rs.Open(SQLstr, ActiveConnection:=GlobalConntion.KP_DBFY_Conn, CursorType:=ADODB.CursorTypeEnum.adOpenDynamic, LockType:=ADODB.LockTypeEnum.adLockOptimistic)
         Markup_Grand_Total = ""
-        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Markup_Grand_Total = KPCurrencyFormat(CDbl(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(1).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(2).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(3).Value) + CDbl(GlobalConntion.KP_DBFY_Rs.Fields(4).Value), 2)
+        If GlobalConntion.KP_DBFY_Rs.RecordCount > 0 Then If IsDBNull(GlobalConntion.KP_DBFY_Rs.Fields(0).Value) = False Then Markup_Grand_Total = KPCurrencyFormat(GlobalConntion.KP_DBFY_Rs.Fields(0).Value, 2)
     End Function
 
     Public Function Markup_Sub_Total(ByVal TMPVCHCODE As Long, ByVal TMPSRNO As Long) As String
