@@ -73,8 +73,10 @@ Public Class PrintTests
         Assert.Equal(("20-05-2024 10:00", "21-05-2024 18:30"), (P.Invoice_Prepration_Date_Time(701, 1), P.Invoice_Removal_Date_Time(701, 1)))
         KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V5, V8, V151) VALUES (701, 1, 1, 0, 0, 600)")
         Assert.Equal(("0.00", "0.00"), (P.Nett_Price_Alt_Unit(701, 1), P.Nett_Price_Sub_Unit(701, 1)))
-        KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V153, MasterCode1, V10) VALUES (701, 8, 4, 1, " & Item & ", " & Unit & ")")
-        Assert.Equal("Pcs", P.Packed_SubUnit_4(701, 1))
+        For Each PackSrNo In {4, 9}
+            KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, TranType, SrNo, V153, MasterCode1, V10) VALUES (701, 8, " & PackSrNo & ", 1, " & Item & ", " & Unit & ")")
+        Next
+        Assert.Equal(("Pcs", "Pcs"), (P.Packed_SubUnit_4(701, 1), P.Packed_SubUnit_9(701, 1)))
     End Sub
 
     ' A series' caption or a voucher's text optional field left Null prints a space.

@@ -61,12 +61,9 @@ Partial Public Class PrintFuntions
         Packed_SubQty_9 = PackedQualifier
     End Function
 
-    ''' <summary>
-    ''' Unlike the alternate unit, V10 is returned as stored, with no master1 lookup.
-    ''' </summary>
     Function Packed_SubUnit_9(ByVal TMPVCHCODE As Long, ByVal ItemSrno As Long) As String
         Dim PackedQualifier As String = ""
-        Dim cmdstring As String = "select V10 from tran2 where vchcode=" & TMPVCHCODE & " and srno=9 and v153=" & ItemSrno & " and trantype=8"
+        Dim cmdstring As String = "SELECT NAME FROM MASTER1 WHERE CODE IN (select V10 from tran2 where vchcode=" & TMPVCHCODE & " and srno=9 and v153=" & ItemSrno & " and trantype=8)"
         If KP_DBFY_Rs.State = 1 Then KP_DBFY_Rs.Close()
         KP_DBFY_Rs.Open(cmdstring, KP_DBFY_Conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
         Packed_SubUnit_9 = ""
