@@ -274,6 +274,14 @@ Public Class MasterVoucherTests
         Assert.Equal(50.0, C_MS.CostSheetCostingMCWise(Item, Store, YearEnd, 3))
     End Sub
 
+    ' An account's GST details carry its reverse-charge flag (B8) back to the caller.
+    <Fact> Public Sub GstDetailsCarryTheReverseChargeFlagBack()
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET B7 = True, B8 = True, V29 = 0, V30 = 0, T50 = '' WHERE Code = " & Cash)
+        Dim RCM As Boolean, ITC = "", HSN = "", TaxCat As Long, IGST, CGST, SGST As Double
+        Assert.True(C_MS.IsGStApplicableDET("Cash", RCM, ITC, HSN, TaxCat, IGST, CGST, SGST))
+        Assert.True(RCM)
+    End Sub
+
     ' A modified inventory voucher replaces its lines and bin entries under its own code.
     <Fact> Public Sub ModifyingAnInventoryVoucherReplacesIt()
         Dim Inv As New InventryVoucherUDT

@@ -395,9 +395,9 @@ err_Renamed:
 
     ''' <summary>
     ''' On a match, ITC, TaxCat and HSN come from V29, V30 and T50, and the three rates from the tax
-    ''' category row. RCmApplicable is ByVal.
+    ''' category row. RCmApplicable is ByRef and carries B8, the reverse-charge flag, back.
     ''' </summary>
-    Function IsGStApplicableDET(ByVal ActName As String, ByVal RCmApplicable As Boolean, ByRef ITC As String, ByRef HSN As String, ByRef TaxCat As Long, ByRef IGSt As Double, ByRef CGST As Double, ByRef SGST As Double) As Boolean
+    Function IsGStApplicableDET(ByVal ActName As String, ByRef RCmApplicable As Boolean, ByRef ITC As String, ByRef HSN As String, ByRef TaxCat As Long, ByRef IGSt As Double, ByRef CGST As Double, ByRef SGST As Double) As Boolean
         Dim rsAccountDetails As ADODB.Recordset
         Dim tmpstring As String
         Dim tmpstr As String
