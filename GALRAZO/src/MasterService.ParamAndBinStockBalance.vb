@@ -2,7 +2,7 @@ Partial Public Class MasterService
     ''' <summary>
     ''' Returns one item's stock up to and including RepDate, optionally narrowed by parameter,
     ''' batch, barcode and lot values. It also builds a display string with unit names. Any runtime
-    ''' error jumps to ERR1 and returns whatever fields were already set.
+    ''' error jumps to ERR1, which closes the recordset and raises the error to the caller.
     ''' </summary>
     Public Function GetParameterStk_BalanceWoMCBin(ByVal ItemMasterCode As Long, ByVal RepDate As Date, Optional ByVal Param1 As String = "", Optional ByVal Param2 As String = "", Optional ByVal Param3 As String = "", Optional ByVal Param4 As String = "", Optional ByVal Param5 As String = "", Optional ByVal BatchNo As String = "", Optional ByVal BCN As String = "", Optional ByVal CurrentVchcode As Double = 0, Optional ByVal LotNo As String = "") As udtParameterStkBalance
         On Error GoTo ERR1
@@ -11,7 +11,7 @@ Partial Public Class MasterService
         Dim StkBalanceString As String = ""
         Dim AItemStkBalance As Double
 
-        ' Set first so that a failed or empty lookup still reports zero stock.
+        ' Set first so that an empty lookup still reports zero stock.
         GetParameterStk_BalanceWoMCBin.StkBalance = 0
         ' A blank or whitespace-only value adds no filter, but a non-blank value is matched as
         ' given, without trimming. Quotes are doubled because the value is spliced into the SQL
@@ -68,7 +68,8 @@ Partial Public Class MasterService
         ' master1 columns v1, v4 and v8.
         rsParaStk.Open("SELECT  (select name from master1 as m1 where m1.code = master1.v1) as Mainqty, (select name from master1 as m1 where m1.code = master1.v4) as Altqty, (select name from master1 as m1 where m1.code = master1.v8) as SubQty from master1 where code = " & ItemMasterCode, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
 
-        If rsParaStk.RecordCount > 0 Then
+        ' An item without an alternate or sub unit has no name to compare, and gets no string.
+        If rsParaStk.RecordCount > 0 AndAlso Not IsDBNull(rsParaStk.Fields("Altqty").Value) AndAlso Not IsDBNull(rsParaStk.Fields("SubQty").Value) Then
 
             ' Only distinct unit names are shown. If the main name equals the sub name but not the
             ' alternate name, the main and alternate units are shown.
@@ -88,8 +89,10 @@ Partial Public Class MasterService
 
 
         rsParaStk.Close()
+        Exit Function
 ERR1:
         If Not rsParaStk Is Nothing AndAlso rsParaStk.State = 1 Then rsParaStk.Close()
+        Err.Raise(Err.Number, , Err.Description)
         Exit Function
     End Function
     ''' <summary>

@@ -15,8 +15,8 @@ Partial Public Class MasterService
                                      Optional ByVal CurrentVchcode As Double = 0,
                                      Optional ByVal LotNo As String = "") As udtParameterStkBalance
 
-        ' Any runtime error jumps to ErrPart and returns whatever fields were set before it, so a
-        ' failure partway through can still yield a StkBalance of 0.
+        ' Any runtime error jumps to ErrPart, which closes the recordset and raises the error to
+        ' the caller, so a failure partway through never passes for a balance.
         On Error GoTo ErrPart
         GetParameterStk_Balance.StkBalance = 0
 
@@ -125,7 +125,8 @@ Partial Public Class MasterService
         rsStkBal.Open("SELECT  (select name from master1 as m1 where m1.code = master1.v1) as Mainqty, (select name from master1 as m1 where m1.code = master1.v4) as Altqty, (select name from master1 as m1 where m1.code = master1.v8) as SubQty from master1 " & _
         "where code = " & ItemMasterCode, KP_DBFY_Conn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockOptimistic)
 
-        If rsStkBal.RecordCount > 0 Then
+        ' An item without an alternate or sub unit has no name to compare, and gets no string.
+        If rsStkBal.RecordCount > 0 AndAlso Not IsDBNull(rsStkBal.Fields("Altqty").Value) AndAlso Not IsDBNull(rsStkBal.Fields("SubQty").Value) Then
             ' Only units whose names differ are shown. Equal alternate and sub names give a string
             ' like "( Cur .Stock 10.00 U1 2.00 U2)". If main equals sub but not alternate, the
             ' main and alternate units are shown.
@@ -150,5 +151,6 @@ Partial Public Class MasterService
         Exit Function
 ErrPart:
         If rsStkBal IsNot Nothing AndAlso rsStkBal.State = ADODB.ObjectStateEnum.adStateOpen Then rsStkBal.Close()
+        Err.Raise(Err.Number, , Err.Description)
     End Function
 End Class
