@@ -282,15 +282,18 @@ Public Class MasterVoucherTests
         Assert.True(RCM)
     End Sub
 
-    ' A parameter stock balance gives its total, and a failure (here a NULL alternate quantity) reaches the caller.
-    <Fact> Public Sub ParameterStockBalanceFailureReachesTheCaller()
+    ' Parameter and bin stock balances give their totals, and a failure (here a NULL alternate quantity) reaches the caller.
+    <Fact> Public Sub ParameterAndBinStockBalanceFailuresReachTheCaller()
         Dim Bin = C_MS.MasterMC2BinDefCode(Store)
         KP_DBFY_Conn.Execute("INSERT INTO ItemParameterDetails (ItemCode, MasterCode1, BinCode, VchType, VchDate, MainQty, Para1) VALUES (" & Item & ", " & Store & ", " & Bin & ", 0, " & KP_DateQry(BooksFrom) & ", 7, 'Red')")
         Assert.Equal(7.0, C_MS.GetParameterStk_Balance(Item, Store, Bin, YearEnd, "Red").StkBalance)
         Assert.Equal(7.0, C_MS.GetParameterStk_BalanceWoMCBin(Item, YearEnd, "Red").StkBalance)
+        Assert.Equal(10.0, C_MS.GetBinStk_Balance(Item, Store, Bin, YearEnd).MainStkBalance)
         KP_DBFY_Conn.Execute("UPDATE ItemParameterDetails SET AltQty = NULL")
+        KP_DBFY_Conn.Execute("UPDATE MasterBinItem SET V2 = NULL")
         Assert.ThrowsAny(Of Exception)(Function() C_MS.GetParameterStk_Balance(Item, Store, Bin, YearEnd, "Red"))
         Assert.ThrowsAny(Of Exception)(Function() C_MS.GetParameterStk_BalanceWoMCBin(Item, YearEnd, "Red"))
+        Assert.ThrowsAny(Of Exception)(Function() C_MS.GetBinStk_Balance(Item, Store, Bin, YearEnd))
     End Sub
 
     ' A modified inventory voucher replaces its lines and bin entries under its own code.

@@ -145,7 +145,8 @@ ERR1:
         ' Same unit-name lookup as in GetParameterStk_BalanceWoMCBin, keyed by the item code only.
         rsBinStk.Open("SELECT  (select name from master1 as m1 where m1.code = master1.v1) as Mainqty, (select name from master1 as m1 where m1.code = master1.v4) as Altqty, (select name from master1 as m1 where m1.code = master1.v8) as SubQty from master1 where code = " & ItemMasterCode, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
 
-        If rsBinStk.RecordCount > 0 Then
+        ' An item without an alternate or sub unit has no name to compare, and gets no string.
+        If rsBinStk.RecordCount > 0 AndAlso Not IsDBNull(rsBinStk.Fields("Altqty").Value) AndAlso Not IsDBNull(rsBinStk.Fields("SubQty").Value) Then
 
             ' The display string follows the same unit-name rules as the parameter version.
             If rsBinStk.Fields("Mainqty").Value = rsBinStk.Fields("Altqty").Value And rsBinStk.Fields("Mainqty").Value = rsBinStk.Fields("SubQty").Value Then
@@ -161,8 +162,10 @@ ERR1:
         End If
 
         rsBinStk.Close()
+        Exit Function
 ERR1:
         If Not rsBinStk Is Nothing AndAlso rsBinStk.State = 1 Then rsBinStk.Close()
+        Err.Raise(Err.Number, , Err.Description)
         Exit Function
     End Function
 
