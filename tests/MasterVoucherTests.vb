@@ -111,6 +111,35 @@ Public Class MasterVoucherTests
         Assert.Equal(4, Rows("Select PriceListCode From MutiPriceList Where MasterCode = " & Item).Length)
     End Sub
 
+    ' Reading an item's opening rows of a bin (parameters, batches, prices, serials) puts them back once, and the
+    ' bin's rows of other items and of vouchers stay.
+    <Theory, InlineData("GetParameterInfo", "ItemParameterDetails", "VchDate, Dated, MfgDated, ExpDated, ItemCode"),
+        InlineData("GetBatchNumberDetails", "BatchDetails", "Dated, MfgDated, ExpDated, MasterCode2"),
+        InlineData("GetMRPWiseDetails", "ItemMRPWiseDetails", "VchDate, Dated, ItemCode"), InlineData("GetSerialNumberDetails", "ItemSerialNumer", "Dated, ItemCode")>
+    Public Sub BinDetailRowsAreReadAndKept(ByVal Method As String, ByVal Table As String, ByVal Cols As String)
+        Dim Bin = C_MS.MasterMC2BinDefCode(Store), Dates = String.Concat(Enumerable.Repeat("#01-Apr-2024#, ", Cols.Split(","c).Length - 1))
+        For Each R In {(0L, Item), (0L, Item + 1), (7L, Item)}
+            KP_DBFY_Conn.Execute("INSERT INTO " & Table & " (VchCode, BinCode, " & Cols & ") VALUES (" & R.Item1 & ", " & Bin & ", " & Dates & R.Item2 & ")")
+        Next
+        GetType(NewMasterService).GetMethod(Method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C_NMS, {0, New NewMasterService.udtMasterOpnItemMCBin, Bin, Item})
+        Assert.Equal(3, Rows("Select BinCode From " & Table & " Where BinCode = " & Bin).Length)
+    End Sub
+
+    ' Reading an item's opening bins of a grid row, and its serial settings, keeps them, and those
+    ' of other items and of vouchers stay.
+    <Fact> Public Sub ItemBinsAndSerialSettingsAreReadAndKept()
+        KP_DBFY_Conn.Execute("INSERT INTO MasterBinItem (VchCode, VchType, Dated, MasterCode, MCSrNo) VALUES (7, 9, #01-Apr-2024#, " & Item & ", 1)")
+        KP_DBFY_Conn.Execute("INSERT INTO MasterBinItem (Dated, MasterCode, MCSrNo) VALUES (#01-Apr-2024#, " & Item + 1 & ", 1)")
+        KP_DBFY_Conn.Execute("INSERT INTO MasterSerialNumer (ItemCode) VALUES (" & Item & ")")
+        KP_DBFY_Conn.Execute("INSERT INTO MasterSerialNumer (ItemCode) VALUES (" & Item + 1 & ")")
+        Dim Count = Function() (Rows("Select MasterCode From MasterBinItem").Length, Rows("Select ItemCode From MasterSerialNumer").Length)
+        Dim Before = Count(), Args As Object() = {0, New NewMasterService.udtMasterOpnItem, Item}
+        GetType(NewMasterService).GetMethod("GetBinDetails", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C_NMS, Args)
+        GetType(NewMasterService).GetMethod("GetItmSrnoDetails", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C_NMS, {Item})
+        Assert.Equal(Store, CType(Args(1), NewMasterService.udtMasterOpnItem).udtItemBinRef(0).MCCode)
+        Assert.Equal(Before, Count())
+    End Sub
+
     ' The import tool rewrites a master it already has by passing its code: the code stays, the row is
     ' not doubled, and a credit opening counts positive.
     <Fact> Public Sub SavingUnderAnExistingCodeRewritesTheMaster()

@@ -4,9 +4,8 @@ Imports System.Security.Cryptography
 Partial Public Class NewMasterService
 
     ''' <summary>
-    ''' Reads the rows for BinCode and MasterCode in Srno order, then deletes every BatchDetails row
-    ''' for BinCode, whatever its MasterCode2. It copies each row read into OpnItmInfo.udtItemBatchRef and
-    ''' inserts it back into BatchDetails.
+    ''' Reads the rows for BinCode and MasterCode in Srno order, then deletes those rows. It copies
+    ''' each row read into OpnItmInfo.udtItemBatchRef and inserts it back into BatchDetails.
     ''' </summary>
     Private Sub GetBatchNumberDetails(ByVal GridRowIndex As Integer, _
                                   ByRef OpnItmInfo As udtMasterOpnItemMCBin, _
@@ -27,9 +26,8 @@ Partial Public Class NewMasterService
         If rsBin.State = 1 Then rsBin.Close()
         rsTemp.Open(stStmt, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         If rsBin.State = 1 Then rsBin.Close()
-        ' The delete is keyed on bincode alone, so it also clears rows for every other MasterCode2
-        ' in this bin.
-        rsBin.Open("Delete from  BatchDetails  where bincode = " & BinCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        ' The delete takes the read's filter, so the bin's rows of other items stay.
+        rsBin.Open("Delete from  BatchDetails  where bincode = " & BinCode & " and MasterCode2 = " & MasterCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         ' If no rows come back, the array is never redimensioned and keeps whatever OpnItmInfo
         ' already held.
         Do Until rsTemp.EOF

@@ -7,8 +7,8 @@ Partial Public Class NewMasterService
 
 #Region "MRP Wise Item Details"
     ''' <summary>
-    ''' Removes every price-wise row for this bin, then inserts one opening row (VchCode 0) per
-    ''' source row matching the bin and item, in SrNo order.
+    ''' Reads the opening price-wise rows (VchCode 0) of this bin and item in SrNo order, deletes
+    ''' them, then inserts one opening row per row read.
     ''' </summary>
     Private Sub GetMRPWiseDetails(ByVal GridRowIndex As Integer, ByRef OpnItmInfo As NewMasterService.udtMasterOpnItemMCBin, ByRef BinCode As Long, Optional ByRef MasterCode As Long = 0)
         Dim i As Integer
@@ -20,21 +20,23 @@ Partial Public Class NewMasterService
 
         ADORcds.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         If ADORcds.State = ADODB.ObjectStateEnum.adStateOpen Then ADORcds.Close()
-        ' BinCode is a Long, so it enters the SQL text as plain digits.
-        ADORcds.Open("Delete from  ItemMRPWiseDetails  where   bincode = " & BinCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         ADORcdstemp = New ADODB.Recordset
+        ' A client-side cursor holds the rows read, so deleting them below leaves them readable.
+        ADORcdstemp.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         ADOSQLmrp = "SELECT *  FROM ItemMRPWiseDetails  where vchcode = 0 and BinCode = " & BinCode & " and ItemCode = " & MasterCode & " order by SrNo "
         i = 0
         If ADORcds.State = ADODB.ObjectStateEnum.adStateOpen Then ADORcds.Close()
         ADORcdstemp.Open(ADOSQLmrp, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        ' Only the rows just read are deleted, after the read. BinCode is a Long, so it enters the
+        ' SQL text as plain digits.
+        ADORcds.Open("Delete from  ItemMRPWiseDetails  where vchcode = 0 and  bincode = " & BinCode & " and ItemCode = " & MasterCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         Do While ADORcdstemp.EOF = False
             ' An ADODB Recordset has to be closed before Open is called on it again.
             If ADORcds.State = ADODB.ObjectStateEnum.adStateOpen Then ADORcds.Close()
-            ' The value list is positional: its 21 values must match the ItemMRPWiseDetails column
-            ' order. The dated value fills two columns, the tenth column is always 1, and V2 is
-            ' always written as 0.
-            ADORcds.Open("Insert into  ItemMRPWiseDetails VALUES ( 0," & ADORcdstemp.Fields("VchType").Value & ",0,'' ," & MasterStuctures.KP_DateQry(ADORcdstemp.Fields("Dated").Value, 0) & " ," & MasterStuctures.KP_DateQry(ADORcdstemp.Fields("Dated").Value, 0) & " , " & ADORcdstemp.Fields("ItemCode").Value & "," & ADORcdstemp.Fields("Mastercode1").Value & " ," & ADORcdstemp.Fields("BinCode").Value & " ,1, " & ADORcdstemp.Fields("Srno").Value & ", " & ADORcdstemp.Fields("MainQty").Value & "," & ADORcdstemp.Fields("AltQty").Value & " ," & ADORcdstemp.Fields("SubQty").Value & ", " & ADORcdstemp.Fields("MRP").Value & ", " & ADORcdstemp.Fields("SalePrice1").Value & ", " & ADORcdstemp.Fields("SalePrice2").Value & " ," & ADORcdstemp.Fields("SalePrice3").Value & ", " & ADORcdstemp.Fields("V1").Value & ", 0, " & ADORcdstemp.Fields("V3").Value & ") ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+            ' The 21 values fill the columns named, in order. The dated value fills two columns,
+            ' ItemSrno is always 1, and V2 is always written as 0.
+            ADORcds.Open("Insert into  ItemMRPWiseDetails (Vchcode, Vchtype, Rectype, VchNo, VchDate, Dated, ItemCode, MasterCode1, BinCode, ItemSrno, Srno, MainQty, AltQty, SubQty, MRP, SalePrice1, SalePrice2, SalePrice3, V1, V2, V3) VALUES ( 0," & ADORcdstemp.Fields("VchType").Value & ",0,'' ," & MasterStuctures.KP_DateQry(ADORcdstemp.Fields("Dated").Value, 0) & " ," & MasterStuctures.KP_DateQry(ADORcdstemp.Fields("Dated").Value, 0) & " , " & ADORcdstemp.Fields("ItemCode").Value & "," & ADORcdstemp.Fields("Mastercode1").Value & " ," & ADORcdstemp.Fields("BinCode").Value & " ,1, " & ADORcdstemp.Fields("Srno").Value & ", " & ADORcdstemp.Fields("MainQty").Value & "," & ADORcdstemp.Fields("AltQty").Value & " ," & ADORcdstemp.Fields("SubQty").Value & ", " & ADORcdstemp.Fields("MRP").Value & ", " & ADORcdstemp.Fields("SalePrice1").Value & ", " & ADORcdstemp.Fields("SalePrice2").Value & " ," & ADORcdstemp.Fields("SalePrice3").Value & ", " & ADORcdstemp.Fields("V1").Value & ", 0, " & ADORcdstemp.Fields("V3").Value & ") ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
             i = i + 1
             ADORcdstemp.MoveNext()
         Loop
@@ -54,15 +56,16 @@ Partial Public Class NewMasterService
 
         ADORcds.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         If ADORcds.State = ADODB.ObjectStateEnum.adStateOpen Then ADORcds.Close()
-        ' This delete has no filter, so the serial settings of every item are cleared, not just
-        ' this item's.
-        ADORcds.Open("Delete from  MasterSerialNumer  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         ADORcdstemp = New ADODB.Recordset
+        ' A client-side cursor holds the rows read, so deleting them below leaves them readable.
+        ADORcdstemp.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         ADOSQLmrp = "SELECT *  FROM MasterSerialNumer  where ItemCode = " & ItemCode & "  "
         i = 0
         If ADORcds.State = ADODB.ObjectStateEnum.adStateOpen Then ADORcds.Close()
         ADORcdstemp.Open(ADOSQLmrp, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        ' Only this item's serial settings, just read, are deleted; every other item keeps its own.
+        ADORcds.Open("Delete from  MasterSerialNumer  where ItemCode = " & ItemCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         Do While ADORcdstemp.EOF = False
             If ADORcds.State = ADODB.ObjectStateEnum.adStateOpen Then ADORcds.Close()
             ' The eleven values are positional and must follow the MasterSerialNumer column order.

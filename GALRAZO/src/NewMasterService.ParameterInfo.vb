@@ -1,9 +1,9 @@
 Imports ADODB
 Partial Public Class NewMasterService
     ''' <summary>
-    ''' Clears every parameter row in BinCode, then copies that bin's rows with vchcode 0 for item
-    ''' MasterCode into OpnItmInfo.udtItmParameterRef and inserts each copy back into
-    ''' ItemParameterDetails. MasterCode defaults to 0 when omitted.
+    ''' Copies BinCode's rows with vchcode 0 for item MasterCode into OpnItmInfo.udtItmParameterRef,
+    ''' deletes those rows and inserts each copy back into ItemParameterDetails. MasterCode defaults
+    ''' to 0 when omitted.
     ''' </summary>
     Private Sub GetParameterInfo(ByVal GridRowIndex As Integer, ByRef OpnItmInfo As udtMasterOpnItemMCBin, ByRef BinCode As Long, Optional ByRef MasterCode As Long = 0)
 
@@ -16,11 +16,9 @@ Partial Public Class NewMasterService
         Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         If Rs.State = 1 Then Rs.Close()
 
-        ' This delete filters on bincode alone, so it removes rows for every item and voucher in
-        ' the bin. It also runs before the read below, which selects from the same table and bin.
-        Rs.Open("Delete from  ItemParameterDetails  where bincode = " & BinCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-
         MyRecordSet = New ADODB.Recordset
+        ' A client-side cursor holds the rows read, so deleting them below leaves them readable.
+        MyRecordSet.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         ' Values are joined straight into the SQL text. Ordering by Srno makes the array index
         ' follow serial number order.
         SqlStr = "SELECT *  FROM ItemParameterDetails  where vchcode = " & 0 & " and  bincode = " & BinCode & " and ItemCode = " & MasterCode & "  order by Srno "
@@ -28,6 +26,9 @@ Partial Public Class NewMasterService
 
         If MyRecordSet.State = 1 Then MyRecordSet.Close()
         MyRecordSet.Open(SqlStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        ' Only the rows just read are deleted, after the read, so each is put back once below and
+        ' the bin's other items and vouchers keep theirs.
+        Rs.Open("Delete from  ItemParameterDetails  where vchcode = " & 0 & " and  bincode = " & BinCode & " and ItemCode = " & MasterCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
 
         While Not MyRecordSet.EOF

@@ -11,7 +11,8 @@ Partial Public Class NewMasterService
 
     ''' <summary>
     ''' Rebuilds the opening-stock serial number rows for one bin of an item and copies each one
-    ''' into OpnItmInfo.udtItemSRNoRef in GridSN order.
+    ''' into OpnItmInfo.udtItemSRNoRef in GridSN order: the rows are read, deleted and inserted
+    ''' again.
     ''' </summary>
     Private Sub GetSerialNumberDetails(ByVal GridRowIndex As Integer, ByRef OpnItmInfo As udtMasterOpnItemMCBin, ByRef BinCode As Long, Optional ByRef MasterCode As Long = 0)
 
@@ -31,18 +32,19 @@ Partial Public Class NewMasterService
         ' A state of 1 means the recordset is open, and ADO raises an error if Open is called on a
         ' recordset that is already open, so it is closed first.
         If udtNRS.State = 1 Then udtNRS.Close()
-        ' This removes every serial row carrying this bin code, whatever its item or voucher. It
-        ' runs before the loop, so each insert below adds a new row rather than updating an
-        ' existing one.
-        udtNRS.Open("Delete from  ItemSerialNumer  where   bincode = " & BinCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         udtLoadRS = New ADODB.Recordset
+        ' A client-side cursor holds the rows read, so deleting them below leaves them readable.
+        udtLoadRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         ' A vchcode of 0 selects only opening-stock rows, which are not tied to any voucher.
         SQLStr = "SELECT *  FROM ItemSerialNumer  where vchcode = 0 and BinCode = " & BinCode & " and ItemCode = " & MasterCode & " order by GridSN "
         PointSeries = 0
 
         If udtNRS.State = 1 Then udtNRS.Close()
-        udtNRS.Open(SQLStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        udtLoadRS.Open(SQLStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        ' Only the rows just read are deleted, after the read, so each insert below puts one back
+        ' and the bin's other items and vouchers keep theirs.
+        udtNRS.Open("Delete from  ItemSerialNumer  where vchcode = 0 and  bincode = " & BinCode & " and ItemCode = " & MasterCode & "  ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         ' When no rows match, the loop body never runs and udtItemSRNoRef keeps whatever size it
         ' had before the call.
@@ -107,13 +109,13 @@ Partial Public Class NewMasterService
             OpnItmInfo.udtItemSRNoRef(PointSeries).Supplier = udtLoadRS.Fields("v4").Value
 
 
-            ' The insert below depends on the table's column order, because no column names are
-            ' listed. Any column added to or reordered in ItemSerialNumer must be matched here.
+            ' The insert names the columns its values fill; MainPrice, AltPrice, SubPrice, V5 and
+            ' Supplier keep their defaults.
             If udtNRS.State = 1 Then udtNRS.Close()
             ' The first three values are 0, 0 and '' for VchCode, VchType and VchNo, which keeps
             ' the row an opening-stock entry that the select above can find. Single quotes in text
             ' fields are doubled so they stay inside their SQL string literals.
-            udtNRS.Open("Insert into  ItemSerialNumer VALUES ( 0,0,''," & OpnItmInfo.udtItemSRNoRef(PointSeries).VchItemSN & " ," & KP_DateQry(OpnItmInfo.udtItemSRNoRef(PointSeries).SerialDate, 0) & " , " & OpnItmInfo.udtItemSRNoRef(PointSeries).ItemCode & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).MCCode & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).BINCode & " , " & OpnItmInfo.udtItemSRNoRef(PointSeries).GridSN & ", '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).SerialNum, "'", "''") & "', " & OpnItmInfo.udtItemSRNoRef(PointSeries).AutoSrNo & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).MonthVal & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).WarrantyMonth & ",1, " & OpnItmInfo.udtItemSRNoRef(PointSeries).AltUnit & " ," & OpnItmInfo.udtItemSRNoRef(PointSeries).SubUnit & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).MRP & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).SalePrice1 & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).SalePrice2 & " ," & OpnItmInfo.udtItemSRNoRef(PointSeries).SalePrice3 & ", '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc1, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc2, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc3, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc4, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc5, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc6, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc7, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc8, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc9, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc10, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc11, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc12, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc13, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc14, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc15, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc16, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc17, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc18, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc19, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc20, "'", "''") & "'," & OpnItmInfo.udtItemSRNoRef(PointSeries).MainAmount & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).MainAfterDiscount & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).MainRsCosting & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).Supplier & ") ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+            udtNRS.Open("Insert into  ItemSerialNumer (VchCode, VchType, VchNo, VchItemSN, Dated, ItemCode, MCCode, BinCode, GridSN, SerialNo, AutoSrNo, MonthVal, WarrantyMonth, MainQty, AltQty, SubQty, MRP, SalePrice1, SalePrice2, SalePrice3, Des1, Des2, Des3, Des4, Des5, Des6, Des7, Des8, Des9, Des10, Des11, Des12, Des13, Des14, Des15, Des16, Des17, Des18, Des19, Des20, V1, V2, V3, v4) VALUES ( 0,0,''," & OpnItmInfo.udtItemSRNoRef(PointSeries).VchItemSN & " ," & KP_DateQry(OpnItmInfo.udtItemSRNoRef(PointSeries).SerialDate, 0) & " , " & OpnItmInfo.udtItemSRNoRef(PointSeries).ItemCode & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).MCCode & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).BINCode & " , " & OpnItmInfo.udtItemSRNoRef(PointSeries).GridSN & ", '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).SerialNum, "'", "''") & "', " & OpnItmInfo.udtItemSRNoRef(PointSeries).AutoSrNo & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).MonthVal & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).WarrantyMonth & ",1, " & OpnItmInfo.udtItemSRNoRef(PointSeries).AltUnit & " ," & OpnItmInfo.udtItemSRNoRef(PointSeries).SubUnit & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).MRP & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).SalePrice1 & ", " & OpnItmInfo.udtItemSRNoRef(PointSeries).SalePrice2 & " ," & OpnItmInfo.udtItemSRNoRef(PointSeries).SalePrice3 & ", '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc1, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc2, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc3, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc4, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc5, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc6, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc7, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc8, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc9, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc10, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc11, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc12, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc13, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc14, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc15, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc16, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc17, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc18, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc19, "'", "''") & "', '" & Replace(OpnItmInfo.udtItemSRNoRef(PointSeries).Desc20, "'", "''") & "'," & OpnItmInfo.udtItemSRNoRef(PointSeries).MainAmount & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).MainAfterDiscount & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).MainRsCosting & "," & OpnItmInfo.udtItemSRNoRef(PointSeries).Supplier & ") ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
             PointSeries = PointSeries + 1
             udtLoadRS.MoveNext()
@@ -141,18 +143,21 @@ Partial Public Class NewMasterService
         udtNRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
         If udtNRS.State = 1 Then udtNRS.Close()
-        ' The grid row index is zero-based but MCSrNo is one-based, so row 0 maps to MCSrNo 1.
-        ' This delete matches on MCSrNo only and applies to every master code.
-        udtNRS.Open("Delete from  MasterBinItem  where MCSrNo = " & GridRowIndex + 1 & "", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         udtLoadRS = New ADODB.Recordset
+        ' A client-side cursor holds the rows read, so deleting them below leaves them readable.
+        udtLoadRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
         ' A vchcode and vchtype of 0 restrict the rows to opening-stock entries for this item and
-        ' grid row.
+        ' grid row. The grid row index is zero-based but MCSrNo is one-based, so row 0 maps to
+        ' MCSrNo 1.
         SQLStr = "SELECT *  FROM MasterBinItem  where mastercode = " & ItemCode & " and  MCSrNo = " & GridRowIndex + 1 & " and vchcode = 0 and vchtype = 0 order by SrNo "
         PointSeries = 0
 
         If udtNRS.State = 1 Then udtNRS.Close()
-        udtNRS.Open(SQLStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        udtLoadRS.Open(SQLStr, KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+        ' Only the rows just read are deleted, after the read, so the other items and vouchers
+        ' keep their bin rows of this MCSrNo.
+        udtNRS.Open("Delete from  MasterBinItem  where mastercode = " & ItemCode & " and  MCSrNo = " & GridRowIndex + 1 & " and vchcode = 0 and vchtype = 0", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
         Do While Not udtLoadRS.EOF
 
@@ -174,9 +179,8 @@ Partial Public Class NewMasterService
 
             If udtNRS.State = 1 Then udtNRS.Close()
             ' This insert copies fields straight from the recordset rather than from the in-memory
-            ' record, and it ends with two 0 values for the last two columns. It also depends on
-            ' MasterBinItem's column order.
-            udtNRS.Open("Insert into  MasterBinItem VALUES (0,0,''," & KP_DateQry(udtLoadRS.Fields("Dated").Value, 0) & "," & udtLoadRS.Fields("MasterCode").Value & "," & udtLoadRS.Fields("MCSrNo").Value & "," & udtLoadRS.Fields("SrNo").Value & "," & udtLoadRS.Fields("MasterCode1").Value & "," & udtLoadRS.Fields("MasterCode2").Value & "," & udtLoadRS.Fields("v1").Value & "," & udtLoadRS.Fields("v2").Value & "," & udtLoadRS.Fields("v3").Value & "," & udtLoadRS.Fields("v4").Value & "," & udtLoadRS.Fields("v5").Value & "," & udtLoadRS.Fields("v6").Value & ",0,0) ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
+            ' record, and it ends with two 0 values for BranchCode and Rectype.
+            udtNRS.Open("Insert into  MasterBinItem (VchCode, VchType, VchNo, Dated, MasterCode, MCSrNo, SrNo, MasterCode1, MasterCode2, V1, V2, V3, V4, V5, V6, BranchCode, Rectype) VALUES (0,0,''," & KP_DateQry(udtLoadRS.Fields("Dated").Value, 0) & "," & udtLoadRS.Fields("MasterCode").Value & "," & udtLoadRS.Fields("MCSrNo").Value & "," & udtLoadRS.Fields("SrNo").Value & "," & udtLoadRS.Fields("MasterCode1").Value & "," & udtLoadRS.Fields("MasterCode2").Value & "," & udtLoadRS.Fields("v1").Value & "," & udtLoadRS.Fields("v2").Value & "," & udtLoadRS.Fields("v3").Value & "," & udtLoadRS.Fields("v4").Value & "," & udtLoadRS.Fields("v5").Value & "," & udtLoadRS.Fields("v6").Value & ",0,0) ", KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
             ' Each child loader gets the zero-based bin row index and the bin code just read.
             ' Because serial rows are keyed by bin code, the bin must be filled before these
             ' calls.
