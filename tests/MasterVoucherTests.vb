@@ -259,6 +259,19 @@ Public Class MasterVoucherTests
         Assert.Equal(-1180.0, C_MS.GetAccountBalance(Party, YearEnd))
     End Sub
 
+    ' Costing a voucher's item lines shares each line's cost over that line's own item references.
+    <Fact> Public Sub LineCostIsSharedOverItsOwnItemReferences()
+        For Each L In {(1, 120, 2), (2, 180, 3)}
+            KP_DBFY_Conn.Execute("INSERT INTO Tran2 (VchCode, VchType, SrNo, TranType, V11) VALUES (900, " & Sale & ", " & L.Item1 & ", 1, " & L.Item2 & ")")
+            KP_DB_TmpConn.Execute("INSERT INTO VchItemRef (FormID, VchCode, ItemSrNo, MainQty, Amount) VALUES ('T', 900, " & L.Item1 + 1 & ", " & L.Item3 & ", 0)")
+        Next
+        GetType(InventryVchRegenrate).GetMethod("CalculateItemCosting", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New InventryVchRegenrate,
+            {900L, New MasterConfig.udtMasterSalePurchaseType, New ConfigurationInfo.udtVoucherSeriesConfig, "", 0.0, CLng(Sale)})
+        Dim Rs = KP_DB_TmpConn.Execute("Select Sum(Amount) From VchItemRef Where VchCode = 900 Group By ItemSrNo Order By ItemSrNo")
+        Assert.Equal(120.0, CDbl(Rs.Fields(0).Value)) : Rs.MoveNext()
+        Assert.Equal(180.0, CDbl(Rs.Fields(0).Value))
+    End Sub
+
     ' Regenerating a local purchase under a GST purchase type rebuilds its GST summary from the item
     ' line: the taxable amount is the line less its tax, split into CGST and SGST.
     <Fact> Public Sub RegeneratedPurchaseGetsItsGSTSummary()

@@ -177,15 +177,15 @@ Partial Public Class InventryVchRegenrate
                 End If
                 Application.DoEvents()
             End If
-            Saved = "select sum(MainQty) as sMainQty from VchItemRef where   vchcode = " & Vchcode & " "
+            Saved = "select sum(MainQty) as sMainQty from VchItemRef where   vchcode = " & Vchcode & "  and ItemSrno = " & Rs.Fields("SrNo").Value + 1
             If Rs3.State = 1 Then Rs3.Close()
             ' This table is read and written through RunTmpSqlQueryExecute, not
             ' RunSqlQueryExecute. Keep both calls on the same one.
             Rs3 = C_EQ.RunTmpSqlQueryExecute(Saved, 1)
             If Not IsDBNull(Rs3.Fields(0).Value) Then
                 ' VchItemRef numbers items one above tran2 SrNo, hence SrNo + 1. Only rows whose
-                ' Amount is still 0 are filled, and the share uses the voucher-wide MainQty total.
-                ' Example: a cost of 300, a voucher total of 30 and a row MainQty of 4 give 40.
+                ' Amount is still 0 are filled, and the share uses the line's MainQty total.
+                ' Example: a cost of 300, a line total of 30 and a row MainQty of 4 give 40.
                 Saved = "update VchItemRef set Amount  = " & KP_DoubleValue(ItemCostValue / Rs3.Fields("sMainQty").Value, 0) & " * (MainQty )  where ItemSrno = " & Rs.Fields("SrNo").Value + 1 & " and  vchcode = " & Vchcode & "  and Amount = 0 "
                 C_EQ.RunTmpSqlQueryExecute(Saved, 1)
                 Application.DoEvents()
