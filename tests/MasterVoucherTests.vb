@@ -92,12 +92,15 @@ Public Class MasterVoucherTests
     End Sub
 
     ' An account is read back with its second and third salesman commissions and optional field 18
-    ' in their own members, and a state code naming no master leaves the later sections loaded.
+    ' in their own members, and a state code naming no master leaves the later sections loaded; a
+    ' NULL in a column read into a typed member is raised, not returned as a complete master.
     <Fact> Public Sub LoadedAccountKeepsItsColumnsAndLaterSections()
         KP_DBFY_Conn.Execute("UPDATE Master1 SET V43 = 2.5, V46 = 1.5, T67 = 'Field 17', T68 = 'Field 18' WHERE Code = " & Party)
         KP_DBFY_Conn.Execute("INSERT INTO MasterCategory (MasterCode, SNo, CateCode) VALUES (" & Party & ", 1, 77)")
         Dim A = C_NMS.LoadAccMaster(Party)
         Assert.Equal((2.5, 1.5, "Field 18", 77L), (A.udtSalemanDetails.Commission2, A.udtSalemanDetails.Commission3, A.OptFld18, A.udtMasterCategoryDetail(0).CateCode))
+        KP_DBFY_Conn.Execute("UPDATE Master1 SET V43 = NULL WHERE Code = " & Party)
+        Assert.ThrowsAny(Of Exception)(Function() C_NMS.LoadAccMaster(Party))
     End Sub
 
     ' Loading an item for a voucher date copies its price list to that date once, however often it is loaded.

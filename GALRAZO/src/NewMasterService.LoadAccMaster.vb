@@ -5,10 +5,9 @@ Partial Public Class NewMasterService
     ''' MasterOpening is queried for VchCode 0 unless a voucher code is given.
     ''' </summary>
     Public Function LoadAccMaster(ByVal Master_Code As Long, Optional ByVal tmppVchcode As Long = 0) As udtMasterAcc
-        ' Any runtime error jumps to the label at the end and the function returns whatever was
-        ' filled so far, with no error raised to the caller. This includes a DBNull read into a
-        ' typed field, which VB.NET cannot convert. Later sections, such as categories or master2
-        ' flags, then keep their default values.
+        ' Any runtime error jumps to the label at the end, which closes the recordset and raises
+        ' the error again to the caller. This includes a DBNull read into a typed field, which
+        ' VB.NET cannot convert, so a master cut short is never returned as complete.
         On Error GoTo Err_Renamed
         Dim rsCmm As ADODB.Recordset
         Dim rsOpn As ADODB.Recordset
@@ -226,7 +225,7 @@ Partial Public Class NewMasterService
         stSql = "SELECT *  FROM MasterMultiAlias where MasterCode = " & Master_Code & " "
         FlxC1 = 0
         ' Upper bound 100 gives 101 slots, indexes 0 to 100. A 102nd alias row raises an index
-        ' error, which skips every later section.
+        ' error, which reaches the caller.
         ReDim LoadAccMaster.udtMasterMultiContactDetails(100)
         If rsCmm.State = 1 Then rsCmm.Close()
         rsCmm.Open(stSql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
@@ -248,7 +247,7 @@ Partial Public Class NewMasterService
         stSql = "SELECT *  FROM MasterCategory where MasterCode = " & Master_Code & " order by SNo"
         FlxC1 = 0
         ' The same limit applies here: up to 101 category rows fit, and one more raises an error
-        ' that skips the master2 and bank sections.
+        ' to the caller.
         ReDim LoadAccMaster.udtMasterCategoryDetail(100)
         If rsCmm.State = 1 Then rsCmm.Close()
         rsCmm.Open(stSql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
@@ -304,9 +303,11 @@ Partial Public Class NewMasterService
         rsCmm.Open(stSql, GlobalConntion.KP_DBFY_Conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
         FlxC1 = 0
 
-' Both normal completion and any error end here. The open recordset is closed on either path.
+' Both normal completion and any error end here. The open recordset is closed on either path,
+' and an error is raised again.
 Err_Renamed:
         If rsCmm IsNot Nothing AndAlso rsCmm.State = 1 Then rsCmm.Close()
+        If Err.Number <> 0 Then Err.Raise(Err.Number, Err.Source, Err.Description)
 
     End Function
 End Class
