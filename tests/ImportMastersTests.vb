@@ -188,6 +188,14 @@ Public Class ImportMastersTests
         Assert.Equal({"5|12.5"}, Target1("Select T6, T8 From Master1 Where Name='Widget'"))
     End Sub
 
+    ''' <summary>A kind whose source query fails (no Master1) is passed over rather than looped on: the summary lists nothing.</summary>
+    <Fact>
+    Public Sub AFailingMasterQueryEndsTheRun()
+        Source1("DROP TABLE Master1")
+        Import({0})
+        Assert.Contains("No Record Found", Lists(0))
+    End Sub
+
     <Fact>
     Public Sub ListsSavedAndFailedPerKindAndEachKindsRows()
         ' Rent's group is missing in the source, so Rent fails; Enter on the summary's rows lists Account, then Account Group.

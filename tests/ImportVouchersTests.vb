@@ -150,6 +150,15 @@ Public Class ImportVouchersTests
         Assert.Empty(Target("Select VchNo From Tran1"))
     End Sub
 
+    ''' <summary>A series query that fails (the source has no Tran1) ends the check rather than looping: nothing is saved.</summary>
+    <Fact>
+    Public Sub AFailingSeriesQueryEndsTheRun()
+        Dim Dir As String = SignInTests.NewSample(False)
+        Execute(Dir, True, "DROP TABLE Tran1")
+        Assert.Empty(Run(2, Sub(F) F.CheckBoxAcc1.Checked = True))
+        Assert.Empty(Target("Select VchNo From Tran1"))
+    End Sub
+
     ''' <summary>A source series with no series of that name and type in the target stops the whole import.</summary>
     <Fact>
     Public Sub ASeriesMissingInTheTargetIsListedAndNothingImported()

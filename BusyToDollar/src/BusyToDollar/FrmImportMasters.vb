@@ -116,7 +116,8 @@ Public Class FrmImportMasters
             Dim Rs As New ADODB.Recordset, n As Integer = 0
             Rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             Rs.Open("Select Code,Name From Master1 Where MasterType=" & Kinds(i, 0) & IIf(Selected(i) = "", "", " and Code In (" & Selected(i) & ")") & " Order By Code", BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
-            Do While Not Rs.EOF
+            ' A failed Open leaves Rs closed; its EOF would raise and Resume Next loop forever.
+            Do While Rs.State = ADODB.ObjectStateEnum.adStateOpen AndAlso Not Rs.EOF
                 If QuitProcess() Then GoTo ExitLine
                 n = n + 1
                 ProgressBar1.Value = n / Rs.RecordCount * 100

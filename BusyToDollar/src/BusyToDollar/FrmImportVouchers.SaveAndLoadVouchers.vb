@@ -139,7 +139,9 @@ Partial Public Class FrmImportVouchers
         l_Recordset.Open("Select VchSeriesCode,VchType From Tran1 Where VchType In (" & str_Part & ") Group BY VchSeriesCode,VchType Order By VchType,VchSeriesCode", BusyConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic)
         Dim l_SrrName As String
 
-        While Not l_Recordset.EOF
+        ' A failed Open leaves the recordset closed, and reading its EOF then raises; Resume Next
+        ' would enter the loop on every check, so State ends it first.
+        While l_Recordset.State = ObjectStateEnum.adStateOpen AndAlso Not l_Recordset.EOF
             l_LongVar = 0
             l_SrrName = BusyMasterCode2Name(l_Recordset.Fields("VchSeriesCode").Value)
             ' Drops the first two characters of the Busy series name before looking it up by name;
