@@ -67,10 +67,10 @@ Public Class ImportMastersTests
 
     ''' <summary>
     ''' From FrmImportOption: signs in to both sample companies, imports the kinds Ticked (FrmImportMasters' rows), the
-    ''' first narrowed in FrmSelectedMaster to the names Pick when given, and on the summary presses Enter on its rows
-    ''' Open (see Listing).
+    ''' first narrowed in FrmSelectedMaster to the names Pick when given (listed under the group option's Group when not
+    ''' ""), and on the summary presses Enter on its rows Open (see Listing).
     ''' </summary>
-    Private Sub Import(ByVal Ticked As Integer(), Optional ByVal Pick As String() = Nothing, Optional ByVal Open As Integer() = Nothing)
+    Private Sub Import(ByVal Ticked As Integer(), Optional ByVal Pick As String() = Nothing, Optional ByVal Open As Integer() = Nothing, Optional ByVal Group As String = "")
         Using Opt As New FrmImportOption With {.P_ImportType = 1}
             Opt.Show()
             Answering(Sub()
@@ -100,6 +100,7 @@ Public Class ImportMastersTests
                           ElseIf TypeOf F Is FrmSelectedMaster Then
                               Dim S = DirectCast(F, FrmSelectedMaster)
                               Return Sub()
+                                         If Group <> "" Then S.RadioButton2.Checked = True : S.ListAGrp.Text = Group
                                          S.Button1.PerformClick()
                                          For Each It As ListViewItem In S.ListView1.Items : It.Checked = Pick.Contains(It.Text) : Next
                                          S.CmdSelect.PerformClick()
@@ -168,15 +169,16 @@ Public Class ImportMastersTests
     End Sub
 
     <Theory>
-    <InlineData("Cash,Rent", "Account|Cash|Saved,Account|Rent|Saved,Account Group|Cash-in-hand|Saved,Account Group|Current Assets|Saved,Account Group|Expenses (Indirect)|Saved")>
-    <InlineData("", "")>
-    Public Sub ImportsTheMastersPickedInFrmSelectedMaster(ByVal Picked As String, ByVal Expected As String)
-        Import({1}, Picked.Split({","c}, StringSplitOptions.RemoveEmptyEntries))
+    <InlineData("Cash,Rent", "", "Account|Cash|Saved,Account|Rent|Saved,Account Group|Cash-in-hand|Saved,Account Group|Current Assets|Saved,Account Group|Expenses (Indirect)|Saved")>
+    <InlineData("", "", "")>
+    <InlineData("Cash,Rent", "Expenses (Indirect)", "Account|Rent|Saved,Account Group|Expenses (Indirect)|Saved")>   ' Cash is not listed under that group
+    Public Sub ImportsTheMastersPickedInFrmSelectedMaster(ByVal Picked As String, ByVal Group As String, ByVal Expected As String)
+        Import({1}, Picked.Split({","c}, StringSplitOptions.RemoveEmptyEntries), Group:=Group)
         If Expected = "" Then   ' ticking none keeps the whole kind
             Assert.Equal(11, Masters(2).Count)
         Else
             Assert.Equal(Expected.Split(","c), Logged)
-            Assert.Equal({"Cash|Cash-in-hand", "Rent|Expenses (Indirect)"}, Masters(2))
+            Assert.Equal(If(Group = "", {"Cash|Cash-in-hand", "Rent|Expenses (Indirect)"}, {"Rent|Expenses (Indirect)"}), Masters(2))
         End If
     End Sub
 

@@ -102,8 +102,11 @@ Public Class FrmSelectedMaster
 
         Dim tmpRs As New ADODB.Recordset
         tmpRs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+        ' With the group option, only the masters directly under the group chosen in ListAGrp
+        ' (by its name, a master of ParentMasterType) are listed.
         tmpRs.Open("Select Name,Code From Master1 " & _
                          " Where MasterType=" & MasterType & _
+                         IIf(Me.RadioButton2.Checked, " And ParentGrp In (Select Code From Master1 Where MasterType=" & Me.ParentMasterType & " And Name='" & Replace(Me.ListAGrp.Text, "'", "''") & "')", "") & _
                          "  Order By Name", BusyConn, ADODB.CursorTypeEnum.adOpenDynamic, _
                          ADODB.LockTypeEnum.adLockBatchOptimistic)
 
