@@ -107,6 +107,15 @@ Public Class ImportVouchersTests
         Assert.Equal({"P-1 | Beta Supplies | New Ref. | B-77 | -1888 | 2"}, Target(BillRefs))
     End Sub
 
+    ''' <summary>An item whose group is missing is not created, so the purchase is logged, not saved against the master made last.</summary>
+    <Fact>
+    Public Sub AVoucherWhoseItemCannotBeCreatedIsLoggedNotSaved()
+        Dim Dir As String = SignInTests.NewSample(False)
+        Execute(Dir, True, "Update Master1 Set ParentGrp=999 Where Name='Widget'")
+        Assert.Equal({"Purchase | P-1 | Item Master Not Found At SrNo 1 (Name : Widget)"}, Run(3, Sub(F) F.CheckBoxInv2.Checked = True))
+        Assert.Empty(Target("Select VchNo From Tran1"))
+    End Sub
+
     ''' <summary>Runs SQL on the source's year database or the target's (files in Dir).</summary>
     Private Shared Sub Execute(ByVal Dir As String, ByVal Source As Boolean, ByVal Sql As String)
         Dim Cn As New ADODB.Connection

@@ -36,6 +36,7 @@ Module MasterCreateModule
 
     ''' <summary>
     ''' Holds the status of the most recent SaveLog call; an empty status is stored as "Blank".
+    ''' InitMasterUdt and InitMasterGeneralUdt clear it to "" before their Add routine.
     ''' </summary>
     Public LastMasterStatus As String
     Public CurrentRunningPosition As Long
@@ -87,8 +88,8 @@ Module MasterCreateModule
 
     ''' <summary>
     ''' Works like CreateMasterAuto for masters known only by name. An empty name returns 0. Only
-    ''' types 108 and 70 are created; for any other missing type nothing is created and the result
-    ''' comes from C_MC.AfterSaveMasterCode.
+    ''' types 108 and 70 are created; for any other missing type nothing is created and 0 is
+    ''' returned.
     ''' </summary>
     Public Function CreateMasterGeneralAuto(ByVal P_MastName As String, ByVal P_MasterType As Integer) As Long
 
@@ -115,6 +116,7 @@ Module MasterCreateModule
     ''' </summary>
     Public Sub InitMasterUdt(ByVal P_MasterType As String, ByVal RS As ADODB.Recordset)
         Last_Master_Created = 0
+        LastMasterStatus = ""
         Select Case P_MasterType
             Case 1
                 AddAccountGroup(RS)
@@ -143,8 +145,9 @@ Module MasterCreateModule
         End Select
         ' Read the new code from C_MC after the Add routine returns, not from Last_Master_Created.
         ' The parents that routine creates through CreateMasterAuto overwrite that shared field on
-        ' the way.
-        Last_Master_Created = C_MC.AfterSaveMasterCode
+        ' the way. The routine's own SaveLog comes last, so unless it logged "Saved" (a skipped
+        ' master logs nothing, one without its group logs why) nothing was saved and the code is 0.
+        Last_Master_Created = IIf(LastMasterStatus = "Saved", C_MC.AfterSaveMasterCode, 0)
     End Sub
 
     ''' <summary>
@@ -153,13 +156,14 @@ Module MasterCreateModule
     ''' </summary>
     Public Sub InitMasterGeneralUdt(ByVal P_MastName As String, ByVal P_MasterType As String)
         Last_Master_Created = 0
+        LastMasterStatus = ""
         Select Case P_MasterType
             Case 108
                 AddGeneralMaster(P_MastName, P_MasterType, "Bank")
             Case 70
                 AddGeneralMaster(P_MastName, P_MasterType, "Transport")
         End Select
-        Last_Master_Created = C_MC.AfterSaveMasterCode
+        Last_Master_Created = IIf(LastMasterStatus = "Saved", C_MC.AfterSaveMasterCode, 0)
     End Sub
 
 #Region "Various Masters Creation Routine"
