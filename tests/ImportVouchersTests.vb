@@ -137,6 +137,17 @@ Public Class ImportVouchersTests
                      Target("Select T.VchNo, B.Name, T.V3, A.Name From Tran2 T, Master1 B, Master1 A Where T.TranType=2 And B.Code=T.Mastercode1 And A.Code=T.V10"))
     End Sub
 
+    ''' <summary>A settlement row (PosDet) lands with its cash and cheque parts, under the voucher's party with no party part.</summary>
+    <Fact>
+    Public Sub ASettlementKeepsItsPartsAndNoPartyPart()
+        Dim Dir As String = SignInTests.NewSample(False)
+        Execute(Dir, True, "INSERT INTO PosDet (VchCode, CashAccCode, ChequeAccCode, CashAmt, ChequeAmt) VALUES (2, 201, 202, 1000, 888)")
+        Execute(Dir, False, "INSERT INTO Master1 (Code, MasterType, Name, PrintName) VALUES (990, 2, 'Cash', 'Cash'), (991, 2, 'State Bank', 'State Bank')")
+        Assert.Equal({"Purchase | P-1 | Voucher Save Successfully !"}, Run(3, Sub(F) F.CheckBoxInv2.Checked = True))
+        Assert.Equal({"Cash | State Bank | Beta Supplies | 1000 | 888 | 0"},
+                     Target("Select C.Name, Q.Name, P.Name, S.CashAmt, S.ChequeAmt, S.PartyAmt From Settlement S, Master1 C, Master1 Q, Master1 P Where C.Code=S.CashAcc And Q.Code=S.ChequeAcc And P.Code=S.PartyAcc"))
+    End Sub
+
     ''' <summary>Bill references without a narration (null in the source) land, on a receipt and on a purchase alike.</summary>
     <Fact>
     Public Sub BillReferencesWithoutANarrationAreImported()

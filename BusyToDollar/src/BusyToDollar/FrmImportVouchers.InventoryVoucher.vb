@@ -837,14 +837,15 @@ A:
                     TrnVchHead.udtVchSettlementDet.AccountCard2 = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CCAccCode2").Value), 2, 0)
                     TrnVchHead.udtVchSettlementDet.AccountCard3 = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CCAccCode3").Value), 2, 0)
                     TrnVchHead.udtVchSettlementDet.AccountCheque = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("ChequeAccCode").Value), 2, 0)
-                    TrnVchHead.udtVchSettlementDet.AccountParty = C_MS.MasterName2Code(BusyMasterCode2Name(RSPosDet.Fields("CashAccCode").Value), 2, 0)
+                    TrnVchHead.udtVchSettlementDet.AccountParty = TrnVchHead.Party
 
                     TrnVchHead.udtVchSettlementDet.AmtCash = CDbl(RSPosDet.Fields("CashAmt").Value)
                     TrnVchHead.udtVchSettlementDet.AmtCard1 = CDbl(RSPosDet.Fields("CCAmt1").Value)
                     TrnVchHead.udtVchSettlementDet.AmtCard2 = CDbl(RSPosDet.Fields("CCAmt2").Value)
                     TrnVchHead.udtVchSettlementDet.AmtCard3 = CDbl(RSPosDet.Fields("CCAmt3").Value)
                     TrnVchHead.udtVchSettlementDet.AmtCheque = CDbl(RSPosDet.Fields("ChequeAmt").Value)
-                    TrnVchHead.udtVchSettlementDet.AmtParty = CDbl(RSPosDet.Fields("ChequeAmt").Value)
+                    ' PosDet keeps no party part, as it keeps no party narration below.
+                    TrnVchHead.udtVchSettlementDet.AmtParty = 0
 
                     TrnVchHead.udtVchSettlementDet.NarrCash = CStr(RSPosDet.Fields("Cashnarr").Value)
                     TrnVchHead.udtVchSettlementDet.NarrCard1 = CStr(RSPosDet.Fields("CCnarr1").Value)
